@@ -1,0 +1,54 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents SerialPLM As System.IO.Ports.SerialPort
+    Friend WithEvents mnuLinkPLM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuLinkPLMCancel As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuShowMacros As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tmrReadCommPort As System.Windows.Forms.Timer
+    Friend WithEvents splMain As System.Windows.Forms.SplitContainer
+    Public WithEvents cmdClear As System.Windows.Forms.Button
+    Public WithEvents Label2 As System.Windows.Forms.Label
+    Public WithEvents rtbEvent As System.Windows.Forms.RichTextBox
+    Friend WithEvents splDevMac As System.Windows.Forms.SplitContainer
+    Public WithEvents Label1 As System.Windows.Forms.Label
+    Public WithEvents cmbAddress As System.Windows.Forms.ComboBox
+    Public WithEvents Label7 As System.Windows.Forms.Label
+    Public WithEvents cmbName As System.Windows.Forms.ComboBox
+    Public WithEvents grdDevices As AxMSFlexGridLib.AxMSFlexGrid
+    Friend WithEvents tabMacro As System.Windows.Forms.TabControl
+    Friend WithEvents tabPageEvent As System.Windows.Forms.TabPage
+    Friend WithEvents tabPageTime As System.Windows.Forms.TabPage
+    Friend WithEvents tabPageDevice As System.Windows.Forms.TabPage
+    Public WithEvents cmdRunMacro As System.Windows.Forms.Button
+    Public WithEvents cmbCommand As System.Windows.Forms.ComboBox
+    Public WithEvents lblMacro As System.Windows.Forms.Label
+    Public WithEvents cmbHour As System.Windows.Forms.ComboBox
+    Public WithEvents cmdNext As System.Windows.Forms.Button
+    Public WithEvents cmbAMPM As System.Windows.Forms.ComboBox
+    Public WithEvents cmbMinute As System.Windows.Forms.ComboBox
+    Public WithEvents TxtDim As System.Windows.Forms.TextBox
+    Public WithEvents lblDim As System.Windows.Forms.Label
+    Public WithEvents cmdDim As System.Windows.Forms.Button
+    Public WithEvents cmdBright As System.Windows.Forms.Button
+    Public WithEvents cmdSound As System.Windows.Forms.Button
+    Public WithEvents cmdOff As System.Windows.Forms.Button
+    Public WithEvents cmdOn As System.Windows.Forms.Button
+    Public WithEvents cmdExec As System.Windows.Forms.Button
+    Public WithEvents cmbCommandToSend As System.Windows.Forms.ComboBox
+    Public WithEvents Label3 As System.Windows.Forms.Label
+    Public WithEvents lblDevInfo As System.Windows.Forms.Label
+    Public WithEvents Label5 As System.Windows.Forms.Label
+    Public WithEvents Label4 As System.Windows.Forms.Label
+    Public WithEvents lblType As System.Windows.Forms.Label
+    Public WithEvents lblAddress As System.Windows.Forms.Label
+    Public WithEvents lblName As System.Windows.Forms.Label
+    Public WithEvents btnCheckStatus As System.Windows.Forms.Button
+    Public WithEvents btnGetInfo As System.Windows.Forms.Button
+    Public WithEvents txtCmd2 As System.Windows.Forms.TextBox
+    Public WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents txtMacro As System.Windows.Forms.TextBox
+    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
+    Friend WithEvents mnuConfiguration As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents btnGetLinks As System.Windows.Forms.Button
+End Class

@@ -1,0 +1,177 @@
+Imports Microsoft.VisualBasic.Strings
+Imports System
+Imports System.Diagnostics
+Imports System.Threading
+Imports Microsoft.Win32
+Imports System.Math
+Imports System.IO.Ports
+Imports Microsoft.VisualBasic.Compatibility
+Imports Microsoft.VisualBasic.Compatibility.VB6
+
+
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Friend Class Form1
+    Inherits System.Windows.Forms.Form
+
+        ''' <summary>
+        ''' The ANSI alias marshals the command and the reply buffer as single-byte strings. The
+        ''' reply buffer must already hold at least cchReturn characters, because the API writes
+        ''' into it in place.
+        ''' </summary>
+        Private Declare Function mciSendString Lib "winmm.dll" Alias "mciSendStringA" (ByVal lpszCommand As String, ByVal lpszReturnString As String, ByVal cchReturn As Integer, ByVal hwndCallback As Integer) As Integer
+        ''' <summary>
+        ''' The error-text buffer must be pre-sized to at least cchErrorText characters before the
+        ''' call, as with mciSendString.
+        ''' </summary>
+        Private Declare Function mciGetErrorString Lib "winmm.dll" Alias "mciGetErrorStringA" (ByVal fdwError As Integer, ByVal lpszErrorText As String, ByVal cchErrorText As Integer) As Boolean
+
+        ''' <summary>
+        ''' True only while InitializeComponent runs in the constructor. Handlers fired by the
+        ''' designer setting control properties can test it to tell setup apart from user action.
+        ''' </summary>
+        Dim IsInitializing As Boolean
+        Dim LastDevice As String
+        Dim Moving As Boolean
+        Dim MovingTime As Boolean
+        Dim Opening As String
+        Dim StartMacroFile As String
+        Dim gotohack As Boolean
+        Dim gotomedical As Boolean
+        ''' <summary>
+        ''' The upper bound is 100, so the array has 101 slots, indices 0 to 100.
+        ''' </summary>
+        Dim WaveFiles(100) As Short
+        Dim WaveFileCount As Short
+        Dim Controller As Short
+        Dim DevicesSorting As Boolean
+        Dim InsteonControls As Boolean
+        Dim Open_EditPLM As Boolean
+
+
+        Dim NeedsSaving As Boolean
+        Dim ManualChange As Integer
+        Dim ManualChangeGroup As Short
+        Dim ManualChangeDirection As Short
+
+        Public PLM_running As Boolean
+        ''' <summary>
+        ''' The upper bound is 1030, so the array has 1031 bytes, indices 0 to 1030. Public so code
+        ''' outside the form can reach it.
+        ''' </summary>
+        Public x(1030) As Byte
+        ''' <summary>
+        ''' Short holds up to 32767, which covers every index of x.
+        ''' </summary>
+        Public x_LastWrite As Short
+        Public x_Start As Short
+        Public retrying_nak As Boolean
+
+        Dim gTimeCounter As Decimal
+
+        'W800RF Globals
+        Dim W800RF_BlockDuplicates As Boolean
+        ''' <summary>
+        ''' Created when the form is constructed, before the constructor body runs, so it exists
+        ''' even if the port is never opened.
+        ''' </summary>
+        Dim W800RF_CommPort As New Rs232()
+        Dim W800RF_CommPortNum As Short
+        Dim W800RF_sBuffer As String
+
+        Dim eventmask As IntPtr = 0
+        ''' <summary>
+        ''' Fixed 128-character reply buffer for mciSendString. Any cchReturn passed with it must
+        ''' not exceed 128, or the API may write past the buffer.
+        ''' </summary>
+        Dim returnData As String = Space(128)
+
+        Dim ImmediateA As String
+        Dim ImmediateB As String
+        Dim ImmediateC As String
+        Dim ImmediateD As String
+
+        <System.Diagnostics.DebuggerNonUserCode()> _
+        Public Sub New()
+            ' The base Form must be constructed before InitializeComponent adds controls to it.
+            MyBase.New()
+
+            'This call is required by the Windows Form Designer.
+            IsInitializing = True
+            InitializeComponent()
+            ' Cleared only after every control is created and configured. Events raised from here
+            ' on come from the user or the code.
+            IsInitializing = False
+        End Sub
+
+        'Form overrides dispose to clean up the component list.
+        <System.Diagnostics.DebuggerNonUserCode()> _
+        Protected Overloads Overrides Sub Dispose(ByVal Disposing As Boolean)
+            ' Disposing is False when called from the finalizer. Managed components must not be
+            ' touched then, since they may already be finalized.
+            If Disposing Then
+                If Not components Is Nothing Then
+                    components.Dispose()
+                End If
+            End If
+            ' Always called, whichever branch ran, so the base form releases its window handle and
+            ' its own resources.
+            MyBase.Dispose(Disposing)
+        End Sub
+
+        'Required by the Windows Form Designer
+        Private components As System.ComponentModel.IContainer
+
+        Public ToolTip1 As System.Windows.Forms.ToolTip
+        Public WithEvents tmrSeconds As System.Windows.Forms.Timer
+        Public WithEvents tmrTimer As System.Windows.Forms.Timer
+        Public CommonDialogOpen As System.Windows.Forms.OpenFileDialog
+        Public CommonDialogSave As System.Windows.Forms.SaveFileDialog
+        ''' <summary>
+        ''' WithEvents lets handlers attach to the CM11A control's events through Handles clauses.
+        ''' </summary>
+        Public WithEvents controlcm1 As Axcm11a.Axcontrolcm
+        Public WithEvents mnuOpen As System.Windows.Forms.ToolStripMenuItem
+        Public WithEvents mnuClearMacros As System.Windows.Forms.ToolStripMenuItem
+        Public WithEvents mnuClearAll As System.Windows.Forms.ToolStripMenuItem
+        Public WithEvents mnuSave As System.Windows.Forms.ToolStripMenuItem
+        Public WithEvents mnuSep1 As System.Windows.Forms.ToolStripSeparator
+        Public WithEvents mnuExit As System.Windows.Forms.ToolStripMenuItem
+        Public WithEvents mnuFile As System.Windows.Forms.ToolStripMenuItem
+        Public WithEvents mnuBackground As System.Windows.Forms.ToolStripMenuItem
+        Public WithEvents mnuSound As System.Windows.Forms.ToolStripMenuItem
+        Public WithEvents mnuSep4 As System.Windows.Forms.ToolStripSeparator
+        Public WithEvents mnuDebug As System.Windows.Forms.ToolStripMenuItem
+        Public WithEvents mnuShowDetail As System.Windows.Forms.ToolStripMenuItem
+        Public WithEvents mnuSep5 As System.Windows.Forms.ToolStripSeparator
+        Public WithEvents mnuSortAddress As System.Windows.Forms.ToolStripMenuItem
+        Public WithEvents mnuSortName As System.Windows.Forms.ToolStripMenuItem
+        Public WithEvents mnuSep3 As System.Windows.Forms.ToolStripSeparator
+        Friend WithEvents btnGetSettings As System.Windows.Forms.Button
+        Friend WithEvents mnuEditPLMLinks As System.Windows.Forms.ToolStripMenuItem
+        Friend WithEvents cmdInsert As System.Windows.Forms.Button
+        Friend WithEvents picLEDoff As System.Windows.Forms.PictureBox
+        Friend WithEvents picLEDon As System.Windows.Forms.PictureBox
+        Friend WithEvents picLEDrfOff As System.Windows.Forms.PictureBox
+        Friend WithEvents picLEDtransmitOn As System.Windows.Forms.PictureBox
+        Friend WithEvents picLEDtransmitOff As System.Windows.Forms.PictureBox
+        Friend WithEvents picLEDrfOn As System.Windows.Forms.PictureBox
+        Friend WithEvents mnuSaveAs As System.Windows.Forms.ToolStripMenuItem
+        Friend WithEvents AxWindowsMediaPlayer1 As AxWMPLib.AxWindowsMediaPlayer
+        Friend WithEvents tabPageImmediate As System.Windows.Forms.TabPage
+        Friend WithEvents rdoImmediateA As System.Windows.Forms.RadioButton
+        Friend WithEvents rdoImmediateD As System.Windows.Forms.RadioButton
+        Friend WithEvents rdoImmediateC As System.Windows.Forms.RadioButton
+        Friend WithEvents rdoImmediateB As System.Windows.Forms.RadioButton
+        Friend WithEvents tabPageAudio As System.Windows.Forms.TabPage
+        Friend WithEvents lblSong As System.Windows.Forms.Label
+        Friend WithEvents lstPlaylist As System.Windows.Forms.ListBox
+        Friend WithEvents chkShuffle As System.Windows.Forms.CheckBox
+        Friend WithEvents chkLoop As System.Windows.Forms.CheckBox
+        Friend WithEvents btnPlaylistClear As System.Windows.Forms.Button
+        Friend WithEvents btnPlaylistLoad As System.Windows.Forms.Button
+        ''' <summary>
+        ''' A Windows Forms timer, so its ticks run on the UI thread between other UI messages.
+        ''' </summary>
+        Friend WithEvents tmrManualChange As System.Windows.Forms.Timer
+
+End Class
