@@ -5,30 +5,6 @@ Imports Microsoft.VisualBasic.Compatibility
 Partial Friend Class Form1
     Inherits System.Windows.Forms.Form
 
-    Public WithEvents controlcm1 As Axcm11a.Axcontrolcm
-    Friend WithEvents SerialPLM As System.IO.Ports.SerialPort
-    Public WithEvents cmbAddress As System.Windows.Forms.ComboBox
-    Public WithEvents grdDevices As AxMSFlexGridLib.AxMSFlexGrid
-    Friend WithEvents tabMacro As System.Windows.Forms.TabControl
-    Public WithEvents cmbCommand As System.Windows.Forms.ComboBox
-    Public WithEvents cmbHour As System.Windows.Forms.ComboBox
-    Public WithEvents cmbAMPM As System.Windows.Forms.ComboBox
-    Public WithEvents cmbMinute As System.Windows.Forms.ComboBox
-    Friend WithEvents txtMacro As System.Windows.Forms.TextBox
-    Friend WithEvents picLEDtransmitOn As System.Windows.Forms.PictureBox
-
-#If Not GMA = 1 Then
-    ''' <summary>
-    ''' MovingTime and the bodies of cmdNext_Click and cmdRunMacro_Click exist only when GMA is not
-    ''' 1. With GMA = 1, those buttons do nothing.
-    ''' </summary>
-    Private MovingTime As Boolean
-#End If
-    ''' <summary>
-    ''' This value selects which interface the command methods write to: the CM11A control, the
-    ''' serial PLM for X10, or the Insteon PLM.
-    ''' </summary>
-    Dim Controller As Short
 
     Private Sub cmdNext_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdNext.Click
 #If Not GMA = 1 Then

@@ -14,12 +14,6 @@ Partial Friend Class Form1
     Inherits System.Windows.Forms.Form
 
         ''' <summary>
-        ''' The ANSI alias marshals the command and the reply buffer as single-byte strings. The
-        ''' reply buffer must already hold at least cchReturn characters, because the API writes
-        ''' into it in place.
-        ''' </summary>
-        Private Declare Function mciSendString Lib "winmm.dll" Alias "mciSendStringA" (ByVal lpszCommand As String, ByVal lpszReturnString As String, ByVal cchReturn As Integer, ByVal hwndCallback As Integer) As Integer
-        ''' <summary>
         ''' The error-text buffer must be pre-sized to at least cchErrorText characters before the
         ''' call, as with mciSendString.
         ''' </summary>

@@ -21,7 +21,6 @@ Module Module1
     ''' </summary>
     Public Const EM_GETEVENTMASK As Integer = (WM_USER + 59)
     Public Const EM_SETEVENTMASK As Integer = (WM_USER + 69)
-    Declare Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal handle As IntPtr, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
 
     ' colors for SecurityColor function
     Public Const Green As Integer = &H80FF80
@@ -1157,13 +1156,13 @@ Module Module1
 
         ' Switch keeps the smaller non-zero of the two positions, or whichever one is non-zero; 0
         ' survives only if both are 0. The same step is repeated below for tab and LF.
-        PositionBlank = Switch(PositionCR = 0, PositionBlank, PositionBlank = 0, PositionCR, PositionBlank < PositionCR, PositionBlank, PositionCR < PositionBlank, PositionCR, PositionBlank = PositionCR, PositionBlank)
+        PositionBlank = VB.Switch(PositionCR = 0, PositionBlank, PositionBlank = 0, PositionCR, PositionBlank < PositionCR, PositionBlank, PositionCR < PositionBlank, PositionCR, PositionBlank = PositionCR, PositionBlank)
 
         PositionCR = InStr(Text, vbTab)
-        PositionBlank = Switch(PositionCR = 0, PositionBlank, PositionBlank = 0, PositionCR, PositionBlank < PositionCR, PositionBlank, PositionCR < PositionBlank, PositionCR, PositionBlank = PositionCR, PositionBlank)
+        PositionBlank = VB.Switch(PositionCR = 0, PositionBlank, PositionBlank = 0, PositionCR, PositionBlank < PositionCR, PositionBlank, PositionCR < PositionBlank, PositionCR, PositionBlank = PositionCR, PositionBlank)
 
         PositionCR = InStr(Text, vbLf)
-        PositionBlank = Switch(PositionCR = 0, PositionBlank, PositionBlank = 0, PositionCR, PositionBlank < PositionCR, PositionBlank, PositionCR < PositionBlank, PositionCR, PositionBlank = PositionCR, PositionBlank)
+        PositionBlank = VB.Switch(PositionCR = 0, PositionBlank, PositionBlank = 0, PositionCR, PositionBlank < PositionCR, PositionBlank, PositionCR < PositionBlank, PositionCR, PositionBlank = PositionCR, PositionBlank)
 
         WhiteSpace = PositionBlank
     End Function

@@ -1,0 +1,8 @@
+#!/bin/bash
+# Builds the program and the tests, then runs the tests under Mono with a virtual display.
+set -e
+cd "$(dirname "$0")/.."
+dotnet build tests/DeusEx.Tests/DeusEx.Tests.vbproj
+export MONO_IOMAP=all
+xvfb-run -a mono ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe \
+    tests/DeusEx.Tests/bin/Debug/net48/DeusEx.Tests.dll -noshadow
