@@ -7,6 +7,37 @@ Imports Microsoft.VisualBasic.Compatibility
 Partial Friend Class Form1
 	Inherits System.Windows.Forms.Form
 	
+    ' What Decode_W800RF makes of a frame: an X10 address is House_Code & Device_Code ("B9").
+    Private Structure W800RF_Device
+        Dim Current_Command As String
+        Dim Current_Command_Num As Short ' index into Commands (3 On, 4 Off, ...)
+        Dim Device_Code As String
+        Dim Device_Type As String
+        Dim House_Code As String
+    End Structure
+    Dim gDevice As W800RF_Device
+    Dim gLastDevice As W800RF_Device
+
+    ' House letter by X10 house code (A = 6, B = 14, ...) and unit number by unit - 1.
+    Dim gHouseCodes(15) As String
+    Dim gUnitCodes(15) As String
+
+    Private Sub Set_Codes()
+        Dim i As Short
+        For i = 0 To 15
+            gHouseCodes(i) = Mid("MECKOGAINFDLPHBJ", i + 1, 1)
+            gUnitCodes(i) = CStr(i + 1)
+        Next i
+    End Sub
+
+    Private Function LShiftLong(ByVal Value As Integer, ByVal Shift As Short) As Integer
+        LShiftLong = Value << Shift
+    End Function
+
+    Private Function RShiftLong(ByVal Value As Integer, ByVal Shift As Short) As Integer
+        RShiftLong = Value >> Shift
+    End Function
+
     Private Function Decode_W800RF(ByRef sData As String) As Boolean
 
         Dim intByte() As Short

@@ -11,6 +11,32 @@ Imports System.DateTime
 Partial Friend Class Form1
 	Inherits System.Windows.Forms.Form
 	
+	Public Sub btnGetLinks_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetLinks.Click
+		Dim s As String
+		Dim i As Short
+		Dim cmd(21) As Byte
+		
+		' Extended request to read the whole link database of the selected device: cmd1 2F,
+		' D2 00 (read), D3-D4 00 00 (from the start), D5 00 (all records), laid out as the
+		' sendextended macro sends it. PLM stores the record replies in Dev_Link from index 1.
+		If Controller = Controllers.PowerLinc Then
+			Dev_Link_Address = cmbAddress.Text
+			Dev_Links = 0
+			s = "2F 00 00 00 00 00 00 00 00 00 00 00 00 00 00 00"
+			If Dev(GetDeviceNumFromAddress(Dev_Link_Address)).Protocol = Protocol.Insteon2 Then s = VB.Left(s, Len(s) - 2) & GetHex(GetChecksum(s), 2)
+			s = "02 62 " & Replace(Dev_Link_Address, ".", " ") & " 1F " & s
+			picLEDtransmitOn.Visible = True
+			picLEDtransmitOn.Refresh()
+			For i = 0 To 21
+				cmd(i) = Convert.ToInt32(NextWord(s), 16)
+			Next i
+			SerialPLM.Write(cmd, 0, 22)
+			Wait(10)
+			picLEDtransmitOn.Visible = False
+			Wait(190)
+		End If
+	End Sub
+	
 	Private Sub btnPlaylistLoad_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 		'  Initialization
 		
@@ -73,6 +99,11 @@ Partial Friend Class Form1
 		End If
 		
 		
+	End Sub
+	
+	Private Sub btnPlaylistClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPlaylistClear.Click
+		AxWindowsMediaPlayer1.currentPlaylist.clear()
+		WriteEvent(&HFFFF, "Media player playlist has been cleared." & vbCrLf, True)
 	End Sub
 	
 	Private Sub chkLoop_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -466,7 +497,7 @@ Partial Friend Class Form1
 			Select Case CommandNum - 17
 				Case 0, 1, 2, 3
 					WriteEvent(65535, "Sent " & GetDeviceNameFromAddress(cmbAddress.Text) & " " & VB6.GetItemString(cmbCommandToSend, cmbCommandToSend.SelectedIndex) & " " & txtCmd2.Text & vbNewLine, True)
-					If Controller = PLM Then
+					If Controller = Controllers.PowerLinc Then
 						picLEDtransmitOn.Visible = True
 						picLEDtransmitOn.Refresh()
 						' Dots become spaces so the three hex fields of the address can be read
@@ -493,7 +524,7 @@ Partial Friend Class Form1
 					End If
 				Case 4, 5
 					WriteEvent(65535, "Sent " & GetDeviceNameFromAddress(cmbAddress.Text) & " " & VB6.GetItemString(cmbCommandToSend, cmbCommandToSend.SelectedIndex) & " (one step)" & vbNewLine, True)
-					If Controller = PLM Then
+					If Controller = Controllers.PowerLinc Then
 						picLEDtransmitOn.Visible = True
 						picLEDtransmitOn.Refresh()
 						PLMcmd = Replace(cmbAddress.Text, ".", " ")
@@ -513,7 +544,7 @@ Partial Friend Class Form1
 					End If
 				Case Else
 					WriteEvent(65535, "Sent " & GetDeviceNameFromAddress(cmbAddress.Text) & " " & VB6.GetItemString(cmbCommandToSend, cmbCommandToSend.SelectedIndex) & " " & txtCmd2.Text & vbNewLine, True)
-					If Controller = PLM Then
+					If Controller = Controllers.PowerLinc Then
 						picLEDtransmitOn.Visible = True
 						picLEDtransmitOn.Refresh()
 						PLMcmd = Replace(cmbAddress.Text, ".", " ")
@@ -555,7 +586,7 @@ Partial Friend Class Form1
 					WriteEvent(65535, "Sent " & GetDeviceNameFromAddress(cmbAddress.Text) & " " & Commands(CommandNum + 1) & " " & txtCmd2.Text & "%" & vbNewLine, True)
 					
 					Select Case Controller
-						Case CM11A
+						Case Controllers.CM11A
 							picLEDtransmitOn.Visible = True
 							picLEDtransmitOn.Refresh()
 							Dim House_Renamed As String
@@ -569,7 +600,7 @@ Partial Friend Class Form1
 							controlcm1.Exec(House_Renamed, Unit, CommandNum)
 							Wait(10)
 							picLEDtransmitOn.Visible = False
-						Case PLM
+						Case Controllers.PowerLinc
 							picLEDtransmitOn.Visible = True
 							picLEDtransmitOn.Refresh()
 							cmd(0) = &H2

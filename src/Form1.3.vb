@@ -28,7 +28,7 @@ Partial Friend Class Form1
 
             If StartMinute < 59 Then
                 For i = StartMinute + 1 To 59
-                    If TimeMacro(Switch(StartHour > 11, StartHour - 12, True, StartHour), i, Switch(StartHour > 11, 1, True, 0)) <> "" Then
+                    If TimeMacro(Interaction.Switch(StartHour > 11, StartHour - 12, True, StartHour), i, Interaction.Switch(StartHour > 11, 1, True, 0)) <> "" Then
                         Found = True
                         cmbMinute.Text = VB6.Format(i, "00")
                         ' The macro text is read back through the selection just set, which now
@@ -47,14 +47,14 @@ Partial Friend Class Form1
             If StartHour < 23 Then
                 For NextHour = StartHour + 1 To 23
                     For i = 0 To 59
-                        If TimeMacro(Switch(NextHour > 11, NextHour - 12, True, NextHour), i, Switch(NextHour > 11, 1, True, 0)) <> "" Then
+                        If TimeMacro(Interaction.Switch(NextHour > 11, NextHour - 12, True, NextHour), i, Interaction.Switch(NextHour > 11, 1, True, 0)) <> "" Then
                             Found = True
                             ' MovingTime is True only while this search changes the hour and AM/PM
                             ' selections.
                             MovingTime = True
                             cmbMinute.Text = VB6.Format(i, "00")
-                            cmbHour.SelectedIndex = Switch(NextHour > 11, NextHour - 12, True, NextHour)
-                            cmbAMPM.SelectedIndex = Switch(NextHour > 11, 1, True, 0)
+                            cmbHour.SelectedIndex = Interaction.Switch(NextHour > 11, NextHour - 12, True, NextHour)
+                            cmbAMPM.SelectedIndex = Interaction.Switch(NextHour > 11, 1, True, 0)
                             MovingTime = False
                             txtMacro.Text = TimeMacro(cmbHour.SelectedIndex, Val(cmbMinute.Text), cmbAMPM.SelectedIndex)
                             Exit For
@@ -74,12 +74,12 @@ Partial Friend Class Form1
             ' selected again.
             For NextHour = 0 To StartHour
                 For i = 0 To 59
-                    If TimeMacro(Switch(NextHour > 11, NextHour - 12, True, NextHour), i, Switch(NextHour > 11, 1, True, 0)) <> "" Then
+                    If TimeMacro(Interaction.Switch(NextHour > 11, NextHour - 12, True, NextHour), i, Interaction.Switch(NextHour > 11, 1, True, 0)) <> "" Then
                         Found = True
                         MovingTime = True
                         cmbMinute.Text = VB6.Format(i, "00")
-                        cmbHour.SelectedIndex = Switch(NextHour > 11, NextHour - 12, True, NextHour)
-                        cmbAMPM.SelectedIndex = Switch(NextHour > 11, 1, True, 0)
+                        cmbHour.SelectedIndex = Interaction.Switch(NextHour > 11, NextHour - 12, True, NextHour)
+                        cmbAMPM.SelectedIndex = Interaction.Switch(NextHour > 11, 1, True, 0)
                         txtMacro.Text = TimeMacro(cmbHour.SelectedIndex, Val(cmbMinute.Text), cmbAMPM.SelectedIndex)
                         MovingTime = False
                         Exit For
@@ -169,7 +169,7 @@ Partial Friend Class Form1
         Dim House As Short
         Debug.Print("CommandOn devnum = " & devnum & " (" & Dev(devnum).Name & " " & Dev(devnum).Address & ")")
         Select Case Dev(devnum).Protocol
-            Case PROTOCOL_VIRTUAL
+            Case Protocol.None
                 Dev(devnum).Device_On = True
                 Dev(devnum).Level = 100
                 ' Dev(devnum) is shown on grid row devnum - 1. Column 2 holds the On/Off text and
@@ -177,7 +177,7 @@ Partial Friend Class Form1
                 grdDevices.set_TextMatrix(devnum - 1, 2, "On")
                 grdDevices.set_TextMatrix(devnum - 1, 3, 100)
 
-            Case PROTOCOL_X10
+            Case Protocol.X10
 
                 House = X10HouseNum(Dev(devnum).Address)
                 Device = X10DeviceNum(Dev(devnum).Address)
@@ -190,7 +190,7 @@ Partial Friend Class Form1
                 ' shows On without anything being sent.
                 If House < 16 Then
                     Select Case Controller
-                        Case CONTROLLER_CM11A
+                        Case Controllers.CM11A
                             picLEDtransmitOn.Visible = True
                             picLEDtransmitOn.Refresh()
                             ' Exec function code 2 is On. Off, Dim and Bright below use 3, 4 and
@@ -198,7 +198,7 @@ Partial Friend Class Form1
                             controlcm1.Exec(Chr(House + Asc("A")), VB6.Format(Device, ""), 2)
                             Wait(10)
                             picLEDtransmitOn.Visible = False
-                        Case CONTROLLER_PLM
+                        Case Controllers.PowerLinc
                             picLEDtransmitOn.Visible = True
                             picLEDtransmitOn.Refresh()
                             Debug.WriteLine("CommandOn for PLM")
@@ -225,7 +225,7 @@ Partial Friend Class Form1
                     End Select
                 End If
 
-            Case PROTOCOL_INSTEON_ON_OFF, PROTOCOL_INSTEON_DIMMING, PROTOCOL_INSTEON_DIMMING_PLUS
+            Case Protocol.Insteon1, Protocol.Insteon1x2, Protocol.Insteon2
                 CommandInsteonOn(Dev(devnum).Address)
         End Select
 
@@ -237,12 +237,12 @@ Partial Friend Class Form1
         Dim House As Short
         Debug.Print("CommandOff devnum = " & devnum & " (" & Dev(devnum).Name & " " & Dev(devnum).Address & ")")
         Select Case Dev(devnum).Protocol
-            Case PROTOCOL_VIRTUAL
+            Case Protocol.None
                 Dev(devnum).Device_On = False
                 Dev(devnum).Level = 0
                 grdDevices.set_TextMatrix(devnum - 1, 2, "Off")
                 grdDevices.set_TextMatrix(devnum - 1, 3, 0)
-            Case PROTOCOL_X10
+            Case Protocol.X10
                 House = X10HouseNum(Dev(devnum).Address)
                 Device = X10DeviceNum(Dev(devnum).Address)
                 Dev(devnum).Device_On = False
@@ -251,13 +251,13 @@ Partial Friend Class Form1
                 grdDevices.set_TextMatrix(devnum - 1, 3, 0)
                 If House < 16 Then
                     Select Case Controller
-                        Case CONTROLLER_CM11A
+                        Case Controllers.CM11A
                             picLEDtransmitOn.Visible = True
                             picLEDtransmitOn.Refresh()
                             controlcm1.Exec(Chr(House + Asc("A")), VB6.Format(Device, ""), 3)
                             Wait(10)
                             picLEDtransmitOn.Visible = False
-                        Case CONTROLLER_PLM
+                        Case Controllers.PowerLinc
                             picLEDtransmitOn.Visible = True
                             picLEDtransmitOn.Refresh()
                             Debug.WriteLine("CommandOff for PLM")
@@ -278,7 +278,7 @@ Partial Friend Class Form1
                     End Select
                 End If
 
-            Case PROTOCOL_INSTEON_ON_OFF, PROTOCOL_INSTEON_DIMMING, PROTOCOL_INSTEON_DIMMING_PLUS
+            Case Protocol.Insteon1, Protocol.Insteon1x2, Protocol.Insteon2
                 CommandInsteonOff(Dev(devnum).Address)
         End Select
     End Sub
@@ -289,7 +289,7 @@ Partial Friend Class Form1
         Dim House As Short
         Dim i As Short
         Select Case Dev(devnum).Protocol
-            Case PROTOCOL_VIRTUAL
+            Case Protocol.None
                 Dev(devnum).Device_On = True
                 Dev(devnum).Level = Dev(devnum).Level + Level
                 If Dev(devnum).Level > 100 Then
@@ -298,7 +298,7 @@ Partial Friend Class Form1
                 grdDevices.set_TextMatrix(devnum - 1, 2, "On")
                 grdDevices.set_TextMatrix(devnum - 1, 3, Dev(devnum).Level)
 
-            Case PROTOCOL_X10
+            Case Protocol.X10
 
                 House = X10HouseNum(Dev(devnum).Address)
                 Device = X10DeviceNum(Dev(devnum).Address)
@@ -317,13 +317,13 @@ Partial Friend Class Form1
 
                 If House < 16 Then
                     Select Case Controller
-                        Case CONTROLLER_CM11A
+                        Case Controllers.CM11A
                             picLEDtransmitOn.Visible = True
                             picLEDtransmitOn.Refresh()
                             controlcm1.Exec(Chr(House + Asc("A")), VB6.Format(Device, ""), 5, Level, 0, 0)
                             Wait(10)
                             picLEDtransmitOn.Visible = False
-                        Case CONTROLLER_PLM
+                        Case Controllers.PowerLinc
                             picLEDtransmitOn.Visible = True
                             picLEDtransmitOn.Refresh()
                             Debug.WriteLine("CommandOn for PLM")
@@ -350,7 +350,7 @@ Partial Friend Class Form1
                     End Select
                 End If
 
-            Case PROTOCOL_INSTEON_ON_OFF, PROTOCOL_INSTEON_DIMMING, PROTOCOL_INSTEON_DIMMING_PLUS
+            Case Protocol.Insteon1, Protocol.Insteon1x2, Protocol.Insteon2
                 CommandInsteonBright(Dev(devnum).Address, Level)
         End Select
     End Sub
@@ -361,7 +361,7 @@ Partial Friend Class Form1
         Dim House As Short
         Dim i As Short
         Select Case Dev(devnum).Protocol
-            Case PROTOCOL_VIRTUAL
+            Case Protocol.None
                 Dev(devnum).Device_On = True
                 Dev(devnum).Level = Dev(devnum).Level - Level
                 If Dev(devnum).Level <= 0 Then
@@ -372,7 +372,7 @@ Partial Friend Class Form1
                 End If
                 grdDevices.set_TextMatrix(devnum - 1, 3, Dev(devnum).Level)
 
-            Case PROTOCOL_X10
+            Case Protocol.X10
 
                 House = X10HouseNum(Dev(devnum).Address)
                 Device = X10DeviceNum(Dev(devnum).Address)
@@ -390,13 +390,13 @@ Partial Friend Class Form1
                 grdDevices.set_TextMatrix(devnum - 1, 3, Dev(devnum).Level)
 
                 Select Case Controller
-                    Case CONTROLLER_CM11A
+                    Case Controllers.CM11A
                         picLEDtransmitOn.Visible = True
                         picLEDtransmitOn.Refresh()
                         controlcm1.Exec(Chr(House + Asc("A")), VB6.Format(Device, ""), 4, Level, 0, 0)
                         Wait(10)
                         picLEDtransmitOn.Visible = False
-                    Case CONTROLLER_PLM
+                    Case Controllers.PowerLinc
                         picLEDtransmitOn.Visible = True
                         picLEDtransmitOn.Refresh()
                         Debug.WriteLine("CommandOn for PLM")
@@ -421,7 +421,7 @@ Partial Friend Class Form1
                         Next
                 End Select
 
-            Case PROTOCOL_INSTEON_ON_OFF, PROTOCOL_INSTEON_DIMMING, PROTOCOL_INSTEON_DIMMING_PLUS
+            Case Protocol.Insteon1, Protocol.Insteon1x2, Protocol.Insteon2
                 CommandInsteonDim(Dev(devnum).Address, Level)
         End Select
 
@@ -439,10 +439,10 @@ Partial Friend Class Form1
         End If
 
         Debug.Print("CommandInsteonOn address = " & Address)
-        ' Only CONTROLLER_INSTEON sends anything here, and any other controller does nothing.
+        ' Only Controllers.PowerLinc sends anything here, and any other controller does nothing.
         ' Neither Dev nor the grid is updated by this method.
         Select Case Controller
-            Case CONTROLLER_INSTEON
+            Case Controllers.PowerLinc
                 picLEDtransmitOn.Visible = True
                 picLEDtransmitOn.Refresh()
 
@@ -478,7 +478,7 @@ Partial Friend Class Form1
         End If
         Debug.Print("CommandInsteonOff address = " & Address)
         Select Case Controller
-            Case CONTROLLER_INSTEON
+            Case Controllers.PowerLinc
 
                 picLEDtransmitOn.Visible = True
                 picLEDtransmitOn.Refresh()
@@ -531,7 +531,7 @@ Partial Friend Class Form1
         End If
 
         Select Case Controller
-            Case CONTROLLER_INSTEON
+            Case Controllers.PowerLinc
                 picLEDtransmitOn.Visible = True
                 picLEDtransmitOn.Refresh()
 

@@ -180,6 +180,8 @@ Partial Friend Class Form1
         For i = 1 To 16
             cmbCommandToSend.Items.Add(Commands(i))
         Next i
+        ' The command list and the device labels follow the device picked in cmbAddress.
+        CommandsLabels = True
         ' Items start at Commands(1), so item k is Commands(k + 1); index 3 selects "Off".
         cmbCommandToSend.SelectedIndex = 3
 
@@ -316,10 +318,9 @@ Partial Friend Class Form1
             ' under DataPath.
             ChDir(DataPath)
             FileOpen(FileNum, "Deus Ex Machina.ini", OpenMode.Input, OpenAccess.Default)
-            s = LineInput(FileNum)
-            ' The next line is read ahead at the end of each pass. An empty or missing file throws
-            ' before the loop, so every default set above stays in place.
+            ' A missing file throws, so every default set above stays in place.
             Do Until EOF(FileNum)
+                s = LineInput(FileNum)
                 ' Each line is dispatched on its first three characters.
                 temp = VB.Left(s, 3) ' See what type of data is in this line
                 If temp = "Win" Then
@@ -392,7 +393,7 @@ Partial Friend Class Form1
                         'do_nothing
                     End Try
                 ElseIf temp = "Dev" Then
-                    n = Val(VB.Right(s, Len(s) - 26))
+                    n = Val(VB.Right(s, Len(s) - 25))
                     Try
                         splDevMac.SplitterDistance = n
                     Catch ex As Exception
@@ -410,7 +411,6 @@ Partial Friend Class Form1
                         mnuRegen.Visible = True
                     End If
                 End If
-                s = LineInput(FileNum)
             Loop
             FileClose(FileNum)
         Catch ex As Exception

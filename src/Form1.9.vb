@@ -72,6 +72,37 @@ Partial Friend Class Form1
 
     End Sub
 
+    Public Sub AddDevice(ByVal Address As String, ByVal Name As String, ByVal DevProtocol As Byte, ByVal DevCat As Byte, ByVal SubCat As Byte, ByVal Groups As Byte, ByVal DeviceType As String, ByVal Firmware As Byte, ByVal IPK As Integer)
+
+        Dim i As Short
+
+        ' The new device goes after the last one, off, with no macros, in grid row NumDevices - 1.
+        NumDevices = NumDevices + 1
+        Dev(NumDevices) = New DeviceData
+        Dev(NumDevices).Address = Address
+        Dev(NumDevices).Name = Name
+        Dev(NumDevices).Protocol = DevProtocol
+        Dev(NumDevices).DevCat = DevCat
+        Dev(NumDevices).SubCat = SubCat
+        Dev(NumDevices).Groups = Groups
+        Dev(NumDevices).DeviceType = DeviceType
+        Dev(NumDevices).Firmware = Firmware
+        Dev(NumDevices).IPK = IPK
+        For i = 0 To 3
+            DevMacro(NumDevices, i) = ""
+        Next i
+
+        grdDevices.set_TextMatrix(NumDevices - 1, 0, Address)
+        grdDevices.set_TextMatrix(NumDevices - 1, 1, Name)
+        grdDevices.set_TextMatrix(NumDevices - 1, 2, "Off")
+        grdDevices.set_TextMatrix(NumDevices - 1, 3, "0")
+        grdDevices.set_TextMatrix(NumDevices - 1, 4, DeviceType)
+
+        cmbAddress.Items.Add(Address)
+        If Name <> "" Then cmbName.Items.Add(Name)
+
+    End Sub
+
     Public Sub SortDevices()
 
         Dim Y As Short
@@ -436,6 +467,7 @@ Partial Friend Class Form1
                 AMPM = 0
 
             Case 12
+                Hr = 0
                 AMPM = 1
 
             ' Hours 13-23 become 1-11 with AMPM = 1, to index TimeMacro by 12-hour time.

@@ -39,6 +39,7 @@ Partial Friend Class Form1
         Dim Controller As Short
         Dim DevicesSorting As Boolean
         Dim InsteonControls As Boolean
+        Dim CommandsLabels As Boolean
         Dim Open_EditPLM As Boolean
 
 

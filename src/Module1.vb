@@ -30,6 +30,14 @@ Module Module1
     Public Const Yellow As Integer = &HFFFF&
     Public Const Blue As Integer = &HFF8080
     Public Const White As Integer = &HFFFFFF
+    Public Const vbYellow As Integer = Yellow
+
+    ' colors of the event log (OLE colors, as WriteEvent takes them)
+    Public Const COLOR_Label As Integer = &H80FF80 ' field names, green like macro labels
+    Public Const COLOR_AllText As Integer = &HFFFF ' field values, yellow
+    Public Const COLOR_STATUS As Integer = &H80FF80 ' device events and interface status, green
+    Public Const COLOR_NAK As Integer = &HFF ' NAKs, red like errors
+    Public Const COLOR_CMDTIME As Integer = &HFF8080 ' time before a device event, light blue
 
     Public AppPath As String ' this app's path
     Public DataPath As String ' path of reports directory and log, etc.
@@ -70,6 +78,48 @@ Module Module1
 
     'PowerLinc Modem variables
     Public PLM_LastX10Device As Short
+
+    ' PowerLinc Modem framing
+    Public Const STX As Byte = &H2
+    Public Const ACK As Byte = &H6
+    Public Const NAK As Byte = &H15
+
+    ' Insteon message types: the top three bits of the flags byte
+    Public Const FLAG_DIRECT As Byte = &H0
+    Public Const FLAG_ACK As Byte = &H20
+    Public Const FLAG_GROUPCLEANUP As Byte = &H40
+    Public Const FLAG_ACKGROUPCLEANUP As Byte = &H60
+    Public Const FLAG_BROADCAST As Byte = &H80
+    Public Const FLAG_NAK As Byte = &HA0
+    Public Const FLAG_GROUPBROADCAST As Byte = &HC0
+    Public Const FLAG_NAKGROUPCLEANUP As Byte = &HE0
+
+    ' Insteon commands (cmd1), as CommandsInsteon names them
+    Public Const CMD_ON As Byte = &H11
+    Public Const CMD_ON_FAST As Byte = &H12
+    Public Const CMD_OFF As Byte = &H13
+    Public Const CMD_OFF_FAST As Byte = &H14
+    Public Const CMD_BRIGHT As Byte = &H15
+    Public Const CMD_DIM As Byte = &H16
+    Public Const CMD_LIGHT_MANUAL_CHANGE As Byte = &H17 ' start manual change, cmd2 0 = down
+    Public Const CMD_ONATRATE As Byte = &H2E
+    Public Const CMD_OFFATRATE As Byte = &H2F
+
+    ' Interface that sends the commands (Form1.Controller)
+    Public Enum Controllers As Short
+        None = 0
+        CM11A = 1
+        PowerLinc = 3
+    End Enum
+
+    ' DeviceData.Protocol, also the protocol field of a Device line in a .dev file
+    Public Enum Protocol As Byte
+        None = 0 ' virtual device ("Variable")
+        X10 = 1
+        Insteon1 = 2 ' engine i1
+        Insteon1x2 = 3 ' engine i2
+        Insteon2 = 4 ' engine i2cs
+    End Enum
 
     ''' <summary>
     ''' Address and Name are matched case-insensitively by the GetDeviceNum lookups.

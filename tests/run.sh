@@ -3,6 +3,7 @@
 set -e
 cd "$(dirname "$0")/.."
 dotnet build tests/DeusEx.Tests/DeusEx.Tests.vbproj
-export MONO_IOMAP=all
-xvfb-run -a mono ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe \
+RUNNER=~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
+export MONO_IOMAP=all HOME=$(mktemp -d)
+xvfb-run -a mono $RUNNER \
     tests/DeusEx.Tests/bin/Debug/net48/DeusEx.Tests.dll -noshadow

@@ -1,0 +1,13 @@
+Option Strict Off
+Option Explicit On
+Friend Class frmAbout
+	Inherits System.Windows.Forms.Form
+	
+	Private Sub frmAbout_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
+		lblVersion.Text = "Version " & My.Application.Info.Version.ToString
+	End Sub
+	
+	Private Sub OKButton_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles OKButton.Click
+		Me.Close()
+	End Sub
+End Class

@@ -1,0 +1,120 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Threading
+
+''' <summary>
+''' Test helpers: one UI thread where the program's windows live, the main window started once
+''' the way the program starts it, and answers to the message boxes it asks.
+''' </summary>
+Module Program
+
+    Private ui As SynchronizationContext
+
+    ''' <summary>Runs code on the UI thread and hands back what it threw.</summary>
+    Sub OnUI(ByVal action As Action)
+        If ui Is Nothing Then
+            Dim ready As New ManualResetEvent(False)
+            Dim t As New Thread(Sub()
+                                    ui = New WindowsFormsSynchronizationContext()
+                                    SynchronizationContext.SetSynchronizationContext(ui)
+                                    ready.Set()
+                                    Application.Run()
+                                End Sub)
+            t.SetApartmentState(ApartmentState.STA)
+            t.IsBackground = True
+            t.Start()
+            ready.WaitOne()
+        End If
+        Dim failure As Exception = Nothing
+        ui.Send(Sub(state)
+                    Try
+                        action()
+                    Catch ex As Exception
+                        failure = ex
+                    End Try
+                End Sub, Nothing)
+        If failure IsNot Nothing Then Throw New TargetInvocationException(failure)
+    End Sub
+
+    ''' <summary>The data folder Form1_Load names: Documents (HOME under Mono) \ Deus Ex Machina.</summary>
+    Function DataFolder() As String
+        Dim folder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "Deus Ex Machina")
+        Directory.CreateDirectory(folder)
+        Return folder
+    End Function
+
+    Public Const StartIni As String = "Sound off" & vbCrLf & "Macros:Default.dev" & vbCrLf & "Security Duration:3" & vbCrLf & "Device list panel height:150" & vbCrLf
+
+    ''' <summary>The main window, started once as the program starts it, with the shipped INI.</summary>
+    Function Main() As Form1
+        Static started As Boolean
+        If Not started Then
+            started = True
+            File.WriteAllText(Path.Combine(DataFolder(), "Deus Ex Machina.ini"), StartIni)
+            File.WriteAllText(Path.Combine(DataFolder(), "Default.dev"),
+                """DEVICES""" & vbCrLf &
+                """Device"",""A1"",""Porch"",1,255,255,0,""X10"",0,0" & vbCrLf &
+                """Device"",""startup"",""startup"",0,255,255,0,""Variable"",0,0" & vbCrLf &
+                """Macro"",""startup"",0,""print started""" & vbCrLf &
+                """TIME""" & vbCrLf & """IMMEDIATE""" & vbCrLf &
+                """Macro"",""""" & vbCrLf & """Macro"",""""" & vbCrLf & """Macro"",""""" & vbCrLf & """Macro"",""""" & vbCrLf &
+                """EOF""" & vbCrLf)
+            OnUI(Sub() DeusEx.My.MyProject.Forms.Form1.Show())
+        End If
+        ' The default instances are kept per thread: the program's are the UI thread's.
+        Dim f As Form1 = Nothing
+        OnUI(Sub() f = DeusEx.My.MyProject.Forms.Form1)
+        Return f
+    End Function
+
+    ''' <summary>Reads or sets one of Form1's private fields, as a user's action would leave it.</summary>
+    Function Field(ByVal name As String) As FieldInfo
+        Return GetType(Form1).GetField(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance)
+    End Function
+
+    ''' <summary>Calls one of Form1's private handlers with empty event arguments.</summary>
+    Sub Handler(ByVal name As String, Optional ByVal args As EventArgs = Nothing)
+        Dim f As Form1 = Main()
+        OnUI(Sub() GetType(Form1).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(f, New Object() {f, If(args, EventArgs.Empty)}))
+    End Sub
+
+    ''' <summary>
+    ''' Clicks the button named answer on the next message box or dialog the program opens.
+    ''' </summary>
+    Sub Answer(ByVal answer As String)
+        OnUI(Sub()
+                 Dim t As New System.Windows.Forms.Timer With {.Interval = 100}
+                 AddHandler t.Tick, Sub()
+                                        For Each f As Form In Application.OpenForms
+                                            If f.Modal Then
+                                                For Each b As Button In Buttons(f)
+                                                    If b.Text.Replace("&", "") = answer Then
+                                                        t.Stop()
+                                                        b.PerformClick()
+                                                        Exit Sub
+                                                    End If
+                                                Next
+                                            End If
+                                        Next
+                                    End Sub
+                 t.Start()
+             End Sub)
+    End Sub
+
+    Private Iterator Function Buttons(ByVal parent As Control) As IEnumerable(Of Button)
+        For Each c As Control In parent.Controls
+            If TypeOf c Is Button Then Yield DirectCast(c, Button)
+            For Each b As Button In Buttons(c)
+                Yield b
+            Next
+        Next
+    End Function
+
+    ''' <summary>The text of the event log.</summary>
+    Function LogText() As String
+        Dim s As String = ""
+        OnUI(Sub() s = Main().rtbEvent.Text)
+        Return s
+    End Function
+
+End Module
