@@ -369,9 +369,9 @@ Init_OK:   'CM11A initialization complete
             Input(Loc, a)
             Select Case a
                 Case "TimeMacro"
-                    Input(Loc, day) 'hour 0-11 (noon and midnight = 0)
-                    Input(Loc, hour) 'minute 0-59
-                    Input(Loc, minute) '0 AM, 1 PM, 2 interval
+                    Input(Loc, day) 'day of the week 1-7 (Sunday=1)
+                    Input(Loc, hour) 'Hour 0-23 (Noon = 12, Midnight = 0)
+                    Input(Loc, minute) 'Minute 0-59
                     Input(Loc, a)
                     TimeMacro(day, hour, minute) = StringReplace(a, "''", Quote)
                 Case Else

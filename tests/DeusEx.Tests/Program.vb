@@ -18,6 +18,11 @@ Module Program
                                     ui = New WindowsFormsSynchronizationContext()
                                     SynchronizationContext.SetSynchronizationContext(ui)
                                     ready.Set()
+                                    ' An error in a handler is printed, not answered with Application.Exit, which
+                                    ' would ask whether to exit; the runner's abort at the end just ends the thread.
+                                    AddHandler Application.ThreadException, Sub(sender, e)
+                                                                                If Not TypeOf e.Exception Is ThreadAbortException Then Console.WriteLine(e.Exception)
+                                                                            End Sub
                                     Application.Run()
                                 End Sub)
             t.SetApartmentState(ApartmentState.STA)
