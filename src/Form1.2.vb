@@ -37,6 +37,45 @@ Partial Friend Class Form1
 		End If
 	End Sub
 	
+	Private Sub btnCheckStatus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCheckStatus.Click
+		SendInsteonToSelected(&H19) 'status request
+	End Sub
+	
+	' The replies fill DevCat, SubCat and firmware (product data) and the engine (protocol).
+	Private Sub btnGetInfo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetInfo.Click
+		SendInsteonToSelected(&H3) 'product data request
+		SendInsteonToSelected(&HD) 'get Insteon engine version
+	End Sub
+	
+	Private Sub btnGetSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetSettings.Click
+		SendInsteonToSelected(&H1F) 'get operating flags
+	End Sub
+	
+	' Sends 02 62, the address in cmbAddress, flags 0F, cmd1 and cmd2 00, as cmdExec does. A status
+	' request marks the device Checking, so PLM takes the ACK's cmd2 as its level.
+	Private Sub SendInsteonToSelected(ByVal cmd1 As Byte)
+		Dim s As String
+		Dim cmd(7) As Byte
+		
+		If Controller = Controllers.PowerLinc Then
+			picLEDtransmitOn.Visible = True
+			picLEDtransmitOn.Refresh()
+			s = Replace(cmbAddress.Text, ".", " ")
+			cmd(0) = &H2
+			cmd(1) = &H62 'Insteon Send address with ACK message
+			cmd(2) = Convert.ToInt32(NextWord(s), 16)
+			cmd(3) = Convert.ToInt32(NextWord(s), 16)
+			cmd(4) = Convert.ToInt32(NextWord(s), 16)
+			cmd(5) = &HF
+			cmd(6) = cmd1
+			SerialPLM.Write(cmd, 0, 8)
+			If cmd1 = &H19 Then Dev(GetDeviceNumFromAddress(cmbAddress.Text)).Checking = True
+			Wait(10)
+			picLEDtransmitOn.Visible = False
+			Wait(190)
+		End If
+	End Sub
+	
 	Private Sub btnPlaylistLoad_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 		'  Initialization
 		
@@ -103,6 +142,7 @@ Partial Friend Class Form1
 	
 	Private Sub btnPlaylistClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPlaylistClear.Click
 		AxWindowsMediaPlayer1.currentPlaylist.clear()
+		lstPlaylist.Items.Clear()
 		WriteEvent(&HFFFF, "Media player playlist has been cleared." & vbCrLf, True)
 	End Sub
 	

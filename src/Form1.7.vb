@@ -13,8 +13,9 @@ Partial Friend Class Form1
         If Not mnuSound.Checked Then Exit Sub 'Sound disabled.
 
         ' if SoundName passed w/o path name or extension - insert them
-        If InStr(SoundName, "\") = 0 Then SoundName = DataPath & "Sounds\" & SoundName
+        ' The extension is tested before the path is added, as the data path may hold a dot.
         If InStr(SoundName, ".") = 0 Then SoundName = SoundName & ".wav"
+        If InStr(SoundName, "\") = 0 Then SoundName = DataPath & "Sounds\" & SoundName
 
         Debug.Print("Currently playing " & WaveFileCount & " sound files." & vbCrLf)
 

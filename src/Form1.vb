@@ -96,6 +96,7 @@ Partial Friend Class Form1
             ' Cleared only after every control is created and configured. Events raised from here
             ' on come from the user or the code.
             IsInitializing = False
+            SerialEvents.Watch(SerialPLM) ' Mono raises no DataReceived: stubs/SerialEvents.vb
         End Sub
 
         'Form overrides dispose to clean up the component list.

@@ -13,7 +13,7 @@ Public Class frmDevLinks
         cmbDevices.Items.Add("00.00.00")
         cmbDevices.Items.Add("PLM")
         For i = 1 To NumDevices
-            If Dev(i).Protocol = 2 Then
+            If Dev(i).Protocol >= 2 Then
                 If Len(Dev(i).Name) > 0 Then
                     cmbDevices.Items.Add(Dev(i).Name)
                 Else

@@ -22,6 +22,8 @@ Option Explicit On
 	Public WithEvents lblSecurity As System.Windows.Forms.Label
 	Public WithEvents WebBrowser1 As System.Windows.Forms.WebBrowser
 	Public WithEvents SecurityTimer As System.Windows.Forms.Timer
+	Public WithEvents lstNodes As System.Windows.Forms.ListBox
+	Public WithEvents cmdAdmin As System.Windows.Forms.Button
 	'NOTE: The following procedure is required by the Windows Form Designer
 	'It can be modified using the Windows Form Designer.
 	'Do not modify it using the code editor.
@@ -31,6 +33,8 @@ Option Explicit On
         Me.lblSecurity = New System.Windows.Forms.Label
         Me.WebBrowser1 = New System.Windows.Forms.WebBrowser
         Me.SecurityTimer = New System.Windows.Forms.Timer(Me.components)
+        Me.lstNodes = New System.Windows.Forms.ListBox
+        Me.cmdAdmin = New System.Windows.Forms.Button
         Me.SuspendLayout()
         '
         'rtbHack
@@ -72,6 +76,25 @@ Option Explicit On
         Me.WebBrowser1.Size = New System.Drawing.Size(400, 425)
         Me.WebBrowser1.TabIndex = 2
         '
+        'lstNodes
+        '
+        Me.lstNodes.BackColor = System.Drawing.Color.Black
+        Me.lstNodes.Dock = System.Windows.Forms.DockStyle.Left
+        Me.lstNodes.Font = New System.Drawing.Font("OCR A Extended", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lstNodes.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(0, Byte), Integer))
+        Me.lstNodes.Name = "lstNodes"
+        Me.lstNodes.Size = New System.Drawing.Size(150, 400)
+        Me.lstNodes.TabIndex = 3
+        '
+        'cmdAdmin
+        '
+        Me.cmdAdmin.BackColor = System.Drawing.SystemColors.Control
+        Me.cmdAdmin.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.cmdAdmin.Name = "cmdAdmin"
+        Me.cmdAdmin.Size = New System.Drawing.Size(392, 25)
+        Me.cmdAdmin.TabIndex = 4
+        Me.cmdAdmin.Text = "Admin"
+        '
         'SecurityTimer
         '
         Me.SecurityTimer.Enabled = False
@@ -84,6 +107,8 @@ Option Explicit On
         Me.BackColor = System.Drawing.Color.Black
         Me.ClientSize = New System.Drawing.Size(792, 450)
         Me.Controls.Add(Me.rtbHack)
+        Me.Controls.Add(Me.lstNodes)
+        Me.Controls.Add(Me.cmdAdmin)
         Me.Controls.Add(Me.WebBrowser1)
         Me.Controls.Add(Me.lblSecurity)
         Me.Cursor = System.Windows.Forms.Cursors.Default

@@ -26,7 +26,7 @@ Module Program
     Sub Main(ByVal args() As String)
         Plm.Port = MakePty(IO.Path.Combine(args(0), If(args.Length > 1, args(1), "COM3")))
         W800 = MakePty(IO.Path.Combine(args(0), If(args.Length > 2, args(2), "COM4")))
-        Dim modem As New Threading.Thread(AddressOf Plm.Run)
+        Dim modem As New Threading.Thread(AddressOf Plm.Run) With {.IsBackground = True} ' ends with the input
         modem.Start()
         Dim line As String = Console.ReadLine()
         Do While line IsNot Nothing

@@ -1,4 +1,20 @@
 Public Class Module1Tests
+    Implements IDisposable
+
+    ' The program's own state, put back after each test for the tests of the running window.
+    Private ReadOnly savedDev() As DeviceData = CType(Dev.Clone(), DeviceData())
+    Private ReadOnly savedNumDevices As Short = NumDevices
+    Private ReadOnly savedNode() As NodeInfo = CType(Node.Clone(), NodeInfo())
+    Private ReadOnly savedNodeLinks(,) As String = CType(NodeLinks.Clone(), String(,))
+    Private ReadOnly savedHouse() As Byte = CType(PLM_X10_House.Clone(), Byte())
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Array.Copy(savedDev, Dev, savedDev.Length)
+        NumDevices = savedNumDevices
+        Array.Copy(savedNode, Node, savedNode.Length)
+        Array.Copy(savedNodeLinks, NodeLinks, savedNodeLinks.Length)
+        Array.Copy(savedHouse, PLM_X10_House, savedHouse.Length)
+    End Sub
 
     Private Sub SetDevices(ByVal ParamArray entries() As String)
         For i As Integer = 0 To 500
