@@ -260,6 +260,14 @@ Partial Friend Class Form1
 					
 				End If
 				
+				If cmdExec.Enabled = False Then
+					cmdOn.Enabled = True
+					cmdOff.Enabled = True
+					cmdDim.Enabled = True
+					cmdBright.Enabled = True
+					cmdExec.Enabled = True
+				End If
+				
 				btnCheckStatus.Enabled = False
 				btnGetInfo.Enabled = False
 				btnGetLinks.Enabled = False

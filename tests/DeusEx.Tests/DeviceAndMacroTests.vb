@@ -272,6 +272,10 @@ Public Class DeviceAndMacroTests
             Fire("cmdOn_Click")
             Assert.Equal({"On", "100"}, {Cell(1, 2), Cell(1, 3)})
             Assert.Equal(7, f.controlcm1.Sent.Count)
+            ' The command buttons, off for a virtual device, come back for an X10 one.
+            Assert.False(f.cmdOn.Enabled)
+            f.cmbAddress.SelectedIndex = f.cmbAddress.Items.IndexOf("B3")
+            Assert.True(f.cmdOn.Enabled And f.cmdExec.Enabled)
         End Sub)
         Dim log As String = LogText()
         For Each s As String In {"CM11A connected", "Sent Lamp Dim 30%", "Sent Lamp Bright 20%", "Sent Lamp All lights off", "Sent Lamp Off", "Sent Flag On"}
