@@ -1,9 +1,8 @@
 Option Strict Off
 Option Explicit On
+''' <summary>
+''' The regen dialog: only closed (File > Exit), never shown by the code; it is the regen window.
+''' </summary>
 Friend Class dlgRegen
-	Inherits System.Windows.Forms.Form
-	
-	Private Sub OKButton_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles OKButton.Click
-		Me.Close()
-	End Sub
+	Inherits frmRegen
 End Class
