@@ -3,47 +3,11 @@ Imports System.IO
 Public Class MenuTests
 
     Private Shared driver As System.Windows.Forms.Timer
-    Private Shared seen As Form
 
-    ''' <summary>
-    ''' Like Answer: on the next modal window, runs setup, then clicks the button with that name
-    ''' or text. Stop it with Driven() once the handler has returned.
-    ''' </summary>
-    Private Shared Sub Drive(ByVal button As String, Optional ByVal setup As Action(Of Form) = Nothing)
-        seen = Nothing
-        OnUI(Sub()
-                 driver = New System.Windows.Forms.Timer With {.Interval = 100}
-                 AddHandler driver.Tick, Sub()
-                                             For Each f As Form In Application.OpenForms
-                                                 If f.Modal Then
-                                                     For Each b As Button In Find(Of Button)(f)
-                                                         If b.Name = button Or b.Text.Replace("&", "") = button Then
-                                                             driver.Stop()
-                                                             seen = f
-                                                             If setup IsNot Nothing Then setup(f)
-                                                             b.PerformClick()
-                                                             Exit Sub
-                                                         End If
-                                                     Next
-                                                 End If
-                                             Next
-                                         End Sub
-                 driver.Start()
-             End Sub)
-    End Sub
-
+    ' Stops the last Answer once the handler has returned.
     Private Shared Sub Driven()
         OnUI(Sub() driver.Stop())
     End Sub
-
-    Private Shared Iterator Function Find(Of T As Control)(ByVal parent As Control) As IEnumerable(Of T)
-        For Each c As Control In parent.Controls
-            If TypeOf c Is T Then Yield DirectCast(c, T)
-            For Each x As T In Find(Of T)(c)
-                Yield x
-            Next
-        Next
-    End Function
 
     Private Shared ReadOnly Property Ini As String
         Get
@@ -71,7 +35,7 @@ Public Class MenuTests
                      height = f.splDevMac.SplitterDistance
                  End Sub)
             SecurityDuration = 3
-            Drive("OK_Button", Sub(d)
+            driver = Answer("OK_Button", Sub(d)
                                    Dim c As dlgConfiguration = DirectCast(d, dlgConfiguration)
                                    c.rbCM11A.Checked = True
                                    c.numComInterface.Value = 4
@@ -84,7 +48,7 @@ Public Class MenuTests
                                End Sub)
             Handler("mnuConfiguration_Click")
             Driven()
-            Assert.IsType(Of dlgConfiguration)(seen)
+            Assert.IsType(Of dlgConfiguration)(Answered)
             OnUI(Sub()
                      Assert.True(f.mnuSound.Checked)
                      Assert.True(f.mnuShowDetail.Checked)
@@ -117,7 +81,7 @@ Public Class MenuTests
             Assert.Equal(7S, SecurityDuration)
             Assert.True(regenBack)
         Finally
-            Drive("OK")
+            driver = Answer("OK")
             OnUI(Sub()
                      If g IsNot Nothing Then g.Dispose()
                      Field("Controller").SetValue(f, controller)
@@ -143,7 +107,7 @@ Public Class MenuTests
                  f.mnuShowDetail.Checked = False
              End Sub)
         SecurityDuration = 3
-        Drive("Cancel", Sub(d)
+        driver = Answer("Cancel", Sub(d)
                             Dim c As dlgConfiguration = DirectCast(d, dlgConfiguration)
                             c.rbCM11A.Checked = True
                             c.chkSound.Checked = True
@@ -152,7 +116,7 @@ Public Class MenuTests
                         End Sub)
         Handler("mnuConfiguration_Click")
         Driven()
-        Assert.IsType(Of dlgConfiguration)(seen)
+        Assert.IsType(Of dlgConfiguration)(Answered)
         OnUI(Sub()
                  Assert.False(f.mnuSound.Checked)
                  Assert.False(f.mnuShowDetail.Checked)
@@ -273,10 +237,10 @@ Public Class MenuTests
                  f.chkShuffle.Checked = False
              End Sub)
         For Each file As String In {m3u, Path.Combine(DataFolder(), "three.mp3")}
-            Drive("Open", Sub(d) Find(Of ComboBox)(d).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file)
+            driver = Answer("Open", Sub(d) Find(Of ComboBox)(d).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file)
             Handler("btnPlaylistLoad_Click")
             Driven()
-            Assert.NotNull(seen)
+            Assert.NotNull(Answered)
         Next
         Assert.Equal({"one", "two", "three"}, Playlist(f))
         OnUI(Sub() Assert.Equal(WMPLib.WMPPlayState.wmppsPlaying, f.AxWindowsMediaPlayer1.playState))
@@ -368,21 +332,21 @@ Public Class MenuTests
 
     Private Shared Function Closing(ByVal answer As String) As Boolean
         Dim e As New FormClosingEventArgs(CloseReason.UserClosing, False)
-        Drive(answer)
+        driver = Program.Answer(answer)
         Handler("Form1_FormClosing", e)
         Driven()
-        Assert.NotNull(seen)
+        Assert.NotNull(Answered)
         Return e.Cancel
     End Function
 
     <Fact>
     Public Sub J21_AboutBoxAndClosingSavesWhenAskedTo()
         Dim f As Form1 = Main()
-        Drive("OK")
+        driver = Answer("OK")
         Handler("mnuAbout_Click")
         Driven()
-        Assert.IsType(Of frmAbout)(seen)
-        OnUI(Sub() Assert.StartsWith("Version ", DirectCast(seen, frmAbout).lblVersion.Text))
+        Assert.IsType(Of frmAbout)(Answered)
+        OnUI(Sub() Assert.StartsWith("Version ", DirectCast(Answered, frmAbout).lblVersion.Text))
 
         Dim saved As String = Path.Combine(DataFolder(), "closing.dev")
         File.Delete(saved)

@@ -83,18 +83,27 @@ Module Program
         OnUI(Sub() GetType(Form1).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(f, New Object() {f, If(args, EventArgs.Empty)}))
     End Sub
 
+    ''' <summary>The modal window Answer last clicked a button in.</summary>
+    Public Answered As Form
+
     ''' <summary>
-    ''' Clicks the button named answer on the next message box or dialog the program opens.
+    ''' On the next modal window (message box or dialog) the program opens, runs setup on it, then
+    ''' clicks the button named or labelled button. Returns the waiting timer, to stop once the
+    ''' handler has returned, so it cannot click a later window.
     ''' </summary>
-    Sub Answer(ByVal answer As String)
+    Function Answer(ByVal button As String, Optional ByVal setup As Action(Of Form) = Nothing) As System.Windows.Forms.Timer
+        Dim t As System.Windows.Forms.Timer = Nothing
+        Answered = Nothing
         OnUI(Sub()
-                 Dim t As New System.Windows.Forms.Timer With {.Interval = 100}
+                 t = New System.Windows.Forms.Timer With {.Interval = 100}
                  AddHandler t.Tick, Sub()
                                         For Each f As Form In Application.OpenForms
                                             If f.Modal Then
-                                                For Each b As Button In Buttons(f)
-                                                    If b.Text.Replace("&", "") = answer Then
+                                                For Each b As Button In Find(Of Button)(f)
+                                                    If b.Name = button Or b.Text.Replace("&", "") = button Then
                                                         t.Stop()
+                                                        Answered = f
+                                                        If setup IsNot Nothing Then setup(f)
                                                         b.PerformClick()
                                                         Exit Sub
                                                     End If
@@ -104,13 +113,15 @@ Module Program
                                     End Sub
                  t.Start()
              End Sub)
-    End Sub
+        Return t
+    End Function
 
-    Private Iterator Function Buttons(ByVal parent As Control) As IEnumerable(Of Button)
+    ''' <summary>The controls of type T inside parent, at any depth.</summary>
+    Iterator Function Find(Of T As Control)(ByVal parent As Control) As IEnumerable(Of T)
         For Each c As Control In parent.Controls
-            If TypeOf c Is Button Then Yield DirectCast(c, Button)
-            For Each b As Button In Buttons(c)
-                Yield b
+            If TypeOf c Is T Then Yield DirectCast(c, T)
+            For Each x As T In Find(Of T)(c)
+                Yield x
             Next
         Next
     End Function
