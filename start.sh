@@ -20,7 +20,13 @@ trap 'kill $MODEM' EXIT
 until grep -q COM4 "$DATA/modem.log"; do kill -0 $MODEM; sleep 0.2; done
 if [ -z "$DISPLAY" ]; then
     Xvfb :42 -screen 0 1280x1024x24 &
-    trap "kill $MODEM $!" EXIT
+    XVFB=$!
     export DISPLAY=:42
+    # A window manager, as on a desktop: without one Mono never raises Form.Activated.
+    until [ -e /tmp/.X11-unix/X42 ]; do kill -0 $XVFB; sleep 0.2; done
+    openbox &
+    trap "kill $MODEM $! $XVFB" EXIT
 fi
+# The Windows fonts the designers use, as Liberation fonts (stubs/fonts.conf).
+export FONTCONFIG_FILE="$PWD/stubs/fonts.conf"
 mono src/bin/Debug/net48/DeusEx.exe
