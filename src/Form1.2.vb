@@ -402,7 +402,7 @@ Partial Friend Class Form1
 		txtMacro.Text = TimeMacro(cmbHour.SelectedIndex, Val(cmbMinute.Text), cmbAMPM.SelectedIndex)
 	End Sub
 	
-	Private Sub cmbMinute_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmbMinute.SelectedIndexChanged
+	Private Sub cmbMinute_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmbMinute.Leave
 		If IsInitializing Then Exit Sub
 		If MovingTime Then Exit Sub
 		

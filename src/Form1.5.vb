@@ -284,6 +284,12 @@ Init_OK:   'CM11A initialization complete
 
         'Clear cmbName (Device->Name)
         cmbName.Items.Clear()
+        'A file the user opens replaces the devices loaded
+        If Opening = "" Then
+            NumDevices = 0
+            cmbAddress.Items.Clear()
+            Do While grdDevices.Rows > 0 : grdDevices.RemoveItem(0) : Loop
+        End If
 
         'Read File Until "TIME" Encountered (End of Device-Macro Data)
         Do

@@ -1092,7 +1092,7 @@ Partial Class Form1
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.MainMenuStrip = Me.MainMenu1
         Me.Name = "Form1"
-        Me.Text = "Deus Ex Machina"
+        Me.Text = "DeusEx"
         Me.MainMenu1.ResumeLayout(False)
         Me.MainMenu1.PerformLayout()
         Me.tabPageAudio.ResumeLayout(False)

@@ -63,7 +63,6 @@ Option Explicit On
         Me.lblProduct.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.lblProduct.Size = New System.Drawing.Size(289, 25)
         Me.lblProduct.TabIndex = 1
-        Me.lblProduct.Text = "Deus Ex Machina"
         Me.lblProduct.TextAlign = System.Drawing.ContentAlignment.TopCenter
         '
         'frmAbout
@@ -86,7 +85,6 @@ Option Explicit On
         Me.ShowIcon = False
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
-        Me.Text = "About Deus Ex Machina"
         Me.ResumeLayout(False)
 
     End Sub

@@ -91,6 +91,7 @@ Friend Class frmHack
 		' Locked before the macro runs, so a locknode of the same node inside it does nothing.
 		Node(n).Unlocked = False
 		Form1.ParseMacro(Node(n).Close, "Node " & Node(n).Address & " Deactivate: ", 0, "")
+		NodesShow()
 	End Sub
 	
 	Private Sub cmdAdmin_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdAdmin.Click

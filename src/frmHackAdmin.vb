@@ -33,11 +33,11 @@ Friend Class frmHackAdmin
     Private Sub btnTestActivate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTestActivate.Click
         ' Clicking the button takes focus, so when focus was in txtNodeOpen its Leave has already
         ' stored the edited text before it is parsed.
-        Form1.ParseMacro(Node(NodeSelected).Open, "Node " & Node(NodeNum).Address & " Activate: ", 0, "")
+        Form1.ParseMacro(Node(NodeSelected).Open, "Node " & Node(NodeSelected).Address & " Activate: ", 0, "")
     End Sub
 
     Private Sub btnTestDeactivate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTestDeactivate.Click
-        Form1.ParseMacro(Node(NodeSelected).Close, "Node " & Node(NodeNum).Address & " Deactivate: ", 0, "")
+        Form1.ParseMacro(Node(NodeSelected).Close, "Node " & Node(NodeSelected).Address & " Deactivate: ", 0, "")
     End Sub
 
     Private Sub btnTestURL_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTestURL.Click

@@ -84,11 +84,9 @@ Namespace Global.WMPLib
     End Enum
 
     Public Class IWMPMedia
-        Public ReadOnly sourceURL As String
         Public name As String
 
         Public Sub New(ByVal url As String)
-            sourceURL = url
             name = Title(url)
         End Sub
 
@@ -205,14 +203,10 @@ Namespace Global.WMPLib
     End Class
 
     Public Class IWMPPlaylistCollection
-        ' The playlists saved to the library, as copies.
-        Public ReadOnly saved As New List(Of IWMPPlaylist)
-
         Public Function importPlaylist(ByVal playlist As IWMPPlaylist) As IWMPPlaylist
             Dim copy As New IWMPPlaylist()
             copy.name = playlist.name
             copy.items.AddRange(playlist.items)
-            saved.Add(copy)
             Return copy
         End Function
     End Class

@@ -44,7 +44,8 @@ Module WinApi
                 Dim aliasName As String = device
                 Dim i As Integer = words.FindIndex(Function(w) LCase(w) = "alias")
                 If i > 0 And i < words.Count - 1 Then aliasName = words(i + 1)
-                If Not System.IO.File.Exists(device) Then Return MCIERR_FILE_NOT_FOUND
+                If Not System.IO.File.Exists(device) Then device = FileAnyCase(device)
+                If device = "" Then Return MCIERR_FILE_NOT_FOUND
                 If MciOpen.ContainsKey(aliasName) Then Return MCIERR_DUPLICATE_ALIAS
                 MciOpen(aliasName) = device
             Case "close"
@@ -64,6 +65,18 @@ Module WinApi
                 Return MCIERR_UNRECOGNIZED_COMMAND
         End Select
         Return 0
+    End Function
+
+    ' The file named, found whatever the case of its letters as Windows finds it; "" when there is none.
+    Private Function FileAnyCase(ByVal name As String) As String
+        Dim path As String = name.Replace("\"c, System.IO.Path.DirectorySeparatorChar)
+        Dim folder As String = System.IO.Path.GetDirectoryName(path)
+        If folder = "" Then folder = "."
+        If Not System.IO.Directory.Exists(folder) Then Return ""
+        For Each file As String In System.IO.Directory.GetFiles(folder)
+            If String.Equals(System.IO.Path.GetFileName(file), System.IO.Path.GetFileName(path), StringComparison.OrdinalIgnoreCase) Then Return file
+        Next
+        Return ""
     End Function
 
     ' kernel32 GetSystemTimeAsFileTime: the current UTC time as a FILETIME, in 100 ns ticks since

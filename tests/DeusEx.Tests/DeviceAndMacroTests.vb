@@ -79,25 +79,26 @@ Public Class DeviceAndMacroTests
         Return String.Concat({"x", "y", "z"}.Where(Function(n) Dev(GetDeviceNum(n)).Device_On))
     End Function
 
-    ' File > Open of a file, as Form1_Load passes the start file.
-    Private Sub OpenFile(ByVal file As String)
-        Field("Opening").SetValue(f, file)
-        f.mnuOpen_Click(f.mnuOpen, EventArgs.Empty)
-        Field("Opening").SetValue(f, "")
+    ' File > Open or Save As, the file named in its dialog.
+    Private Sub ThroughDialog(ByVal item As ToolStripMenuItem, ByVal button As String, ByVal file As String)
+        Dim t As System.Windows.Forms.Timer = AnswerFile(button, file)
+        OnUI(Sub() item.PerformClick())
+        OnUI(Sub() t.Stop())
+        Assert.NotNull(Answered)
     End Sub
 
     ' Opens a .dev file written from text, with ` for " and | for a line break.
-    Private Sub OpenText(ByVal text As String)
-        Dim file As String = Path.Combine(DataFolder(), "test.dev")
+    Private Sub OpenText(ByVal name As String, ByVal text As String)
+        Dim file As String = Path.Combine(DataFolder(), name)
         IO.File.WriteAllText(file, text.Replace("`", """").Replace("|", vbCrLf))
-        OpenFile(file)
+        ThroughDialog(f.mnuOpen, "Open", file)
     End Sub
 
     <Fact>
-    Public Sub J2_OpenReadsTheOldNameFormatAndTheInsteonSection()
+    Public Sub J2_OpenReplacesTheDevicesWithTheOldNameFormatOrTheInsteonSection()
+        OpenText("old.dev", "`Name`,0,4,`Lamp`|`Macro`,0,4,0,`print ''lamp on''`|`Name`,16,0,`Flag`|`TIME`|`TimeMacro`,0,30,1,`print ''noon''`|`EOF`|")
         OnUI(Sub()
-            Fresh()
-            OpenText("`Name`,0,4,`Lamp`|`Macro`,0,4,0,`print ''lamp on''`|`Name`,16,0,`Flag`|`TIME`|`TimeMacro`,0,30,1,`print ''noon''`|`EOF`|")
+            Assert.Equal({2, 2, 2}, {NumDevices, f.grdDevices.Rows, f.cmbAddress.Items.Count})
             Dim lamp As Short = GetDeviceNum("A5"), flag As Short = GetDeviceNum("Q1")
             Assert.Equal({"Lamp", "Flag"}, {Dev(lamp).Name, Dev(flag).Name})
             Assert.Equal({"1 X10", "0 Variable"}, {Dev(lamp).Protocol & " " & Dev(lamp).DeviceType, Dev(flag).Protocol & " " & Dev(flag).DeviceType})
@@ -106,10 +107,12 @@ Public Class DeviceAndMacroTests
             Assert.Equal({"A5", "Lamp"}, {Cell(lamp - 1, 0), Cell(lamp - 1, 1)})
             Assert.Contains("Q1", f.cmbAddress.Items.Cast(Of String))
             Assert.Contains("Flag", f.cmbName.Items.Cast(Of String))
-
-            Fresh()
-            OpenText("`INSTEON`|`Name`,`1A.2B.3C`,`Hall`|`Device`,`b2`,`Fan`,1,255,255,0,`X10`,0,0|`Macro`,`B2`,1,`Hall on`|`TIME`|" &
-                     "`IMMEDIATE`|`Macro`,`print ''A''`|`Macro`,`b`|`Macro`,`c`|`Macro`,`d`|`EOF`|")
+        End Sub)
+        OpenText("insteon.dev", "`INSTEON`|`Name`,`1A.2B.3C`,`Hall`|`Device`,`b2`,`Fan`,1,255,255,0,`X10`,0,0|`Macro`,`B2`,1,`Hall on`|`TIME`|" &
+                 "`IMMEDIATE`|`Macro`,`print ''A''`|`Macro`,`b`|`Macro`,`c`|`Macro`,`d`|`EOF`|")
+        OnUI(Sub()
+            Assert.Equal({"1A.2B.3C", "B2"}, f.cmbAddress.Items.Cast(Of String).OrderBy(Function(a) a))
+            Assert.Equal({2, 2}, {NumDevices, f.grdDevices.Rows})
             Dim fan As Short = GetDeviceNum("Fan")
             Assert.Equal({"1A.2B.3C", "B2"}, {Cell(0, 0), Cell(1, 0)})
             Assert.Equal(Protocol.Insteon1, Dev(GetDeviceNum("Hall")).Protocol)
@@ -139,7 +142,10 @@ Public Class DeviceAndMacroTests
     End Function
 
     <Fact>
-    Public Sub J3_SaveWritesAFileThatOpenReadsBackTheSame()
+    Public Sub J3_SaveAsWritesAFileThatOpenReadsBackTheSame()
+        Dim before As String = Nothing
+        Dim file As String = Path.Combine(DataFolder(), "saved.dev")
+        IO.File.Delete(file)
         OnUI(Sub()
             Fresh()
             f.AddDevice("1A.2B.3C", "Hall", 3, 1, 32, 2, "SwitchLinc", &H45, &H123)
@@ -152,14 +158,15 @@ Public Class DeviceAndMacroTests
             TimeMacro(0, 0, 2) = "toggle flag"
             Field("ImmediateD").SetValue(f, "print ""d""")
             Field("NeedsSaving").SetValue(f, True)
-            Dim before As String = Snapshot()
-            Dim file As String = Path.Combine(DataFolder(), "saved.dev")
-            f.Save(file)
+            before = Snapshot()
+        End Sub)
+        ThroughDialog(f.mnuSaveAs, "Save", file)
+        OnUI(Sub()
             Assert.False(f.mnuSave.Enabled Or Field("NeedsSaving").GetValue(f))
             Fresh()
-            OpenFile(file)
-            Assert.Equal(before, Snapshot())
         End Sub)
+        ThroughDialog(f.mnuOpen, "Open", file)
+        OnUI(Sub() Assert.Equal(before, Snapshot()))
     End Sub
 
     <Fact>
@@ -250,7 +257,7 @@ Public Class DeviceAndMacroTests
             Virtuals("Flag")
             f.mnuInitializeCM11A_Click(f, EventArgs.Empty)
             Assert.Equal(1S, Field("Controller").GetValue(f))
-            f.controlcm1.Sent.Clear()
+            Dim sent As Integer = Cm11aLog().Length
             f.cmbAddress.SelectedIndex = f.cmbAddress.Items.IndexOf("B3")
             Fire("cmdOn_Click")
             f.TxtDim.Text = "30"
@@ -267,11 +274,11 @@ Public Class DeviceAndMacroTests
             Assert.True(Dev(1).Device_On)
             Fire("grdDevices_KeyDownEvent", New AxMSFlexGridLib.DMSFlexGridEvents_KeyDownEvent(Keys.Enter))
             Assert.Equal({"Off", "0"}, {Cell(0, 2), Cell(0, 3)})
-            Assert.Equal({"B3 2 0 0 0", "B3 4 30 0 0", "B3 5 20 0 0", "B3 3 0 0 0", "B3 6 0 0 0", "B3 2 0 0 0", "B3 3 0 0 0"}, f.controlcm1.Sent)
+            Assert.Equal({"B3 2 0 0 0", "B3 4 30 0 0", "B3 5 20 0 0", "B3 3 0 0 0", "B3 6 0 0 0", "B3 2 0 0 0", "B3 3 0 0 0"}, Cm11aLog().Skip(sent))
             f.cmbAddress.SelectedIndex = f.cmbAddress.Items.IndexOf("FLAG")
             Fire("cmdOn_Click")
             Assert.Equal({"On", "100"}, {Cell(1, 2), Cell(1, 3)})
-            Assert.Equal(7, f.controlcm1.Sent.Count)
+            Assert.Equal(sent + 7, Cm11aLog().Length)
             ' The command buttons, off for a virtual device, come back for an X10 one.
             Assert.False(f.cmdOn.Enabled)
             f.cmbAddress.SelectedIndex = f.cmbAddress.Items.IndexOf("B3")
@@ -328,10 +335,18 @@ Public Class DeviceAndMacroTests
             f.cmbMinute.SelectedIndex = 0
             Fire("cmdNext_Click")
             Assert.Equal({"12", "30", "PM", "print ""noon"""}, {f.cmbHour.Text, f.cmbMinute.Text, f.cmbAMPM.Text, f.txtMacro.Text})
+            ' Minutes typed are checked when the box is left.
             f.cmbAMPM.SelectedIndex = 2
-            f.cmbMinute.SelectedIndex = 5
+            TimeMacro(0, 7, 2) = "print ""seven"""
+            f.cmbMinute.SelectedIndex = -1
+            f.cmbMinute.Text = "75"
+            Raise(f.cmbMinute, "Leave", EventArgs.Empty)
+            Assert.Equal("00", f.cmbMinute.Text)
+            f.cmbMinute.Text = "7"
+            Raise(f.cmbMinute, "Leave", EventArgs.Empty)
+            Assert.Equal({"07", "print ""seven"""}, {f.cmbMinute.Text, f.txtMacro.Text})
             f.txtMacro.Text = "Fan on"
-            Assert.Equal("Fan on", TimeMacro(0, 5, 2))
+            Assert.Equal("Fan on", TimeMacro(0, 7, 2))
 
             f.rdoImmediateA.Checked = True
             f.tabMacro.SelectedIndex = 3
@@ -349,7 +364,7 @@ Public Class DeviceAndMacroTests
             f.txtMacro.SelectionStart = 6
         End Sub)
         Paste(0)
-        OnUI(Sub() Fire("cmdInsert_Click"))
+        OnUI(Sub() f.cmdInsert.PerformClick())
         Assert.Contains("Porch ", CStr(Field("ImmediateC").GetValue(f)))
     End Sub
 
@@ -535,8 +550,19 @@ Public Class DeviceAndMacroTests
             Assert.Equal({False, True}, {Dev(1).Device_On, Dev(1).Level = 0})
             Assert.Equal({"Off", "0"}, {Cell(0, 2), Cell(0, 3)})
             Assert.Equal(f.x_LastWrite, f.x_Start)
+            Feed(2, &H50, &H1A, &H2B, &H3C, &H44, &H85, &H11, &HF, &H17, 1) ' held up: the level ramps on tmrManualChange
+        End Sub)
+        Dim level As Short
+        For i As Integer = 1 To 100
+            Thread.Sleep(50)
+            OnUI(Sub() level = Dev(1).Level)
+            If level > 0 Then Exit For
+        Next
+        OnUI(Sub()
+            f.tmrManualChange.Enabled = False
             Field("Controller").SetValue(f, 0S)
         End Sub)
+        Assert.InRange(level, 1S, 100S)
         For Each s As String In {"SmartHome PLM connected at 44.85.11", "Hall On", "Hall Off"}
             Assert.Contains(s, LogText())
         Next

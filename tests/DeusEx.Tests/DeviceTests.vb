@@ -125,8 +125,12 @@ Public Class DeviceTests
         Send("w800 C5 on")
         Await(Function() GetDeviceNum("C5") > 0)
         Assert.Contains("C5 On", LogText())
-        OnUI(Sub() f.controlcm1.RaiseX10Event("A1", 3, "")) ' the CM11A's Off
-        Assert.False(Dev(GetDeviceNum("Porch")).Device_On)
+        OnUI(Sub()
+                 f.mnuInitializeCM11A.Enabled = True
+                 f.mnuInitializeCM11A.PerformClick()
+             End Sub)
+        File.AppendAllText(Path.Combine(DataFolder(), "cm11a.in"), "A1 3" & vbLf) ' the CM11A's Off
+        Await(Function() Not Dev(GetDeviceNum("Porch")).Device_On)
         Assert.Contains("Porch went off", LogText())
     End Sub
 
@@ -146,14 +150,7 @@ Public Class DeviceTests
         Assert.False(Dev(lamp).Device_On Or Dev(lamp).Checking)
         Assert.Equal({1, &HE, &H41}, {CInt(Dev(lamp).DevCat), CInt(Dev(lamp).SubCat), CInt(Dev(lamp).Firmware)})
 
-        Dim links As frmDevLinks = Nothing
-        OnUI(Sub()
-                 links = DeusEx.My.MyProject.Forms.frmDevLinks
-                 f.btnGetLinks.PerformClick()
-             End Sub)
-        Await(Function() links.Visible)
-        OnUI(Sub() links.frmDevLinks_Activated(links, EventArgs.Empty)) ' what a window manager's activation raises
-        Await(Function() links.lstLinks.Items.Count = 3)
+        Dim links As frmDevLinks = LinksWindow(Of frmDevLinks)(Sub() f.btnGetLinks.PerformClick(), 3)
         OnUI(Sub()
                  Assert.StartsWith("E2  01  44.85.11", links.lstLinks.Items(0))
                  links.lstLinks.SelectedIndex = 1
@@ -175,14 +172,7 @@ Public Class DeviceTests
 
     <Fact>
     Public Sub J13_EditPlmLinksListsUpdatesAndDeletesTheModemsRecords()
-        Dim links As frmPLMLinks = Nothing
-        OnUI(Sub()
-                 links = DeusEx.My.MyProject.Forms.frmPLMLinks
-                 f.mnuEditPLMLinks.PerformClick()
-             End Sub)
-        Await(Function() links.Visible)
-        OnUI(Sub() links.frmPLMLinks_Activated(links, EventArgs.Empty)) ' what a window manager's activation raises
-        Await(Function() links.lstLinks.Items.Count = 6)
+        Dim links As frmPLMLinks = LinksWindow(Of frmPLMLinks)(Sub() f.mnuEditPLMLinks.PerformClick(), 6)
         OnUI(Sub()
                  Assert.Equal("E2  00  2B.3C.4D (Fan)  02 09 39", links.lstLinks.Items(2))
                  links.lstLinks.SelectedIndex = 2
@@ -203,7 +193,7 @@ Public Class DeviceTests
     End Sub
 
     <Fact>
-    Public Sub J16_DeviceEventsPlayTheirSoundThroughMci()
+    Public Sub J16_DeviceEventsAndPlayPlayTheirSoundThroughMci()
         Directory.CreateDirectory(Path.Combine(DataFolder(), "Sounds"))
         File.WriteAllBytes(Path.Combine(DataFolder(), "Sounds", "Lamp.wav"), New Byte() {})
         OnUI(Sub() f.mnuSound.Checked = True)
@@ -214,10 +204,28 @@ Public Class DeviceTests
         Assert.Equal(1, WinApi.MciOpen.Count)
         Send("plm 02 50 2B 3C 4D 00 00 01 CB 11 00") ' the fan has no sound file
         Await(Function() Dev(GetDeviceNum("Fan")).Device_On)
-        OnUI(Sub() f.mnuSound.Checked = False)
         Assert.Equal(played + 1, WinApi.MciPlayed.Count)
         Assert.Empty(WinApi.MciOpen) ' the stopped lamp sound closed, the fan's open failed
+        OnUI(Sub()
+                 f.ParseMacro("play Lamp", "T: ") ' the name lower-cased
+                 f.mnuSound.Checked = False
+             End Sub)
+        Assert.Equal(played + 2, WinApi.MciPlayed.Count)
+        Assert.EndsWith("Lamp.wav", WinApi.MciPlayed.Last())
     End Sub
+
+    ' Opens a links window and raises Activated, as a window manager does, until it lists count records.
+    Private Function LinksWindow(Of T As Form)(ByVal open As Action, ByVal count As Integer) As T
+        Dim links As T = Nothing
+        OnUI(open)
+        Await(Function() Application.OpenForms.OfType(Of T)().Any(Function(w) w.Visible))
+        OnUI(Sub()
+                 links = Application.OpenForms.OfType(Of T)().First(Function(w) w.Visible)
+                 Raise(links, "Activated", EventArgs.Empty)
+             End Sub)
+        Await(Function() DirectCast(links.Controls.Find("lstLinks", True)(0), ListBox).Items.Count = count)
+        Return links
+    End Function
 
     ' Polls on the UI thread until done holds (10 s at most).
     Private Sub Await(ByVal done As Func(Of Boolean))

@@ -68,6 +68,26 @@ Public Class HackTests
         Next
     End Sub
 
+    ''' <summary>
+    ''' Accesses locked node n, whose challenge (frmPassword, frmQuestion), once typing is done, is left
+    ''' until its time is up: the challenge closes itself, the node stays locked, its failure is logged.
+    ''' </summary>
+    Private Sub TimeOut(Of T As Form)(ByVal h As frmHack, ByVal n As Integer, ByVal typing As Action(Of T))
+        Dim closed As Boolean
+        Node(n).Unlocked = False
+        Drive(Of T)(Sub(c)
+                        typing(c)
+                        For i As Integer = 0 To CObj(c).prgTime.Maximum
+                            Invoke(c, "tmrSeconds_Tick", EventArgs.Empty)
+                        Next
+                        closed = Not c.Visible
+                    End Sub)
+        Access(h, Node(n).Name)
+        Assert.True(closed)
+        Assert.False(Node(n).Unlocked)
+        Assert.Contains(Node(n).Failure, HackLog(h))
+    End Sub
+
     ''' <summary>Double-clicks a node in the terminal's list.</summary>
     Private Sub Access(ByVal h As frmHack, ByVal name As String)
         OnUI(Sub()
@@ -94,12 +114,16 @@ Public Class HackTests
         Dim h As frmHack = Terminal()
         Dim saved() As NodeInfo = CType(Node.Clone(), NodeInfo())
         OnUI(Sub()
-                 Invoke(h, "cmdAdmin_Click", EventArgs.Empty)
+                 h.cmdAdmin.PerformClick()
                  Dim admin As frmHackAdmin = DeusEx.My.MyProject.Forms.frmHackAdmin
                  Assert.True(admin.Visible)
+                 Raise(admin, "Activated", EventArgs.Empty) ' as the window manager does
+                 admin.lstNodes.SelectedIndex = admin.lstNodes.FindStringExact("gate")
+                 admin.btnTestActivate.PerformClick()
                  Invoke(admin, "cmdSaveNodes_Click", EventArgs.Empty)
                  admin.Close()
              End Sub)
+        Assert.Contains("Node G1 Activate: startup on", LogText())
         CloseTerminal()
         ReDim Node(200)
         ReDim NodeLinks(200, 4)
@@ -132,19 +156,7 @@ Public Class HackTests
         Assert.Contains("gate-opened", LogText())
         Assert.Equal("gate,vault", Listed(h))
 
-        Node(1).Unlocked = False
-        Dim timedOut As Boolean
-        Drive(Of frmPassword)(Sub(p)
-                                  Keys(p, "a")
-                                  For i As Integer = 1 To 3
-                                      Invoke(p, "tmrSeconds_Tick", EventArgs.Empty)
-                                  Next
-                                  timedOut = Not p.Visible
-                              End Sub)
-        Access(h, "gate")
-        Assert.True(timedOut)
-        Assert.False(Node(1).Unlocked)
-        Assert.Contains("Gate denied", HackLog(h))
+        TimeOut(Of frmPassword)(h, 1, Sub(p) Keys(p, "a"))
         Assert.Equal("gate", Listed(h))
         CloseTerminal()
     End Sub
@@ -162,16 +174,7 @@ Public Class HackTests
         Assert.Contains("Vault open", HackLog(h))
         Assert.Contains("vault-opened", LogText())
 
-        Node(2).Unlocked = False
-        Drive(Of frmQuestion)(Sub(q)
-                                  q.txtAnswer.Text = "late"
-                                  For i As Integer = 0 To q.prgTime.Maximum
-                                      Invoke(q, "tmrSeconds_Tick", EventArgs.Empty)
-                                  Next
-                              End Sub)
-        Access(h, "vault")
-        Assert.False(Node(2).Unlocked)
-        Assert.Contains("Vault denied", HackLog(h))
+        TimeOut(Of frmQuestion)(h, 2, Sub(q) q.txtAnswer.Text = "late")
         Assert.DoesNotContain("late", HackLog(h))
         CloseTerminal()
     End Sub
@@ -184,6 +187,7 @@ Public Class HackTests
         Assert.Contains("Program startup/", HackLog(h))
         Assert.Contains("gate-closed", HackLog(h))
         Assert.False(Node(1).Unlocked)
+        Assert.Equal("gate", Listed(h))
         Dim zap, level As Boolean
         Dim shown As String = ""
         OnUI(Sub()

@@ -15,6 +15,14 @@ Public Class MenuTests
         End Get
     End Property
 
+    ' Interface > Configuration, the dialog set up by setup before button is clicked.
+    Private Shared Sub Configure(ByVal button As String, ByVal setup As Action(Of dlgConfiguration))
+        driver = Answer(button, Sub(d) setup(DirectCast(d, dlgConfiguration)))
+        Handler("mnuConfiguration_Click")
+        Driven()
+        Assert.IsType(Of dlgConfiguration)(Answered)
+    End Sub
+
     <Fact>
     Public Sub J14_ConfigurationAppliesOptionsAndRewritesTheIni()
         Dim f As Form1 = Main()
@@ -35,20 +43,16 @@ Public Class MenuTests
                      height = f.splDevMac.SplitterDistance
                  End Sub)
             SecurityDuration = 3
-            driver = Answer("OK_Button", Sub(d)
-                                   Dim c As dlgConfiguration = DirectCast(d, dlgConfiguration)
-                                   c.rbCM11A.Checked = True
-                                   c.numComInterface.Value = 4
-                                   c.chkW800RF.Checked = False
-                                   c.chkSound.Checked = True
-                                   c.chkShowLowLevel.Checked = True
-                                   c.txtFilename.Text = "Default.dev"
-                                   c.numSecurity.Value = 7
-                                   c.rbMedical.Checked = True
-                               End Sub)
-            Handler("mnuConfiguration_Click")
-            Driven()
-            Assert.IsType(Of dlgConfiguration)(Answered)
+            Configure("OK_Button", Sub(c)
+                                       c.rbCM11A.Checked = True
+                                       c.numComInterface.Value = 4
+                                       c.chkW800RF.Checked = False
+                                       c.chkSound.Checked = True
+                                       c.chkShowLowLevel.Checked = True
+                                       c.txtFilename.Text = "Default.dev"
+                                       c.numSecurity.Value = 7
+                                       c.rbMedical.Checked = True
+                                   End Sub)
             OnUI(Sub()
                      Assert.True(f.mnuSound.Checked)
                      Assert.True(f.mnuShowDetail.Checked)
@@ -107,16 +111,12 @@ Public Class MenuTests
                  f.mnuShowDetail.Checked = False
              End Sub)
         SecurityDuration = 3
-        driver = Answer("Cancel", Sub(d)
-                            Dim c As dlgConfiguration = DirectCast(d, dlgConfiguration)
-                            c.rbCM11A.Checked = True
-                            c.chkSound.Checked = True
-                            c.chkShowLowLevel.Checked = True
-                            c.numSecurity.Value = 9
-                        End Sub)
-        Handler("mnuConfiguration_Click")
-        Driven()
-        Assert.IsType(Of dlgConfiguration)(Answered)
+        Configure("Cancel", Sub(c)
+                                c.rbCM11A.Checked = True
+                                c.chkSound.Checked = True
+                                c.chkShowLowLevel.Checked = True
+                                c.numSecurity.Value = 9
+                            End Sub)
         OnUI(Sub()
                  Assert.False(f.mnuSound.Checked)
                  Assert.False(f.mnuShowDetail.Checked)
@@ -235,10 +235,11 @@ Public Class MenuTests
                  f.lstPlaylist.Items.Clear()
                  f.chkLoop.Checked = False
                  f.chkShuffle.Checked = False
+                 f.tabMacro.SelectedTab = f.tabPageAudio
              End Sub)
         For Each file As String In {m3u, Path.Combine(DataFolder(), "three.mp3")}
-            driver = Answer("Open", Sub(d) Find(Of ComboBox)(d).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file)
-            Handler("btnPlaylistLoad_Click")
+            driver = AnswerFile("Open", file)
+            OnUI(Sub() f.btnPlaylistLoad.PerformClick())
             Driven()
             Assert.NotNull(Answered)
         Next
@@ -246,7 +247,7 @@ Public Class MenuTests
         OnUI(Sub() Assert.Equal(WMPLib.WMPPlayState.wmppsPlaying, f.AxWindowsMediaPlayer1.playState))
 
         OnUI(Sub() f.lstPlaylist.SelectedIndex = 0)
-        Handler("lstPlaylist_KeyDown", New KeyEventArgs(Keys.Delete))
+        OnUI(Sub() Raise(f.lstPlaylist, "KeyDown", New KeyEventArgs(Keys.Delete)))
         Assert.Equal({"two", "three"}, Playlist(f))
         OnUI(Sub() Assert.Equal(2, f.AxWindowsMediaPlayer1.currentPlaylist.count))
 
@@ -310,11 +311,11 @@ Public Class MenuTests
         OnUI(Sub()
                  Assert.Equal(1S, Field("Controller").GetValue(f))
                  Assert.False(f.mnuInitializeCM11A.Enabled)
-                 f.controlcm1.Sent.Clear()
              End Sub)
         Assert.Contains("CM11A connected and initialized.", LogText())
+        Dim sent As Integer = Cm11aLog().Length
         Handler("mnuClearCM11A_Click")
-        OnUI(Sub() Assert.Equal({"ClearMem"}, f.controlcm1.Sent.ToArray()))
+        Assert.Equal({"ClearMem"}, Cm11aLog().Skip(sent))
     End Sub
 
     <Fact>
@@ -340,13 +341,23 @@ Public Class MenuTests
     End Function
 
     <Fact>
-    Public Sub J21_AboutBoxAndClosingSavesWhenAskedTo()
+    Public Sub J21_AboutBoxExitClosesTheOtherWindowsAndClosingSavesWhenAskedTo()
         Dim f As Form1 = Main()
         driver = Answer("OK")
         Handler("mnuAbout_Click")
         Driven()
         Assert.IsType(Of frmAbout)(Answered)
         OnUI(Sub() Assert.StartsWith("Version ", DirectCast(Answered, frmAbout).lblVersion.Text))
+
+        Handler("mnuRegen_Click")
+        Handler("mnuHack_Click")
+        driver = Answer("Cancel") ' to "Are you sure you want to exit?"
+        OnUI(Sub() f.mnuExit.PerformClick())
+        Driven()
+        OnUI(Sub()
+                 Assert.Empty(Application.OpenForms.Cast(Of Form)().Where(Function(w) TypeOf w Is frmRegen Or TypeOf w Is frmHack))
+                 f.WindowState = FormWindowState.Normal
+             End Sub)
 
         Dim saved As String = Path.Combine(DataFolder(), "closing.dev")
         File.Delete(saved)

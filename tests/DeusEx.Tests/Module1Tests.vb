@@ -28,33 +28,21 @@ Public Class Module1Tests
     End Sub
 
     <Fact>
-    Public Sub DeviceLookupsMatchAddressAndNameIgnoringCase()
-        SetDevices("A1", "Porch", "1A.2B.3C", "Kitchen")
-        Assert.Equal(2S, GetDeviceNumFromAddress("1a.2b.3c"))
-        Assert.Equal(1S, GetDeviceNumFromName("PORCH"))
-        Assert.Equal("Kitchen", GetDeviceNameFromAddress("1A.2B.3C"))
-        Assert.Equal("A1", GetDeviceAddress("porch"))
-        Assert.Equal("11.22.33", GetDeviceAddress("11.22.33"))
-    End Sub
-
-    <Fact>
-    Public Sub UnknownDeviceIsDevZero()
-        SetDevices("A1", "Porch")
+    Public Sub DeviceLookupsIgnoreCaseTryTheAddressFirstAndGiveDevZeroWhenUnknown()
+        SetDevices("A1", "B2", "B2", "Lamp", "1A.2B.3C", "Kitchen")
         Dev(0).Address = "none"
-        Assert.Equal(0S, GetDeviceNumFromAddress("B2"))
-        Assert.Equal(0S, GetDeviceNumFromName(""))
-        Assert.Equal(0S, GetDeviceNumFromAddress(""))
-        Assert.Equal("B2", GetDeviceNameFromAddress("B2"))
-        Assert.Equal("none", GetDeviceAddress("Garage"))
-    End Sub
-
-    <Fact>
-    Public Sub GetDeviceNumTriesTheAddressFirst()
-        SetDevices("A1", "B2", "B2", "Lamp")
+        Assert.Equal(3S, GetDeviceNumFromAddress("1a.2b.3c"))
+        Assert.Equal(2S, GetDeviceNumFromName("LAMP"))
+        Assert.Equal("Kitchen", GetDeviceNameFromAddress("1A.2B.3C"))
+        Assert.Equal("B2", GetDeviceAddress("lamp"))
+        Assert.Equal("11.22.33", GetDeviceAddress("11.22.33"))
         Assert.Equal(2S, GetDeviceNum("b2"))
-        Assert.Equal(1S, GetDeviceNum("A1"))
         Assert.Equal(2S, GetDeviceNum("lamp"))
         Assert.Equal(0S, GetDeviceNum("C3"))
+        Assert.Equal(0S, GetDeviceNumFromName(""))
+        Assert.Equal(0S, GetDeviceNumFromAddress(""))
+        Assert.Equal("C3", GetDeviceNameFromAddress("C3"))
+        Assert.Equal("none", GetDeviceAddress("Garage"))
     End Sub
 
     <Fact>
@@ -88,24 +76,12 @@ Public Class Module1Tests
     End Sub
 
     <Fact>
-    Public Sub NextWordTakesTheFirstWordLowercased()
+    Public Sub NextWordTakesTheFirstWordLowercasedAndNextLineSplitsOnCrOrLf()
         Dim text As String = "ON  Porch" & vbTab & "now"
-        Assert.Equal("on", NextWord(text))
-        Assert.Equal("Porch" & vbTab & "now", text)
-        Assert.Equal("porch", NextWord(text))
-        Assert.Equal("now", NextWord(text))
-        Assert.Equal("", text)
-        Assert.Equal("", NextWord(text))
-    End Sub
-
-    <Fact>
-    Public Sub NextLineSplitsOnCrOrLf()
-        Dim text As String = "porch on" & vbCrLf & vbCrLf & "wait 5" & vbLf & "  last  "
-        Assert.Equal("porch on", NextLine(text))
-        Assert.Equal("wait 5", NextLine(text))
-        Assert.Equal("last", NextLine(text))
-        Assert.Equal("", text)
-        Assert.Equal("", NextLine(text))
+        Assert.Equal({"on", "Porch" & vbTab & "now"}, {NextWord(text), text})
+        Assert.Equal({"porch", "now", "", ""}, {NextWord(text), NextWord(text), text, NextWord(text)})
+        text = "porch on" & vbCrLf & vbCrLf & "wait 5" & vbLf & "  last  "
+        Assert.Equal({"porch on", "wait 5", "last", "", ""}, {NextLine(text), NextLine(text), NextLine(text), text, NextLine(text)})
     End Sub
 
     <Fact>

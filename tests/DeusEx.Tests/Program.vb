@@ -83,6 +83,11 @@ Module Program
         OnUI(Sub() GetType(Form1).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(f, New Object() {f, If(args, EventArgs.Empty)}))
     End Sub
 
+    ''' <summary>Raises a control's own event (Leave, KeyDown, Activated...) as the user's action or the window manager raises it.</summary>
+    Sub Raise(ByVal c As Control, ByVal name As String, ByVal e As EventArgs)
+        c.GetType().GetMethod("On" & name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {e})
+    End Sub
+
     ''' <summary>The modal window Answer last clicked a button in.</summary>
     Public Answered As Form
 
@@ -116,6 +121,11 @@ Module Program
         Return t
     End Function
 
+    ''' <summary>Answer for a file dialog: file typed as its file name.</summary>
+    Function AnswerFile(ByVal button As String, ByVal file As String) As System.Windows.Forms.Timer
+        Return Answer(button, Sub(d) Find(Of ComboBox)(d).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file)
+    End Function
+
     ''' <summary>The controls of type T inside parent, at any depth.</summary>
     Iterator Function Find(Of T As Control)(ByVal parent As Control) As IEnumerable(Of T)
         For Each c As Control In parent.Controls
@@ -124,6 +134,12 @@ Module Program
                 Yield x
             Next
         Next
+    End Function
+
+    ''' <summary>What the CM11A stand-in sent, a line a command (cm11a.log in the data folder).</summary>
+    Function Cm11aLog() As String()
+        Dim file As String = Path.Combine(DataFolder(), "cm11a.log")
+        Return If(IO.File.Exists(file), IO.File.ReadAllLines(file), New String() {})
     End Function
 
     ''' <summary>The text of the event log.</summary>
