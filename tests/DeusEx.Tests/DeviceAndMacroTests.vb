@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Reflection
 Imports System.Threading
 
 ''' <summary>
@@ -44,24 +43,14 @@ Public Class DeviceAndMacroTests
 
     ' Keeps what other tests find at start (devices, lists, log, controller) to put back at the end.
     Public Sub New()
-        OnUI(Sub() saved = {NumDevices, Dev.Clone(), DevMacro.Clone(), f.cmbAddress.Items.Cast(Of Object).ToArray(), f.cmbName.Items.Cast(Of Object).ToArray(), f.rtbEvent.Rtf, Field("Controller").GetValue(f)})
+        OnUI(Sub() saved = SaveState(f))
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         OnUI(Sub()
             Fresh()
-            NumDevices = saved(0) : Dev = saved(1) : DevMacro = saved(2)
-            f.cmbAddress.Items.AddRange(saved(3))
-            f.cmbName.Items.AddRange(saved(4))
-            f.SortDevices()
-            f.rtbEvent.Rtf = saved(5)
-            Field("Controller").SetValue(f, saved(6))
+            RestoreState(f, saved)
         End Sub)
-    End Sub
-
-    ' Calls a Form1 handler on the current (UI) thread.
-    Private Sub Fire(ByVal name As String, Optional ByVal e As Object = Nothing)
-        GetType(Form1).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(f, New Object() {f, If(e, EventArgs.Empty)})
     End Sub
 
     Private Function Cell(ByVal r As Integer, ByVal c As Integer) As String
@@ -175,11 +164,11 @@ Public Class DeviceAndMacroTests
             Fresh()
             For Each entry As String() In {"a10 Ten", "a5 Five", "1a.2b.3c Hall", "zone Zone"}.Select(Function(e) e.Split(" "c))
                 f.cmbAddress.Text = entry(0)
-                Fire("cmbAddress_Leave")
+                Fire(f, "cmbAddress_Leave")
                 f.cmbName.Text = ""
                 f.cmbName.SelectedIndex = -1
                 f.cmbName.Text = entry(1)
-                Fire("cmbName_Leave")
+                Fire(f, "cmbName_Leave")
             Next
             Assert.Equal(4S, NumDevices)
             Assert.Equal({"1A.2B.3C", "A5", "A10", "ZONE"}, Enumerable.Range(0, 4).Select(Function(r) Cell(r, 0)))
@@ -194,12 +183,12 @@ Public Class DeviceAndMacroTests
             Assert.Equal({"Ten", "A10", "2"}, {f.lblName.Text, f.lblAddress.Text, CStr(f.grdDevices.Row)})
             Assert.StartsWith("DevCat: ----", f.lblDevInfo.Text)
             f.grdDevices.Row = 1
-            Fire("grdDevices_EnterCell")
+            Fire(f, "grdDevices_EnterCell")
             Assert.Equal({"A5", "Five", "A5"}, {f.cmbAddress.Text, f.lblName.Text, f.lblAddress.Text})
         End Sub)
         Answer("OK")
         OnUI(Sub()
-            Fire("grdDevices_KeyPressEvent", New AxMSFlexGridLib.DMSFlexGridEvents_KeyPressEvent(127))
+            Fire(f, "grdDevices_KeyPressEvent", New AxMSFlexGridLib.DMSFlexGridEvents_KeyPressEvent(127))
             Assert.Equal(3S, NumDevices)
             Assert.Equal(0S, GetDeviceNum("A5"))
             Assert.Equal(3, f.grdDevices.Rows)
@@ -259,24 +248,24 @@ Public Class DeviceAndMacroTests
             Assert.Equal(1S, Field("Controller").GetValue(f))
             Dim sent As Integer = Cm11aLog().Length
             f.cmbAddress.SelectedIndex = f.cmbAddress.Items.IndexOf("B3")
-            Fire("cmdOn_Click")
+            Fire(f, "cmdOn_Click")
             f.TxtDim.Text = "30"
-            Fire("cmdDim_Click")
+            Fire(f, "cmdDim_Click")
             Assert.Equal({"On", "70"}, {Cell(0, 2), Cell(0, 3)})
             f.TxtDim.Text = "20"
-            Fire("cmdBright_Click")
+            Fire(f, "cmdBright_Click")
             Assert.Equal(90S, Dev(1).Level)
-            Fire("cmdOff_Click")
+            Fire(f, "cmdOff_Click")
             f.cmbCommandToSend.SelectedIndex = 6
-            Fire("cmdExec_Click")
+            Fire(f, "cmdExec_Click")
             DirectCast(f.grdDevices.Controls(0), DataGridView).CurrentCell = DirectCast(f.grdDevices.Controls(0), DataGridView)(2, 0)
-            Fire("grdDevices_ClickEvent")
+            Fire(f, "grdDevices_ClickEvent")
             Assert.True(Dev(1).Device_On)
-            Fire("grdDevices_KeyDownEvent", New AxMSFlexGridLib.DMSFlexGridEvents_KeyDownEvent(Keys.Enter))
+            Fire(f, "grdDevices_KeyDownEvent", New AxMSFlexGridLib.DMSFlexGridEvents_KeyDownEvent(Keys.Enter))
             Assert.Equal({"Off", "0"}, {Cell(0, 2), Cell(0, 3)})
             Assert.Equal({"B3 2 0 0 0", "B3 4 30 0 0", "B3 5 20 0 0", "B3 3 0 0 0", "B3 6 0 0 0", "B3 2 0 0 0", "B3 3 0 0 0"}, Cm11aLog().Skip(sent))
             f.cmbAddress.SelectedIndex = f.cmbAddress.Items.IndexOf("FLAG")
-            Fire("cmdOn_Click")
+            Fire(f, "cmdOn_Click")
             Assert.Equal({"On", "100"}, {Cell(1, 2), Cell(1, 3)})
             Assert.Equal(sent + 7, Cm11aLog().Length)
             ' The command buttons, off for a virtual device, come back for an X10 one.
@@ -333,7 +322,7 @@ Public Class DeviceAndMacroTests
             f.cmbAMPM.SelectedIndex = 0
             f.cmbHour.SelectedIndex = 11
             f.cmbMinute.SelectedIndex = 0
-            Fire("cmdNext_Click")
+            Fire(f, "cmdNext_Click")
             Assert.Equal({"12", "30", "PM", "print ""noon"""}, {f.cmbHour.Text, f.cmbMinute.Text, f.cmbAMPM.Text, f.txtMacro.Text})
             ' Minutes typed are checked when the box is left.
             f.cmbAMPM.SelectedIndex = 2
@@ -357,7 +346,7 @@ Public Class DeviceAndMacroTests
             Assert.Equal("Fan off", Field("ImmediateC").GetValue(f))
             Field("ImmediateC").SetValue(f, "print ""stored""")
             Field("NeedsSaving").SetValue(f, False)
-            Fire("txtMacro_KeyDown", New KeyEventArgs(Keys.F11 Or Keys.Control))
+            Fire(f, "txtMacro_KeyDown", New KeyEventArgs(Keys.F11 Or Keys.Control))
             Assert.Equal("print ""stored""", f.txtMacro.Text)
             Assert.True(Field("NeedsSaving").GetValue(f))
             f.txtMacro.Text = "flash "
@@ -377,11 +366,11 @@ Public Class DeviceAndMacroTests
             f.cmbAddress.SelectedIndex = 0
             f.tabMacro.SelectedIndex = 1
             f.cmbCommand.SelectedIndex = 1
-            Fire("cmdRunMacro_Click")
+            Fire(f, "cmdRunMacro_Click")
             Assert.True(Dev(GetDeviceNum("Flag")).Device_On)
             f.tabMacro.SelectedIndex = 3
             f.txtMacro.Text = "flag off"
-            Fire("cmdRunMacro_Click")
+            Fire(f, "cmdRunMacro_Click")
             Assert.False(Dev(GetDeviceNum("Flag")).Device_On)
         End Sub)
         Assert.Contains("ran", LogText())
@@ -484,7 +473,7 @@ Public Class DeviceAndMacroTests
                 TimeMacro(0, m, 0) = "print ""midnight macro"""
                 TimeMacro(0, 1, 2) = "print ""every minute"""
                 TimeMacro(0, Enumerable.Range(2, 58).First(Function(i) (720 + m) Mod i <> 0), 2) = "print ""not now"""
-                Fire("tmrTimer_Tick")
+                Fire(f, "tmrTimer_Tick")
                 Assert.Contains("noon macro", f.rtbEvent.Text)
                 Assert.Contains("every minute", f.rtbEvent.Text)
                 Assert.DoesNotContain("midnight macro", f.rtbEvent.Text)
@@ -510,10 +499,10 @@ Public Class DeviceAndMacroTests
                 Dev(2).Pulsing = True
                 TimeMacro(0, 0, 2) = "print ""ten seconds"""
                 Dim pulse As Boolean = Now.Second Mod 4 < 2
-                Fire("tmrSeconds_Tick")
+                Fire(f, "tmrSeconds_Tick")
                 Assert.Equal({True, pulse}, {Dev(1).Device_On, Dev(2).Device_On})
                 Assert.Contains("ten seconds", f.rtbEvent.Text)
-                Fire("tmrSeconds_Tick")
+                Fire(f, "tmrSeconds_Tick")
                 Assert.Equal({False, False}, {Dev(1).Device_On, Dev(2).Device_On})
             Finally
                 Fresh()

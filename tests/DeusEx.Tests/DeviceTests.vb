@@ -26,7 +26,7 @@ Public Class DeviceTests
         modem.BeginOutputReadLine()
         Await(Function() Heard("COM4 ->"))
         OnUI(Sub()
-                 saved = {NumDevices, Dev.Clone(), DevMacro.Clone(), f.cmbAddress.Items.Cast(Of Object).ToArray(), f.cmbName.Items.Cast(Of Object).ToArray(), f.rtbEvent.Rtf, Field("Controller").GetValue(f)}
+                 saved = SaveState(f)
                  NumDevices = 0
                  f.cmbAddress.Items.Clear()
                  f.cmbName.Items.Clear()
@@ -54,12 +54,7 @@ Public Class DeviceTests
                  Dim w800 As Rs232 = Field("W800RF_CommPort").GetValue(f)
                  If w800.IsOpen Then w800.Close()
                  f.tmrReadCommPort.Enabled = False
-                 NumDevices = saved(0) : Dev = saved(1) : DevMacro = saved(2)
-                 f.cmbAddress.Items.Clear() : f.cmbAddress.Items.AddRange(saved(3))
-                 f.cmbName.Items.Clear() : f.cmbName.Items.AddRange(saved(4))
-                 f.SortDevices()
-                 f.rtbEvent.Rtf = saved(5)
-                 Field("Controller").SetValue(f, saved(6))
+                 RestoreState(f, saved)
              End Sub)
         modem.Kill()
     End Sub

@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Reflection
 
 Public Class HackTests
 
@@ -37,10 +36,6 @@ Public Class HackTests
         Assert.False(LoggedIn)
     End Sub
 
-    Private Shared Sub Invoke(ByVal target As Object, ByVal name As String, ByVal args As EventArgs)
-        target.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, New Object() {target, args})
-    End Sub
-
     ''' <summary>Runs drive on the next modal T the program shows, and ends it if drive did not.</summary>
     Private Sub Drive(Of T As Form)(ByVal drive As Action(Of T))
         OnUI(Sub()
@@ -64,7 +59,7 @@ Public Class HackTests
 
     Private Sub Keys(ByVal p As frmPassword, ByVal text As String)
         For Each c As Char In text
-            Invoke(p, "txtAnswer_KeyPress", New KeyPressEventArgs(c))
+            Fire(p, "txtAnswer_KeyPress", New KeyPressEventArgs(c))
         Next
     End Sub
 
@@ -78,7 +73,7 @@ Public Class HackTests
         Drive(Of T)(Sub(c)
                         typing(c)
                         For i As Integer = 0 To CObj(c).prgTime.Maximum
-                            Invoke(c, "tmrSeconds_Tick", EventArgs.Empty)
+                            Fire(c, "tmrSeconds_Tick", EventArgs.Empty)
                         Next
                         closed = Not c.Visible
                     End Sub)
@@ -92,7 +87,7 @@ Public Class HackTests
     Private Sub Access(ByVal h As frmHack, ByVal name As String)
         OnUI(Sub()
                  h.lstNodes.SelectedIndex = h.lstNodes.FindStringExact(name)
-                 Invoke(h, "lstNodes_DoubleClick", EventArgs.Empty)
+                 Fire(h, "lstNodes_DoubleClick", EventArgs.Empty)
              End Sub)
     End Sub
 
@@ -120,7 +115,7 @@ Public Class HackTests
                  Raise(admin, "Activated", EventArgs.Empty) ' as the window manager does
                  admin.lstNodes.SelectedIndex = admin.lstNodes.FindStringExact("gate")
                  admin.btnTestActivate.PerformClick()
-                 Invoke(admin, "cmdSaveNodes_Click", EventArgs.Empty)
+                 Fire(admin, "cmdSaveNodes_Click", EventArgs.Empty)
                  admin.Close()
              End Sub)
         Assert.Contains("Node G1 Activate: startup on", LogText())
@@ -195,7 +190,7 @@ Public Class HackTests
                  DeusEx.My.MyProject.Forms.frmZAP.Hide()
                  level = (h.lblSecurity.Text = "Security Level 2")
                  Main().ParseMacro("security 5", "Test: ")
-                 Invoke(h, "SecurityTimer_Tick", EventArgs.Empty)
+                 Fire(h, "SecurityTimer_Tick", EventArgs.Empty)
                  shown = h.lblSecurity.Text
              End Sub)
         Assert.True(zap)

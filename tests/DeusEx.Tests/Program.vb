@@ -72,15 +72,34 @@ Module Program
         Return f
     End Function
 
+    ''' <summary>What the other tests find in place (devices, macros, lists, log, controller), for RestoreState.</summary>
+    Function SaveState(ByVal f As Form1) As Object()
+        Return {NumDevices, Dev.Clone(), DevMacro.Clone(), f.cmbAddress.Items.Cast(Of Object).ToArray(), f.cmbName.Items.Cast(Of Object).ToArray(), f.rtbEvent.Rtf, Field("Controller").GetValue(f)}
+    End Function
+
+    Sub RestoreState(ByVal f As Form1, ByVal saved As Object())
+        NumDevices = saved(0) : Dev = saved(1) : DevMacro = saved(2)
+        f.cmbAddress.Items.Clear() : f.cmbAddress.Items.AddRange(saved(3))
+        f.cmbName.Items.Clear() : f.cmbName.Items.AddRange(saved(4))
+        f.SortDevices()
+        f.rtbEvent.Rtf = saved(5)
+        Field("Controller").SetValue(f, saved(6))
+    End Sub
+
     ''' <summary>Reads or sets one of Form1's private fields, as a user's action would leave it.</summary>
     Function Field(ByVal name As String) As FieldInfo
         Return GetType(Form1).GetField(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance)
     End Function
 
-    ''' <summary>Calls one of Form1's private handlers with empty event arguments.</summary>
+    ''' <summary>Calls a handler of one of the program's windows, the window as sender, on this thread.</summary>
+    Sub Fire(ByVal target As Object, ByVal name As String, Optional ByVal e As Object = Nothing)
+        target.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(target, New Object() {target, If(e, EventArgs.Empty)})
+    End Sub
+
+    ''' <summary>Calls one of the main window's private handlers on the UI thread, with empty event arguments by default.</summary>
     Sub Handler(ByVal name As String, Optional ByVal args As EventArgs = Nothing)
         Dim f As Form1 = Main()
-        OnUI(Sub() GetType(Form1).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(f, New Object() {f, If(args, EventArgs.Empty)}))
+        OnUI(Sub() Fire(f, name, args))
     End Sub
 
     ''' <summary>Raises a control's own event (Leave, KeyDown, Activated...) as the user's action or the window manager raises it.</summary>
