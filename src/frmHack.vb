@@ -77,6 +77,7 @@ Friend Class frmHack
 	''' </summary>
 	Public Sub SecurityEvent()
 		frmZAP.Show()
+		frmZAP.Activate()
 	End Sub
 	
 	''' <summary>
@@ -96,6 +97,7 @@ Friend Class frmHack
 	
 	Private Sub cmdAdmin_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdAdmin.Click
 		frmHackAdmin.Show()
+		frmHackAdmin.Activate()
 	End Sub
 	
 	''' <summary>
