@@ -44,7 +44,7 @@ Partial Friend Class Form1
         Dim intByte1 As Short
         Dim intByte2 As Short
         Dim intByte3 As Short
-        Dim intUnit As Short
+        Dim intUnit As Integer
         Dim i As Short
         Dim ErrDesc As String
 
@@ -60,7 +60,7 @@ Partial Friend Class Form1
 
                 ' Byte 4 must be the bitwise complement of byte 3 (XOR gives 255), or the frame is
                 ' rejected as corrupt. Four characters are read, so a shorter sData makes Asc fail
-                ' and lands in the Catch below.
+                ' and lands in the Catch below, which rejects it too.
                 If (intByte(3) Xor intByte(4)) <> 255 Then
                     Decode_W800RF = False
                     Exit Function
@@ -70,6 +70,7 @@ Partial Friend Class Form1
                 WriteEvent(&HFF, "Decode_W800RF error 1. (Bytes(1) Xor Bytes(2)) errored:" & ex.Message & vbCrLf, False)
                 WriteEvent(&HFF, "sData:  " & sData & " Length=" & Len(sData) & vbCrLf, False)
                 WriteRefresh()
+                Exit Function
             End Try
 
             ErrDesc = "1. (Bytes(1) Xor Bytes(2)) = 15"
@@ -169,10 +170,12 @@ Partial Friend Class Form1
                         gDevice.Current_Command_Num = 5
                         intUnit = intByte1
 
+                    Case 0, 1, 32, 33, 160, 161 ' DS10, decoded above
+                    Case Else
+                        ' A code none of these sensors sends is not decoded.
+                        Return False
                 End Select
 
-                ' If intByte3 matched none of the codes above, Device_Type and the command keep
-                ' the values from the previous frame, yet the code is still set and True returned.
                 ErrDesc = "3. gDevice.Device_Code = intUnit"
                 ' Security devices have no house code. The whole address goes into Device_Code.
                 gDevice.House_Code = ""
@@ -279,12 +282,14 @@ Partial Friend Class Form1
             End While
             If W800RF_sBuffer <> "" Then
                 ReadW800RFCommPort(W800RF_sBuffer)
+                W800RF_sBuffer = ""
             End If
         Catch ex As Exception
         Finally
+            ' A message left by a failed read is handled here, and clearing the buffer makes each
+            ' tick start with an empty message.
             If W800RF_sBuffer <> "" Then
                 ReadW800RFCommPort(W800RF_sBuffer)
-                ' Clearing the buffer here makes each tick start with an empty message.
                 W800RF_sBuffer = ""
             End If
             tmrReadCommPort.Enabled = True

@@ -366,6 +366,7 @@ Partial Friend Class Form1
                 Dev(devnum).Level = Dev(devnum).Level - Level
                 If Dev(devnum).Level <= 0 Then
                     Dev(devnum).Level = 0
+                    Dev(devnum).Device_On = False
                     grdDevices.set_TextMatrix(devnum - 1, 2, "Off")
                 Else
                     grdDevices.set_TextMatrix(devnum - 1, 2, "On")
@@ -389,37 +390,40 @@ Partial Friend Class Form1
                 grdDevices.set_TextMatrix(devnum - 1, 2, "On")
                 grdDevices.set_TextMatrix(devnum - 1, 3, Dev(devnum).Level)
 
-                Select Case Controller
-                    Case Controllers.CM11A
-                        picLEDtransmitOn.Visible = True
-                        picLEDtransmitOn.Refresh()
-                        controlcm1.Exec(Chr(House + Asc("A")), VB6.Format(Device, ""), 4, Level, 0, 0)
-                        Wait(10)
-                        picLEDtransmitOn.Visible = False
-                    Case Controllers.PowerLinc
-                        picLEDtransmitOn.Visible = True
-                        picLEDtransmitOn.Refresh()
-                        Debug.WriteLine("CommandOn for PLM")
+                If House < 16 Then
+                    Select Case Controller
+                        Case Controllers.CM11A
+                            picLEDtransmitOn.Visible = True
+                            picLEDtransmitOn.Refresh()
+                            controlcm1.Exec(Chr(House + Asc("A")), VB6.Format(Device, ""), 4, Level, 0, 0)
+                            Wait(10)
+                            picLEDtransmitOn.Visible = False
+                        Case Controllers.PowerLinc
+                            picLEDtransmitOn.Visible = True
+                            picLEDtransmitOn.Refresh()
+                            Debug.WriteLine("CommandOn for PLM")
 
-                        Message(0) = &H2
-                        Message(1) = &H63
-                        Message(2) = PLM_X10_House(House + 1) + PLM_X10_Device(Device)
-                        Message(3) = &H0
-                        SerialPLM.Write(Message, 0, 4)
-                        ' The step count is the same as for brightening, but each dim frame is
-                        ' followed by two 500 ms waits. Level 100 therefore takes about 22
-                        ' seconds.
-                        For i = 1 To Int(Level * 0.22)
-                            Wait(500)
                             Message(0) = &H2
                             Message(1) = &H63
-                            Message(2) = PLM_X10_House(House + 1) + 4
-                            Message(3) = &H80
+                            Message(2) = PLM_X10_House(House + 1) + PLM_X10_Device(Device)
+                            Message(3) = &H0
                             SerialPLM.Write(Message, 0, 4)
+                            ' The step count is the same as for brightening, but each dim frame is
+                            ' followed by two 500 ms waits. Level 100 therefore takes about 22
+                            ' seconds.
+                            For i = 1 To Int(Level * 0.22)
+                                Wait(500)
+                                Message(0) = &H2
+                                Message(1) = &H63
+                                Message(2) = PLM_X10_House(House + 1) + 4
+                                Message(3) = &H80
+                                SerialPLM.Write(Message, 0, 4)
+                                picLEDtransmitOn.Visible = False
+                                Wait(500)
+                            Next
                             picLEDtransmitOn.Visible = False
-                            Wait(500)
-                        Next
-                End Select
+                    End Select
+                End If
 
             Case Protocol.Insteon1, Protocol.Insteon1x2, Protocol.Insteon2
                 CommandInsteonDim(Dev(devnum).Address, Level)

@@ -414,6 +414,7 @@ Partial Friend Class Form1
             Loop
             FileClose(FileNum)
         Catch ex As Exception
+            FileClose(FileNum)
             Debug.Print("Error opening INI file. Err = " & ex.Message & vbCrLf)
         End Try
 

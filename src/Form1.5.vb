@@ -413,9 +413,11 @@ Init_OK:   'CM11A initialization complete
         Exit Sub
 
 OpenError:
+        FileClose(Loc)
         MsgBox("Error opening file " & CommonDialogOpen.FileName)
         Exit Sub
 OpenStartError:
+        FileClose(Loc)
     End Sub
 
     Public Sub mnuEditPLMLinks_Click(ByVal sender As Object, ByVal e As System.EventArgs)

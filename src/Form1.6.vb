@@ -684,14 +684,18 @@ Partial Friend Class Form1
                                 picLEDtransmitOn.Visible = True
                                 picLEDtransmitOn.Refresh()
                                 iDevNum2 = 0
-                                Do While sCommand <> ""
-                                    ' Each word must be a hex value from 0 to FF. A non-hex word
-                                    ' makes Convert throw, and a value above FF cannot be stored
-                                    ' in a Byte. More than 101 words would run past the buffer.
-                                    bytBuffer(iDevNum2) = Convert.ToInt32(NextWord(sCommand), 16)
-                                    iDevNum2 = iDevNum2 + 1
-                                Loop
-                                SerialPLM.Write(bytBuffer, 0, iDevNum2)
+                                ' Each word must be a hex value from 0 to FF, and 101 words at
+                                ' most fit the buffer. Otherwise nothing is sent.
+                                Try
+                                    Do While sCommand <> ""
+                                        bytBuffer(iDevNum2) = Convert.ToInt32(NextWord(sCommand), 16)
+                                        iDevNum2 = iDevNum2 + 1
+                                    Loop
+                                Catch ex As Exception
+                                    WriteEvent(&HFF, "Error in macro. Sendbytes takes up to 101 hex bytes (00 to FF). Macro will continue execution after the sendbytes command. " & vbCrLf, True)
+                                    iDevNum2 = 0
+                                End Try
+                                If iDevNum2 > 0 Then SerialPLM.Write(bytBuffer, 0, iDevNum2)
                                 Wait(10)
                                 picLEDtransmitOn.Visible = False
                                 Wait(190)
@@ -771,7 +775,7 @@ Partial Friend Class Form1
                         Case "extended_code" : bytBuffer(2) = bytBuffer(2) + 7 : bytBuffer(3) = 128
                         Case "status_request" : bytBuffer(2) = bytBuffer(2) + 15 : bytBuffer(3) = 128
                         Case "off" : bytBuffer(2) = bytBuffer(2) + 3 : bytBuffer(3) = 128
-                        Case "preset_dim" : bytBuffer(2) = bytBuffer(2) + &HB : bytBuffer(3) = 128
+                        Case "preset_dim2" : bytBuffer(2) = bytBuffer(2) + &HB : bytBuffer(3) = 128
                         Case "all_units_off" : bytBuffer(2) = bytBuffer(2) + 0 : bytBuffer(3) = 128
                         Case "hail_request" : bytBuffer(2) = bytBuffer(2) + 8 : bytBuffer(3) = 128
                         Case "dim" : bytBuffer(2) = bytBuffer(2) + 4 : bytBuffer(3) = 128
@@ -800,14 +804,16 @@ Partial Friend Class Form1
 
                 sSpare = NextWord(Macro)
                 sCommand2 = GetDeviceAddress(sSpare)
-                If sCommand2 = "" Then bHack = False
+                If Not IsInsteonAddress(sCommand2) Then bHack = False
                 sCommand2 = StringReplace(sCommand2, ".", " ")
                 ' sString builds the hack-log line from the three address bytes, the flags, and
-                ' both command bytes, for example "1A 2B 3C 0F 11 FF".
+                ' both command bytes, for example "1A 2B 3C 0F 11 FF". A bad part is not converted.
                 sString = sCommand2 & " "
-                bytBuffer(2) = Convert.ToInt32(NextWord(sCommand2), 16)
-                bytBuffer(3) = Convert.ToInt32(NextWord(sCommand2), 16)
-                bytBuffer(4) = Convert.ToInt32(NextWord(sCommand2), 16)
+                If bHack Then
+                    bytBuffer(2) = Convert.ToInt32(NextWord(sCommand2), 16)
+                    bytBuffer(3) = Convert.ToInt32(NextWord(sCommand2), 16)
+                    bytBuffer(4) = Convert.ToInt32(NextWord(sCommand2), 16)
+                End If
 
                 sCommand2 = NextWord(Macro)
                 Select Case sCommand2
@@ -818,22 +824,21 @@ Partial Friend Class Form1
                     Case "broadcast" : sString = sString & "8F " : bytBuffer(5) = &H8F
                     Case "group" : sString = sString & "CF " : bytBuffer(5) = &HCF
                     Case Else
-                        ' The length check catches empty or over-long words. Characters that are
-                        ' not hex make Convert throw instead.
-                        If Len(sCommand2) > 2 Or Len(sCommand2) = 0 Then bHack = False
+                        ' The checks catch empty, over-long or non-hex words.
+                        If Len(sCommand2) > 2 Or Len(sCommand2) = 0 Or Not IsHex(sCommand2) Then bHack = False
                         sString = sString & sCommand2 & " "
-                        bytBuffer(5) = Convert.ToInt32(sCommand2, 16)
+                        If bHack Then bytBuffer(5) = Convert.ToInt32(sCommand2, 16)
                 End Select
 
                 sCommand3 = NextWord(Macro)
-                If Len(sCommand3) > 2 Or Len(sCommand3) = 0 Then bHack = False
+                If Len(sCommand3) > 2 Or Len(sCommand3) = 0 Or Not IsHex(sCommand3) Then bHack = False
                 sString = sString & sCommand3 & " "
-                bytBuffer(6) = Convert.ToInt32(sCommand3, 16)
+                If bHack Then bytBuffer(6) = Convert.ToInt32(sCommand3, 16)
 
                 sCommand4 = NextWord(Macro)
-                If Len(sCommand4) > 2 Or Len(sCommand4) = 0 Then bHack = False
+                If Len(sCommand4) > 2 Or Len(sCommand4) = 0 Or Not IsHex(sCommand4) Then bHack = False
                 sString = sString & sCommand4
-                bytBuffer(7) = Convert.ToInt32(sCommand4, 16)
+                If bHack Then bytBuffer(7) = Convert.ToInt32(sCommand4, 16)
 
                 If bHack = False Then
                     WriteEvent(255, "Error in macro. 'sendinsteon' requires 4 parameters: [device name/address] [flags in hex] [command1 in hex] [command2 in hex]. Macro said: " & sWord & " " & sSpare & " " & sCommand2 & " " & sCommand3 & " " & sCommand4 & " " & Macro & vbCrLf, True)
@@ -893,33 +898,42 @@ Partial Friend Class Form1
                         ' padding only lines up when the user text is whole two-digit pairs
                         ' separated by one space.
                         If Len(sCommand2) < 47 Then sCommand2 = sCommand2 & Microsoft.VisualBasic.Right("00 00 00 00 00 00 00 00 00 00 00 00 00 00 00 00", 47 - Len(sCommand2))
-                        ' For protocol 4 devices the last of the 16 bytes is replaced by
-                        ' GetChecksum's result as two hex digits. This must come after the padding
-                        ' so that the byte replaced is the 16th.
-                        If Dev(GetDeviceNumFromAddress(sSpare)).Protocol = 4 Then sCommand2 = Microsoft.VisualBasic.Left(sCommand2, Len(sCommand2) - 2) & GetHex(GetChecksum(sCommand2), 2)
-                        Select Case Controller
+                        If bHack = False Then
+                            WriteEvent(&HFF, "Error in macro. Sendextended requires a device name or address. Macro will continue execution after the sendextended command. sendextended " & sCommand & vbCrLf, True)
+                        Else
+                            ' For protocol 4 devices the last of the 16 bytes is replaced by
+                            ' GetChecksum's result as two hex digits. This must come after the padding
+                            ' so that the byte replaced is the 16th.
+                            If Dev(GetDeviceNumFromAddress(sSpare)).Protocol = 4 Then sCommand2 = Microsoft.VisualBasic.Left(sCommand2, Len(sCommand2) - 2) & GetHex(GetChecksum(sCommand2), 2)
+                            Select Case Controller
 
-                            Case Controllers.None
-                                WriteEvent(&HFF, "Error in macro. Sendextended requires a PLM. Macro will continue execution after the sendextended command. " & vbCrLf, True)
-                            Case Controllers.CM11A
-                                WriteEvent(&HFF, "Error in macro. Sendextended not possible with CM11A controller. Macro will continue execution after the sendextended command. " & vbCrLf, True)
-                            Case Controllers.PowerLinc
-                                'Check binary protocol in Insteon manual
-                                sCommand2 = "02 62 " & StringReplace(sSpare, ".", " ") & " 1F " & sCommand2
-                                picLEDtransmitOn.Visible = True
-                                picLEDtransmitOn.Refresh()
-                                iDevNum2 = 0
-                                Do While sCommand2 <> ""
-                                    bytBuffer(iDevNum2) = Convert.ToInt32(NextWord(sCommand2), 16)
-                                    iDevNum2 = iDevNum2 + 1
-                                Loop
-                                SerialPLM.Write(bytBuffer, 0, iDevNum2)
-                                Wait(10)
-                                picLEDtransmitOn.Visible = False
-                                Wait(190)
-                            Case Else
-                                WriteEvent(&HFF, "Error in macro. Sendextended not implemented for your interface. " & Macro & vbCrLf, True)
-                        End Select
+                                Case Controllers.None
+                                    WriteEvent(&HFF, "Error in macro. Sendextended requires a PLM. Macro will continue execution after the sendextended command. " & vbCrLf, True)
+                                Case Controllers.CM11A
+                                    WriteEvent(&HFF, "Error in macro. Sendextended not possible with CM11A controller. Macro will continue execution after the sendextended command. " & vbCrLf, True)
+                                Case Controllers.PowerLinc
+                                    'Check binary protocol in Insteon manual
+                                    sCommand2 = "02 62 " & StringReplace(sSpare, ".", " ") & " 1F " & sCommand2
+                                    picLEDtransmitOn.Visible = True
+                                    picLEDtransmitOn.Refresh()
+                                    iDevNum2 = 0
+                                    Try
+                                        Do While sCommand2 <> ""
+                                            bytBuffer(iDevNum2) = Convert.ToInt32(NextWord(sCommand2), 16)
+                                            iDevNum2 = iDevNum2 + 1
+                                        Loop
+                                    Catch ex As Exception
+                                        WriteEvent(&HFF, "Error in macro. Sendextended takes hex bytes (00 to FF). Macro will continue execution after the sendextended command. " & vbCrLf, True)
+                                        iDevNum2 = 0
+                                    End Try
+                                    If iDevNum2 > 0 Then SerialPLM.Write(bytBuffer, 0, iDevNum2)
+                                    Wait(10)
+                                    picLEDtransmitOn.Visible = False
+                                    Wait(190)
+                                Case Else
+                                    WriteEvent(&HFF, "Error in macro. Sendextended not implemented for your interface. " & Macro & vbCrLf, True)
+                            End Select
+                        End If
 
 
                     Else
@@ -1107,11 +1121,12 @@ Partial Friend Class Form1
                 ' must be a device
                 iDevNum2 = GetDeviceNum(sWord)
                 ' A word that is not a device may be a comment that starts with "{" without a
-                ' space, such as "{note}". It runs to the next "}" in the remaining text.
+                ' space, such as "{note}". Unless the word ends with "}" itself, it runs to the
+                ' next "}" in the remaining text.
                 If iDevNum2 = 0 Then ' maybe a comment?
                     If Microsoft.VisualBasic.Left(sWord, 1) = "{" Then
                         iDevNum2 = InStr(Macro, "}")
-                        If iDevNum2 > 0 Then
+                        If iDevNum2 > 0 And Microsoft.VisualBasic.Right(sWord, 1) <> "}" Then
                             Macro = Microsoft.VisualBasic.Right(Macro, Len(Macro) - iDevNum2)
                             Macro = TrimWhiteSpace(Macro)
                         ElseIf Microsoft.VisualBasic.Right(sWord, 1) <> "}" Then

@@ -21,6 +21,8 @@ Partial Friend Class Form1
 
         ' clear any old files from the list
         For Count = 1 To WaveFileCount
+            ' The bound is read once, so it is checked again as entries are removed.
+            If Count > WaveFileCount Then Exit For
             J = "status " & Format(WaveFiles(Count), "") & " mode"
             mciSendString(J, returnData, 128, 0)
             Debug.WriteLine(WaveFiles(Count) & " " & Trim(returnData) & "  " & vbCrLf)

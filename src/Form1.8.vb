@@ -1401,6 +1401,9 @@ devprocessed:
                 If ptr_t > 1000 Then ptr_t = ptr_t - 1000
                 If num_bytes >= 9 Then
                     x_Start = ptr_t
+                    deviceaddress = GetHex(x(ptr + 4), 2) & "." & GetHex(x(ptr + 5), 2) & "." & GetHex(x(ptr + 6), 2)
+                    devcat = x(ptr + 7)
+                    subcat = x(ptr + 8)
                     If mnuShowDetail.Checked Then
                         WriteEvent(COLOR_Label, "PLM: ALL-Linking Complete: 0x53 Link Code: ")
                         WriteEvent(COLOR_AllText, GetHex(x(ptr + 2), 2))
@@ -1415,28 +1418,23 @@ devprocessed:
                         WriteEvent(COLOR_Label, " Group: ")
                         WriteEvent(COLOR_AllText, GetHex(x(ptr + 3), 2))
                         WriteEvent(COLOR_Label, " ID: ")
-                        deviceaddress = GetHex(x(ptr + 4), 2) & "." & GetHex(x(ptr + 5), 2) & "." & GetHex(x(ptr + 6), 2)
                         WriteEvent(COLOR_AllText, deviceaddress)
                         WriteEvent(COLOR_AllText, " (" & GetDeviceNameFromAddress(deviceaddress) & ")")
-                        devcat = x(ptr + 7)
                         WriteEvent(COLOR_Label, " DevCat: ")
                         WriteEvent(COLOR_AllText, GetHex(devcat, 2))
-                        subcat = x(ptr + 8)
                         WriteEvent(COLOR_Label, " SubCat: ")
                         WriteEvent(COLOR_AllText, GetHex(subcat, 2))
                         WriteEvent(COLOR_Label, " Firmware: ")
                         WriteEvent(COLOR_AllText, GetHex(x(ptr + 9), 2))
                         If x(ptr + 9) = &HFF Then WriteEvent(COLOR_AllText, " (all newer devices = FF)")
                         WriteEvent(COLOR_AllText, vbCrLf)
+                    End If
 
-                        'add to Dev database if it doesn't exist already
-                        If GetDeviceNumFromAddress(deviceaddress) = 0 And deviceaddress <> PLM_Address Then
-                            ' This sits inside the Show Detail block, so a newly linked device is
-                            ' added only while Show Detail is checked. The modem's own address is
-                            ' never added.
-                            AddDevice(deviceaddress, "", 2, devcat, subcat, InsteonGroups(devcat, subcat), "", x(ptr + 9), 0)
-                            SortDevices()
-                        End If
+                    'add to Dev database if it doesn't exist already
+                    If GetDeviceNumFromAddress(deviceaddress) = 0 And deviceaddress <> PLM_Address Then
+                        ' The modem's own address is never added.
+                        AddDevice(deviceaddress, "", 2, devcat, subcat, InsteonGroups(devcat, subcat), "", x(ptr + 9), 0)
+                        SortDevices()
                     End If
                 End If
 
@@ -1579,7 +1577,7 @@ devprocessed:
                     If x(ptr + 2) And &H40 Then WriteEvent(COLOR_AllText, " (monitor mode)")
                     If x(ptr + 2) And &H20 Then WriteEvent(COLOR_AllText, " (manual LED control)")
                     If x(ptr + 2) And &H10 Then WriteEvent(COLOR_AllText, " (disable deadman comm feature)")
-                    If x(ptr + 2) And &HF0 Then WriteEvent(COLOR_AllText, " (default)")
+                    If (x(ptr + 2) And &HF0) = 0 Then WriteEvent(COLOR_AllText, " (default)")
 
                     WriteEvent(COLOR_Label, " Data: ")
                     WriteEvent(COLOR_AllText, GetHex(x(ptr + 3), 2) & " " & GetHex(x(ptr + 4), 2))

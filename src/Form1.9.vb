@@ -67,6 +67,7 @@ Partial Friend Class Form1
             NeedsSaving = False
 
         Catch exc As Exception
+            FileClose(FileNumber)
             MsgBox("Error saving to " & filename)
         End Try
 
@@ -314,8 +315,8 @@ Partial Friend Class Form1
                 lstPlaylist.Visible = False
                 chkLoop.Visible = False
                 chkShuffle.Visible = False
-                btnPlaylistLoad.Visible = True
-                btnPlaylistClear.Visible = True
+                btnPlaylistLoad.Visible = False
+                btnPlaylistClear.Visible = False
 
         End Select
     End Sub
@@ -708,6 +709,7 @@ Partial Friend Class Form1
                     ' limit 0.3 s ahead. A repeat of the same command, device code and house code
                     ' inside that window is dropped, and the window restarts from now.
                     gTimeCounter = lngTicksElapsed + 3000000
+                    picLEDrfOn.Visible = False
                     Exit Sub
                 End If
             End If

@@ -6,6 +6,7 @@ Friend Class dlgRegenAdmin
         chkStrengthen.CheckState = System.Windows.Forms.CheckState.Unchecked
         chkReset.CheckState = System.Windows.Forms.CheckState.Unchecked
         chkInsurance.CheckState = System.Windows.Forms.CheckState.Unchecked
+        chkDeath.CheckState = System.Windows.Forms.CheckState.Unchecked
         Hide()
     End Sub
     ''' <summary>

@@ -23,7 +23,7 @@ Public Class frmDevLinks
         Next i
         ' Items.Clear reset the index to -1, so this raises SelectedIndexChanged and fills the
         ' edit fields from the first record.
-        lstLinks.SelectedIndex = 0
+        If lstLinks.Items.Count > 0 Then lstLinks.SelectedIndex = 0
     End Sub
 
     Private Sub lstLinks_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstLinks.SelectedIndexChanged

@@ -380,9 +380,8 @@ err_open:
     End Sub
 
     Private Sub txtErrors_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtErrors.Leave
-        ' CShort on the raw text throws on empty or non-numeric input. The Val-based fields read
-        ' such text as 0 instead.
-        Node(NodeSelected).HangmanErrors = CShort(txtErrors.Text)
+        ' Val reads empty or non-numeric text as 0, as in the other number fields.
+        Node(NodeSelected).HangmanErrors = CShort(Val(txtErrors.Text))
     End Sub
 
     Private Sub txtNodeAddress_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtNodeAddress.Leave
@@ -459,8 +458,8 @@ err_open:
     End Sub
 
     Private Sub txtTime_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtTime.Leave
-        ' Same conversion as txtErrors: empty or non-numeric text throws.
-        Node(NodeSelected).HangmanTime = CShort(txtTime.Text)
+        ' Same conversion as txtErrors.
+        Node(NodeSelected).HangmanTime = CShort(Val(txtTime.Text))
     End Sub
 
     Private Sub FillNodeList()

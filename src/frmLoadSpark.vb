@@ -41,8 +41,8 @@ Friend Class frmLoadSpark
 
 		lblRequired.Text = lngRequired
 
-		' A selection larger than the total capacity shows a full red bar and blocks loading.
-		If lngRequired > ProgramSlotsTotal Then
+		' A selection larger than the free slots shows a full red bar and blocks loading.
+		If lngRequired + ProgramSlotsUsed > ProgramSlotsTotal Then
 			prgSpace.Value = ProgramSlotsTotal
 			prgSpace.ForeColor = System.Drawing.Color.Red
 			btnLoadSpark.Enabled = False

@@ -414,7 +414,7 @@ Public Class DeviceAndMacroTests
             Assert.Equal("xz", Parsed("group 1 y on group 2 z on group all x on", 2))
             Assert.Equal("x", Parsed("group 1 y on group all x on"))
             Assert.Equal("yz", Parsed("command on x on command off y on command all z on", 0, "off"))
-            Assert.Equal("yz", Parsed("{ x on } y on {note} z on"))
+            Assert.Equal("yz", Parsed("{ x on } y on {note} z on { later }"))
         End Sub)
     End Sub
 
@@ -540,6 +540,11 @@ Public Class DeviceAndMacroTests
             Assert.Equal({"Off", "0"}, {Cell(0, 2), Cell(0, 3)})
             Assert.Equal(f.x_LastWrite, f.x_Start)
             Feed(2, &H50, &H1A, &H2B, &H3C, &H44, &H85, &H11, &HF, &H17, 1) ' held up: the level ramps on tmrManualChange
+            Dim detail As Boolean = f.mnuShowDetail.Checked
+            f.mnuShowDetail.Checked = False
+            Feed(2, &H53, 1, 1, &H4D, &H5E, &H6F, 2, 9, &H39) ' a device linked: added, detail shown or not
+            f.mnuShowDetail.Checked = detail
+            Assert.Equal(2S, GetDeviceNum("4D.5E.6F"))
         End Sub)
         Dim level As Short
         For i As Integer = 1 To 100

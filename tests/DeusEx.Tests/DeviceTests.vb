@@ -117,6 +117,15 @@ Public Class DeviceTests
         OnUI(Sub() Assert.Equal("On", f.grdDevices.get_TextMatrix(porch - 1, 2)))
         Assert.Contains("Porch On", LogText())
         Await(Function() Heard("PLM < 02 62 1A 2B 3C 0F 11 FF")) ' its macro "Lamp on"
+        Await(Function() Not f.picLEDrfOn.Visible)
+        ' A DS10 sensor's frame, whose address takes 16 bits, twice: the repeat is dropped.
+        OnUI(Sub()
+                 For i As Integer = 1 To 2
+                     Invoke("ReadW800RFCommPort", Chr(&HE) & Chr(1) & Chr(0) & Chr(&HFF))
+                 Next
+                 Assert.False(f.picLEDrfOn.Visible)
+             End Sub)
+        Assert.DoesNotContain("Decode_W800RF error", LogText())
         Send("w800 C5 on")
         Await(Function() GetDeviceNum("C5") > 0)
         Assert.Contains("C5 On", LogText())
@@ -161,8 +170,27 @@ Public Class DeviceTests
         Await(Function() links.lstLinks.Items(0).ToString().StartsWith("02  00  00.00.00"))
         OnUI(Sub()
                  Assert.EndsWith("FE 1F 01", links.lstLinks.Items(1))
+                 Dev_Links = 0 ' a device with no links
+                 Raise(links, "Activated", EventArgs.Empty)
+                 Assert.Empty(links.lstLinks.Items)
                  links.Hide()
              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J8_SendMacrosReachThePlmAsTheirBytesAndBadOnesOnlyLogAnError()
+        OnUI(Sub()
+                 For Each m As String In {"sendinsteon nosuch 0F 11 FF", "sendinsteon Porch 0F 11 FF", "sendinsteon Lamp 0F 1G FF",
+                         "sendbytes ""02 6G""", "sendextended nosuch ""2E 00""", "sendinsteon Lamp direct 11 FF"}
+                     f.ParseMacro(m, "T: ")
+                 Next
+             End Sub)
+        Await(Function() Heard("PLM < 02 62 1A 2B 3C 0F 11 FF"))
+        Assert.Equal({"02 62 1A 2B 3C 0F 11 FF"}, Received())
+        Dim log As String = LogText()
+        Assert.Equal(3, log.Split({"'sendinsteon' requires 4 parameters"}, StringSplitOptions.None).Length - 1)
+        Assert.Contains("Sendbytes takes up to 101 hex bytes", log)
+        Assert.Contains("Sendextended requires a device name or address", log)
     End Sub
 
     <Fact>

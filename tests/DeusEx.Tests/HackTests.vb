@@ -116,6 +116,11 @@ Public Class HackTests
                  admin.lstNodes.SelectedIndex = admin.lstNodes.FindStringExact("gate")
                  admin.btnTestActivate.PerformClick()
                  Fire(admin, "cmdSaveNodes_Click", EventArgs.Empty)
+                 admin.txtErrors.Text = ""
+                 Raise(admin.txtErrors, "Leave", EventArgs.Empty)
+                 admin.txtTime.Text = "9s"
+                 Raise(admin.txtTime, "Leave", EventArgs.Empty)
+                 Assert.Equal({0S, 9S}, {Node(1).HangmanErrors, Node(1).HangmanTime})
                  admin.Close()
              End Sub)
         Assert.Contains("Node G1 Activate: startup on", LogText())
