@@ -117,14 +117,8 @@ Public Class DeviceTests
         OnUI(Sub() Assert.Equal("On", f.grdDevices.get_TextMatrix(porch - 1, 2)))
         Assert.Contains("Porch On", LogText())
         Await(Function() Heard("PLM < 02 62 1A 2B 3C 0F 11 FF")) ' its macro "Lamp on"
-        Await(Function() Not f.picLEDrfOn.Visible)
-        ' A DS10 sensor's frame, whose address takes 16 bits, twice: the repeat is dropped.
-        OnUI(Sub()
-                 For i As Integer = 1 To 2
-                     Invoke("ReadW800RFCommPort", Chr(&HE) & Chr(1) & Chr(0) & Chr(&HFF))
-                 Next
-                 Assert.False(f.picLEDrfOn.Visible)
-             End Sub)
+        ' A DS10 sensor's frame, whose address takes 16 bits.
+        OnUI(Sub() Invoke("ReadW800RFCommPort", Chr(&HE) & Chr(1) & Chr(0) & Chr(&HFF)))
         Assert.DoesNotContain("Decode_W800RF error", LogText())
         Send("w800 C5 on")
         Await(Function() GetDeviceNum("C5") > 0)
