@@ -2,8 +2,9 @@ Imports System.IO
 Imports System.Threading
 
 ''' <summary>
-''' J2-J9 through Form1's handlers, the macro language, sorting, the CM11A stand-in and the PLM
-''' receive ring. Each test starts from an empty device list (Fresh) with no controller.
+''' Opening and saving, the device list, commands, macro editing and running, and timers through
+''' Form1's handlers, the macro language, sorting, the CM11A stand-in and the PLM receive ring.
+''' Each test starts from an empty device list (Fresh) with no controller.
 ''' </summary>
 Public Class DeviceAndMacroTests
     Implements IDisposable
@@ -84,7 +85,7 @@ Public Class DeviceAndMacroTests
     End Sub
 
     <Fact>
-    Public Sub J2_OpenReplacesTheDevicesWithTheOldNameFormatOrTheInsteonSection()
+    Public Sub OpenReplacesTheDevicesWithTheOldNameFormatOrTheInsteonSection()
         OpenText("old.dev", "`Name`,0,4,`Lamp`|`Macro`,0,4,0,`print ''lamp on''`|`Name`,16,0,`Flag`|`TIME`|`TimeMacro`,0,30,1,`print ''noon''`|`EOF`|")
         OnUI(Sub()
             Assert.Equal({2, 2, 2}, {NumDevices, f.grdDevices.Rows, f.cmbAddress.Items.Count})
@@ -131,7 +132,7 @@ Public Class DeviceAndMacroTests
     End Function
 
     <Fact>
-    Public Sub J3_SaveAsWritesAFileThatOpenReadsBackTheSame()
+    Public Sub SaveAsWritesAFileThatOpenReadsBackTheSame()
         Dim before As String = Nothing
         Dim file As String = Path.Combine(DataFolder(), "saved.dev")
         IO.File.Delete(file)
@@ -159,7 +160,7 @@ Public Class DeviceAndMacroTests
     End Sub
 
     <Fact>
-    Public Sub J4_TypedAddressesAreAddedNamedPickedAndDeleted()
+    Public Sub TypedAddressesAreAddedNamedPickedAndDeleted()
         OnUI(Sub()
             Fresh()
             For Each entry As String() In {"a10 Ten", "a5 Five", "1a.2b.3c Hall", "zone Zone"}.Select(Function(e) e.Split(" "c))
@@ -215,7 +216,7 @@ Public Class DeviceAndMacroTests
     End Sub
 
     <Fact>
-    Public Sub J5_ClearMacrosKeepsNamesAndClearAllDropsNamesAfterOK()
+    Public Sub ClearMacrosKeepsNamesAndClearAllDropsNamesAfterOK()
         OnUI(Sub()
             Fresh()
             f.AddDevice("A1", "Porch", 1, 255, 255, 0, "X10", 0, 0)
@@ -239,7 +240,7 @@ Public Class DeviceAndMacroTests
     End Sub
 
     <Fact>
-    Public Sub J6_X10CommandsGoThroughTheCM11AAndVirtualDevicesOnlyChangeState()
+    Public Sub X10CommandsGoThroughTheCM11AAndVirtualDevicesOnlyChangeState()
         OnUI(Sub()
             Fresh()
             f.AddDevice("B3", "Lamp", 1, 255, 255, 0, "X10", 0, 0)
@@ -297,7 +298,7 @@ Public Class DeviceAndMacroTests
     End Sub
 
     <Fact>
-    Public Sub J7_EditedMacrosAreStoredWhereTheTabSaysAndMarkedUnsaved()
+    Public Sub EditedMacrosAreStoredWhereTheTabSaysAndMarkedUnsaved()
         Dim n As Short
         OnUI(Sub()
             Fresh()
@@ -358,7 +359,7 @@ Public Class DeviceAndMacroTests
     End Sub
 
     <Fact>
-    Public Sub J8_RunMacroRunsTheDeviceTabsMacroAndTheImmediateText()
+    Public Sub RunMacroRunsTheDeviceTabsMacroAndTheImmediateText()
         OnUI(Sub()
             Fresh()
             Virtuals("Gate", "Flag")
@@ -455,7 +456,7 @@ Public Class DeviceAndMacroTests
     End Sub
 
     <Fact>
-    Public Sub J9_TimeMacrosRunAtTheirMinuteNoonBeingHour0PMAndIntervalsWhenTheyDivide()
+    Public Sub TimeMacrosRunAtTheirMinuteNoonBeingHour0PMAndIntervalsWhenTheyDivide()
         Dim tz As String = Environment.GetEnvironmentVariable("TZ")
         Do While Date.UtcNow.Second > 55
             Thread.Sleep(500)
@@ -487,7 +488,7 @@ Public Class DeviceAndMacroTests
     End Sub
 
     <Fact>
-    Public Sub J9_SecondsTimerTogglesFlashingAndPulsingDevicesAndRunsTheTenSecondInterval()
+    Public Sub SecondsTimerTogglesFlashingAndPulsingDevicesAndRunsTheTenSecondInterval()
         Do Until Now.Second Mod 10 = 0 And Now.Millisecond < 700
             Thread.Sleep(50)
         Loop

@@ -2,8 +2,8 @@ Imports System.IO
 Imports System.Reflection
 
 ''' <summary>
-''' The jobs that go through the serial ports (J6 through the PLM, J10-J13, J16), with the PLM and
-''' W800RF stand-in (stubs/modem) on COM3 and COM4 of the data folder: each test starts one, opens
+''' Commands to the PLM, the PLM and X10 receivers, device queries, PLM links and sounds, with the
+''' PLM and W800RF stand-in (stubs/modem) on COM3 and COM4 of the data folder: each test starts one, opens
 ''' the PLM port as the INI's PLM line does and reads what the stand-in received.
 ''' </summary>
 Public Class DeviceTests
@@ -60,7 +60,7 @@ Public Class DeviceTests
     End Sub
 
     <Fact>
-    Public Sub J6_InsteonAndX10CommandsReachThePlmAsTheirBytes()
+    Public Sub InsteonAndX10CommandsReachThePlmAsTheirBytes()
         Dim lamp As Short = GetDeviceNum("Lamp")
         ' X10 codes by house as Form1_Load sets them (Module1Tests change them).
         Array.Copy(New Byte() {0, &H60, &HE0, &H20, &HA0, &H10, &H90, &H50, &HD0, &H70, &HF0, &H30, &HB0, &H0, &H80, &H40, &HC0}, PLM_X10_House, 17)
@@ -88,7 +88,7 @@ Public Class DeviceTests
     End Sub
 
     <Fact>
-    Public Sub J10_ImInfoMakesThePlmTheControllerAndDeviceMessagesUpdateAndRunMacros()
+    Public Sub ImInfoMakesThePlmTheControllerAndDeviceMessagesUpdateAndRunMacros()
         Assert.Contains("SmartHome PLM connected at 44.85.11", LogText())
         OnUI(Sub() Assert.True(f.mnuEditPLMLinks.Enabled))
         Dim lamp As Short = GetDeviceNum("Lamp")
@@ -105,7 +105,7 @@ Public Class DeviceTests
     End Sub
 
     <Fact>
-    Public Sub J11_W800rfAndCm11aReportsReachX10Received()
+    Public Sub W800rfAndCm11aReportsReachX10Received()
         OnUI(Sub()
                  Field("W800RF_CommPortNum").SetValue(f, 4S)
                  Invoke("W800RF_Open_Port")
@@ -133,7 +133,7 @@ Public Class DeviceTests
     End Sub
 
     <Fact>
-    Public Sub J12_StatusInfoSettingsAndDeviceLinks()
+    Public Sub StatusInfoSettingsAndDeviceLinks()
         Dim lamp As Short = GetDeviceNum("Lamp")
         OnUI(Sub()
                  f.cmbAddress.SelectedIndex = f.cmbAddress.Items.IndexOf("1A.2B.3C")
@@ -172,7 +172,7 @@ Public Class DeviceTests
     End Sub
 
     <Fact>
-    Public Sub J8_SendMacrosReachThePlmAsTheirBytesAndBadOnesOnlyLogAnError()
+    Public Sub SendMacrosReachThePlmAsTheirBytesAndBadOnesOnlyLogAnError()
         OnUI(Sub()
                  For Each m As String In {"sendinsteon nosuch 0F 11 FF", "sendinsteon Porch 0F 11 FF", "sendinsteon Lamp 0F 1G FF",
                          "sendbytes ""02 6G""", "sendextended nosuch ""2E 00""", "sendinsteon Lamp direct 11 FF"}
@@ -188,7 +188,7 @@ Public Class DeviceTests
     End Sub
 
     <Fact>
-    Public Sub J13_EditPlmLinksListsUpdatesAndDeletesTheModemsRecords()
+    Public Sub EditPlmLinksListsUpdatesAndDeletesTheModemsRecords()
         Dim links As frmPLMLinks = LinksWindow(Of frmPLMLinks)(Sub() f.mnuEditPLMLinks.PerformClick(), 6)
         OnUI(Sub()
                  Assert.Equal("E2  00  2B.3C.4D (Fan)  02 09 39", links.lstLinks.Items(2))
@@ -210,7 +210,7 @@ Public Class DeviceTests
     End Sub
 
     <Fact>
-    Public Sub J16_DeviceEventsAndPlayPlayTheirSoundThroughMci()
+    Public Sub DeviceEventsAndPlayPlayTheirSoundThroughMci()
         Directory.CreateDirectory(Path.Combine(DataFolder(), "Sounds"))
         File.WriteAllBytes(Path.Combine(DataFolder(), "Sounds", "Lamp.wav"), New Byte() {})
         OnUI(Sub() f.mnuSound.Checked = True)

@@ -57,7 +57,7 @@ Public Class HackTests
              End Sub)
     End Sub
 
-    Private Sub Keys(ByVal p As frmPassword, ByVal text As String)
+    Private Sub TypeKeys(ByVal p As frmPassword, ByVal text As String)
         For Each c As Char In text
             Fire(p, "txtAnswer_KeyPress", New KeyPressEventArgs(c))
         Next
@@ -104,7 +104,7 @@ Public Class HackTests
     End Function
 
     <Fact>
-    Public Sub J19_HackMenuOpensTheTerminalWhoseAdminWindowSavesTheNodesItReadsBack()
+    Public Sub HackMenuOpensTheTerminalWhoseAdminWindowSavesTheNodesItReadsBack()
         Directory.CreateDirectory(Path.Combine(DataFolder(), "Hacking"))
         Dim h As frmHack = Terminal()
         Dim saved() As NodeInfo = CType(Node.Clone(), NodeInfo())
@@ -146,7 +146,7 @@ Public Class HackTests
         Dim blank As String = ""
         Drive(Of frmPassword)(Sub(p)
                                   blank = p.lblPassword.Text
-                                  Keys(p, "xab1")
+                                  TypeKeys(p, "xab1")
                               End Sub)
         Access(h, "gate")
         Assert.Equal("---", blank)
@@ -156,7 +156,7 @@ Public Class HackTests
         Assert.Contains("gate-opened", LogText())
         Assert.Equal("gate,vault", Listed(h))
 
-        TimeOut(Of frmPassword)(h, 1, Sub(p) Keys(p, "a"))
+        TimeOut(Of frmPassword)(h, 1, Sub(p) TypeKeys(p, "a"))
         Assert.Equal("gate", Listed(h))
         CloseTerminal()
     End Sub

@@ -1,7 +1,7 @@
 Public Class MainWindowTests
 
     <Fact>
-    Public Sub J1_StartReadsTheIniLoadsTheMacroFileAndRunsStartup()
+    Public Sub StartReadsTheIniLoadsTheMacroFileAndRunsStartup()
         Main()
         ' A window of its own, started as the program starts its main window, so what other tests
         ' changed since the program started does not count.

@@ -24,7 +24,7 @@ Public Class MenuTests
     End Sub
 
     <Fact>
-    Public Sub J14_ConfigurationAppliesOptionsAndRewritesTheIni()
+    Public Sub ConfigurationAppliesOptionsAndRewritesTheIni()
         Dim f As Form1 = Main()
         Dim g As Form1 = Nothing
         Dim height, heightBack, comBack As Integer
@@ -127,7 +127,7 @@ Public Class MenuTests
     End Sub
 
     <Fact>
-    Public Sub J15_LogToolsDoWhatTheirHandlersSay()
+    Public Sub LogToolsDoWhatTheirHandlersSay()
         Dim f As Form1 = Main()
         ' The devices and the log are put back afterwards, for the start-up test.
         Dim keep() As DeviceData = DirectCast(Dev.Clone(), DeviceData()), keepNum As Short = NumDevices
@@ -223,7 +223,7 @@ Public Class MenuTests
     End Function
 
     <Fact>
-    Public Sub J17_AudioTabBuildsShowsAndClearsThePlaylist()
+    Public Sub AudioTabBuildsShowsAndClearsThePlaylist()
         Dim f As Form1 = Main()
         Dim m3u As String = Path.Combine(DataFolder(), "party.m3u")
         File.WriteAllText(m3u, "#EXTM3U" & vbCrLf & "one.mp3" & vbCrLf & "two.mp3" & vbCrLf)
@@ -301,7 +301,7 @@ Public Class MenuTests
     End Sub
 
     <Fact>
-    Public Sub J18_InitializeAndClearTheCM11A()
+    Public Sub InitializeAndClearTheCM11A()
         Dim f As Form1 = Main()
         OnUI(Sub()
                  Field("Controller").SetValue(f, 0S)
@@ -319,7 +319,7 @@ Public Class MenuTests
     End Sub
 
     <Fact>
-    Public Sub J20_RegenMenuOpensTheRegenWindow()
+    Public Sub RegenMenuOpensTheRegenWindow()
         Main()
         Dim open As Boolean
         Handler("mnuRegen_Click")
@@ -341,7 +341,7 @@ Public Class MenuTests
     End Function
 
     <Fact>
-    Public Sub J21_AboutBoxExitClosesTheOtherWindowsAndClosingSavesWhenAskedTo()
+    Public Sub AboutBoxExitClosesTheOtherWindowsAndClosingSavesWhenAskedTo()
         Dim f As Form1 = Main()
         driver = Answer("OK")
         Handler("mnuAbout_Click")
