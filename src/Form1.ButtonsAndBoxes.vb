@@ -61,7 +61,7 @@ Partial Friend Class Form1
 			picLEDtransmitOn.Visible = True
 			picLEDtransmitOn.Refresh()
 			s = Replace(cmbAddress.Text, ".", " ")
-			cmd(0) = &H2
+			cmd(0) = STX
 			cmd(1) = &H62 'Insteon Send address with ACK message
 			cmd(2) = Convert.ToInt32(NextWord(s), 16)
 			cmd(3) = Convert.ToInt32(NextWord(s), 16)
@@ -81,7 +81,6 @@ Partial Friend Class Form1
 		
 		CommonDialogOpen.ShowReadOnly = False
 		CommonDialogOpen.RestoreDirectory = True
-		'UPGRADE_WARNING: Filter has a new behavior. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="2EED02CB-5C0E-4DC1-AE94-4FAA3A30F51A"'
 		CommonDialogOpen.Filter = "Playlists (*.wpl;*.m3u)|*.wpl;*.m3u|Music (*.mp3)|*.mp3|All Files (*.*)|*.*"
 		CommonDialogOpen.FilterIndex = 1
 		CommonDialogOpen.Multiselect = True
@@ -200,7 +199,6 @@ Partial Friend Class Form1
 			txtMacro.Text = DevMacro(Addr, cmbCommand.SelectedIndex)
 		End If
 		
-		'UPGRADE_WARNING: Couldn't resolve default property of object Dev().Name. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 		Dim tmpIndex As Short = cmbName.FindStringExact(Dev(Addr).Name)
 		
 		If tmpIndex >= 0 Then
@@ -448,7 +446,6 @@ Partial Friend Class Form1
 			
 			Addr = grdDevices.Row + 1
 			
-			'UPGRADE_WARNING: Couldn't resolve default property of object Dev().Name. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 			Dev(Addr).Name = cmbName.Text
 			grdDevices.set_TextMatrix(Addr - 1, 1, cmbName.Text)
 			lblName.Text = cmbName.Text
@@ -458,9 +455,7 @@ Partial Friend Class Form1
 			' reselected.
 			cmbName.Items.Clear()
 			For i = 1 To NumDevices
-				'UPGRADE_WARNING: Couldn't resolve default property of object Dev().Name. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 				If Dev(i).Name <> "" Then
-					'UPGRADE_WARNING: Couldn't resolve default property of object Dev().Name. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 					cmbName.Items.Add(Dev(i).Name)
 				End If
 			Next 
@@ -551,7 +546,7 @@ Partial Friend Class Form1
 						' Dots become spaces so the three hex fields of the address can be read
 						' one by one into bytes 2 to 4.
 						PLMcmd = Replace(cmbAddress.Text, ".", " ")
-						cmd(0) = &H2
+						cmd(0) = STX
 						cmd(1) = &H62 'Insteon Send address with ACK message
 						cmd(2) = Convert.ToInt32(NextWord(PLMcmd), 16)
 						cmd(3) = Convert.ToInt32(NextWord(PLMcmd), 16)
@@ -576,7 +571,7 @@ Partial Friend Class Form1
 						picLEDtransmitOn.Visible = True
 						picLEDtransmitOn.Refresh()
 						PLMcmd = Replace(cmbAddress.Text, ".", " ")
-						cmd(0) = &H2
+						cmd(0) = STX
 						cmd(1) = &H62 'Insteon Send address with ACK message
 						cmd(2) = Convert.ToInt32(NextWord(PLMcmd), 16)
 						cmd(3) = Convert.ToInt32(NextWord(PLMcmd), 16)
@@ -596,7 +591,7 @@ Partial Friend Class Form1
 						picLEDtransmitOn.Visible = True
 						picLEDtransmitOn.Refresh()
 						PLMcmd = Replace(cmbAddress.Text, ".", " ")
-						cmd(0) = &H2
+						cmd(0) = STX
 						cmd(1) = &H62 'Insteon Send address with ACK message
 						cmd(2) = Convert.ToInt32(NextWord(PLMcmd), 16)
 						cmd(3) = Convert.ToInt32(NextWord(PLMcmd), 16)
@@ -637,21 +632,14 @@ Partial Friend Class Form1
 						Case Controllers.CM11A
 							picLEDtransmitOn.Visible = True
 							picLEDtransmitOn.Refresh()
-							Dim House_Renamed As String
-							'UPGRADE_WARNING: Couldn't resolve default property of object Format(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-							Dim Unit As String
-							
 							' X10HouseNum counts from 0, so 0 becomes house letter "A".
-							House_Renamed = Chr(X10HouseNum(Dev(Addr).Address) + Asc("A"))
-							Unit = VB6.Format((X10DeviceNum(Dev(Addr).Address)))
-							
-							controlcm1.Exec(House_Renamed, Unit, CommandNum)
+							controlcm1.Exec(Chr(X10HouseNum(Dev(Addr).Address) + Asc("A")), VB6.Format(X10DeviceNum(Dev(Addr).Address)), CommandNum)
 							Wait(10)
 							picLEDtransmitOn.Visible = False
 						Case Controllers.PowerLinc
 							picLEDtransmitOn.Visible = True
 							picLEDtransmitOn.Refresh()
-							cmd(0) = &H2
+							cmd(0) = STX
 							cmd(1) = &H63 'X10
 							' X10 through the modem takes two frames: first house plus unit code
 							' with flag &H00, then house plus command code with flag &H80. The
@@ -660,7 +648,7 @@ Partial Friend Class Form1
 							cmd(3) = &H0
 							SerialPLM.Write(cmd, 0, 4)
 							Wait(500) 'Wait for PLM to transmit unit code
-							cmd(0) = &H2
+							cmd(0) = STX
 							cmd(1) = &H63 'X10
 							cmd(2) = PLM_X10_House(X10HouseNum(Dev(Addr).Address) + 1) + CommandNum
 							cmd(3) = &H80

@@ -207,13 +207,13 @@ Partial Friend Class Form1
                             ' and unit with flag 0x00, and the second carries house and command
                             ' code with flag 0x80. Command 2 is On; Off, Dim and Bright use 3, 4
                             ' and 5 in the methods below.
-                            Message(0) = &H2
+                            Message(0) = STX
                             Message(1) = &H63
                             Message(2) = PLM_X10_House(House + 1) + PLM_X10_Device(Device)
                             Message(3) = &H0
                             SerialPLM.Write(Message, 0, 4)
                             Wait(500)
-                            Message(0) = &H2
+                            Message(0) = STX
                             Message(1) = &H63
                             Message(2) = PLM_X10_House(House + 1) + 2
                             Message(3) = &H80
@@ -262,13 +262,13 @@ Partial Friend Class Form1
                             picLEDtransmitOn.Refresh()
                             Debug.WriteLine("CommandOff for PLM")
 
-                            Message(0) = &H2
+                            Message(0) = STX
                             Message(1) = &H63
                             Message(2) = PLM_X10_House(House + 1) + PLM_X10_Device(Device)
                             Message(3) = &H0
                             SerialPLM.Write(Message, 0, 4)
                             Wait(500)
-                            Message(0) = &H2
+                            Message(0) = STX
                             Message(1) = &H63
                             Message(2) = PLM_X10_House(House + 1) + 3
                             Message(3) = &H80
@@ -328,7 +328,7 @@ Partial Friend Class Form1
                             picLEDtransmitOn.Refresh()
                             Debug.WriteLine("CommandOn for PLM")
 
-                            Message(0) = &H2
+                            Message(0) = STX
                             Message(1) = &H63
                             Message(2) = PLM_X10_House(House + 1) + PLM_X10_Device(Device)
                             Message(3) = &H0
@@ -339,7 +339,7 @@ Partial Friend Class Form1
                             ' takes about 11 seconds.
                             For i = 1 To Int(Level * 0.22)
                                 Wait(500)
-                                Message(0) = &H2
+                                Message(0) = STX
                                 Message(1) = &H63
                                 Message(2) = PLM_X10_House(House + 1) + 5
                                 Message(3) = &H80
@@ -403,7 +403,7 @@ Partial Friend Class Form1
                             picLEDtransmitOn.Refresh()
                             Debug.WriteLine("CommandOn for PLM")
 
-                            Message(0) = &H2
+                            Message(0) = STX
                             Message(1) = &H63
                             Message(2) = PLM_X10_House(House + 1) + PLM_X10_Device(Device)
                             Message(3) = &H0
@@ -413,7 +413,7 @@ Partial Friend Class Form1
                             ' seconds.
                             For i = 1 To Int(Level * 0.22)
                                 Wait(500)
-                                Message(0) = &H2
+                                Message(0) = STX
                                 Message(1) = &H63
                                 Message(2) = PLM_X10_House(House + 1) + 4
                                 Message(3) = &H80
@@ -452,7 +452,7 @@ Partial Friend Class Form1
 
                 ' This is an Insteon direct message: 0x02 0x62, three address bytes, flags 0x0F,
                 ' then command 0x11 for On (0x12 for fast On) with 0xFF as the full level.
-                Message(0) = &H2 : Message(1) = &H62
+                Message(0) = STX : Message(1) = &H62
                 s = Replace(Address, ".", " ")
                 Message(2) = Convert.ToInt32(NextWord(s), 16)
                 Message(3) = Convert.ToInt32(NextWord(s), 16)
@@ -487,7 +487,7 @@ Partial Friend Class Form1
                 picLEDtransmitOn.Visible = True
                 picLEDtransmitOn.Refresh()
                 ' Off uses 0x13 (0x14 for fast Off) with a level byte of 0.
-                Message(0) = &H2 : Message(1) = &H62
+                Message(0) = STX : Message(1) = &H62
                 s = Replace(Address, ".", " ")
                 Message(2) = Convert.ToInt32(NextWord(s), 16)
                 Message(3) = Convert.ToInt32(NextWord(s), 16)
@@ -539,7 +539,7 @@ Partial Friend Class Form1
                 picLEDtransmitOn.Visible = True
                 picLEDtransmitOn.Refresh()
 
-                Message(0) = &H2 : Message(1) = &H62
+                Message(0) = STX : Message(1) = &H62
                 s = Replace(Address, ".", " ")
                 Message(2) = Convert.ToInt32(NextWord(s), 16)
                 Message(3) = Convert.ToInt32(NextWord(s), 16)

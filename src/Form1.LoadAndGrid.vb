@@ -35,7 +35,7 @@ Partial Friend Class Form1
             Case 3
                 picLEDtransmitOn.Visible = True
                 picLEDtransmitOn.Refresh()
-                node(0) = &H2
+                node(0) = STX
                 node(1) = &H62
                 t = Replace(Address, ".", " ")
                 ' The address is dotted hex such as "AA.BB.CC", split into three words. A part

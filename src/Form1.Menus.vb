@@ -186,7 +186,7 @@ Partial Friend Class Form1
             ' The command is only sent when the PLM is the active controller. For every other
             ' controller this does nothing.
             Case 3 '3 = PLM
-                Command(0) = &H2 'write start link code...
+                Command(0) = STX 'write start link code...
                 Command(1) = &H69 '69 = for IMEO link
                 ' Only the first two bytes (02 69) are written.
                 SerialPLM.Write(Command, 0, 2)
@@ -232,7 +232,7 @@ Init_OK:   'CM11A initialization complete
 	Private Sub mnuLinkPLM_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLinkPLM.Click
         'Set PLM in link mode
         Dim command(3) As Byte
-        command(0) = &H2
+        command(0) = STX
         command(1) = &H64
         command(2) = &H0
         command(3) = &H1
@@ -244,7 +244,7 @@ Init_OK:   'CM11A initialization complete
 	Private Sub mnuLinkPLMCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLinkPLMCancel.Click
         'Cancel PLM link mode
         Dim command(3) As Byte
-        command(0) = &H2
+        command(0) = STX
         command(1) = &H65
         ' Cancel needs only the two bytes 02 65, although the array holds four.
         SerialPLM.Write(command, 0, 2)

@@ -641,7 +641,7 @@ Partial Friend Class Form1
                             ' An address like "1A.2B.3C" becomes "1A 2B 3C", so NextWord can take
                             ' its three hex bytes in turn.
                             sSpare = Microsoft.VisualBasic.Replace(sCommand, ".", " ")
-                            bytBuffer(0) = &H2
+                            bytBuffer(0) = STX
                             bytBuffer(1) = &H62
                             bytBuffer(2) = Convert.ToInt32(NextWord(sSpare), 16)
                             bytBuffer(3) = Convert.ToInt32(NextWord(sSpare), 16)
@@ -787,7 +787,7 @@ Partial Friend Class Form1
                     If bytBuffer(3) < &HFF Then
                         picLEDtransmitOn.Visible = True
                         picLEDtransmitOn.Refresh()
-                        bytBuffer(0) = &H2
+                        bytBuffer(0) = STX
                         bytBuffer(1) = &H63
                         SerialPLM.Write(bytBuffer, 0, 4)
                         Wait(10)
@@ -862,7 +862,7 @@ Partial Friend Class Form1
                             End If
                             picLEDtransmitOn.Visible = True
                             picLEDtransmitOn.Refresh()
-                            bytBuffer(0) = &H2
+                            bytBuffer(0) = STX
                             bytBuffer(1) = &H62
                             SerialPLM.Write(bytBuffer, 0, 8)
                             Wait(10)
@@ -1060,7 +1060,7 @@ Partial Friend Class Form1
                     Select Case Controller
 
                         Case Controllers.PowerLinc
-                            bytBuffer(0) = &H2
+                            bytBuffer(0) = STX
                             bytBuffer(1) = &H61
                             bytBuffer(2) = Convert.ToInt32(sCommand, 16)
                             picLEDtransmitOn.Visible = True
@@ -1223,7 +1223,7 @@ Partial Friend Class Form1
                                     Case Controllers.PowerLinc
                                         picLEDtransmitOn.Visible = True
                                         picLEDtransmitOn.Refresh()
-                                        bytBuffer(0) = &H2
+                                        bytBuffer(0) = STX
                                         bytBuffer(1) = &H62
                                         sSpare = Microsoft.VisualBasic.Replace(Dev(iDevNum2).Address, ".", " ")
                                         bytBuffer(2) = Convert.ToInt32(NextWord(sSpare), 16)
@@ -1256,7 +1256,7 @@ Partial Friend Class Form1
                                     Case Controllers.PowerLinc
                                         picLEDtransmitOn.Visible = True
                                         picLEDtransmitOn.Refresh()
-                                        bytBuffer(0) = &H2
+                                        bytBuffer(0) = STX
                                         bytBuffer(1) = &H62
                                         sSpare = Microsoft.VisualBasic.Replace(Dev(iDevNum2).Address, ".", " ")
                                         bytBuffer(2) = Convert.ToInt32(NextWord(sSpare), 16)

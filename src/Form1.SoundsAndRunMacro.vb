@@ -180,8 +180,8 @@ RunMacro_error:
                 SerialPLM.PortName = portname
             End If
             If Not SerialPLM.IsOpen Then SerialPLM.Open()
-            writebuff(0) = 2 '&H2
-            writebuff(1) = 96 '&H60
+            writebuff(0) = STX
+            writebuff(1) = &H60 'Get IM info
             SerialPLM.Write(writebuff, 0, 2)
             ' Gives the modem time to reply before the caller goes on.
             Wait(200)

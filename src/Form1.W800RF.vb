@@ -207,8 +207,7 @@ Partial Friend Class Form1
 
                 'Decodes the integer to the correct HouseCode and UnitCode
                 Try
-                    'UPGRADE_WARNING: Couldn't resolve default property of object gHouseCodes(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-                    gDevice.House_Code = gHouseCodes(CInt(Str(intByte1 And &HF)))
+                    gDevice.House_Code = gHouseCodes(intByte1 And &HF)
                     ' Unit index bits: bit 5 of intByte1 becomes value 8, bit 1 of intByte2 value
                     ' 4, bit 4 value 2 and bit 3 value 1. This gives an index from 0 to 15 into
                     ' gUnitCodes.

@@ -63,7 +63,7 @@ Public Class frmDevLinks
         If lstLinks.SelectedIndex < 0 Then Exit Sub
         Try
             'prepare output command
-            T(0) = 2
+            T(0) = STX
             T(1) = Asc("b")
 
             ' Dots become spaces so NextWord can return the three hex bytes in order.
@@ -179,7 +179,7 @@ Public Class frmDevLinks
         If lstLinks.SelectedIndex < 0 Then Exit Sub
         Try
             'prepare output command
-            T(0) = 2
+            T(0) = STX
             T(1) = Asc("b")
 
             Addr = Replace(Dev_Link_Address, ".", " ")

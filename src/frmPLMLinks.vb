@@ -59,7 +59,7 @@ Public Class frmPLMLinks
         Dim devAddr As String
 
         'construct individual Insteon command
-        OutCommand(0) = 2
+        OutCommand(0) = STX
         OutCommand(1) = &H6F
 
         Try
@@ -111,7 +111,7 @@ Public Class frmPLMLinks
 
         'construct individual Insteon command
         Try
-            OutCommand(0) = 2
+            OutCommand(0) = STX
             OutCommand(1) = &H6F
             ' Delete always sends &H80 here, whatever flag is selected.
             OutCommand(2) = &H80
