@@ -460,9 +460,9 @@ Partial Friend Class Form1
                 Message(5) = &HF
 
                 If Fast Then
-                    Message(6) = &H12
+                    Message(6) = CMD_ON_FAST
                 Else
-                    Message(6) = &H11
+                    Message(6) = CMD_ON
                 End If
 
                 Message(7) = &HFF
@@ -495,9 +495,9 @@ Partial Friend Class Form1
                 Message(5) = &HF
 
                 If Fast Then
-                    Message(6) = &H14
+                    Message(6) = CMD_OFF_FAST
                 Else
-                    Message(6) = &H13
+                    Message(6) = CMD_OFF
                 End If
 
                 Message(7) = &H0
@@ -545,7 +545,7 @@ Partial Friend Class Form1
                 Message(3) = Convert.ToInt32(NextWord(s), 16)
                 Message(4) = Convert.ToInt32(NextWord(s), 16)
                 Message(5) = &HF
-                Message(6) = &H11
+                Message(6) = CMD_ON
 
                 Message(7) = Level
 

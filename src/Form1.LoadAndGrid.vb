@@ -28,11 +28,11 @@ Partial Friend Class Form1
         Level = Level * 2.55 ' Covert to Insteon percentage (PLM wants 0=off to 0xff=100%)
         If Level > 255 Then Level = 255
 
-        ' Only controller 3 transmits; any other value leaves without sending anything.
+        ' Only the PowerLinc transmits; any other controller leaves without sending anything.
         Select Case Controller
-            Case 1
+            Case Controllers.CM11A
             Case 2
-            Case 3
+            Case Controllers.PowerLinc
                 picLEDtransmitOn.Visible = True
                 picLEDtransmitOn.Refresh()
                 node(0) = STX
@@ -44,8 +44,7 @@ Partial Friend Class Form1
                 node(3) = Convert.ToInt32(NextWord(t), 16)
                 node(4) = Convert.ToInt32(NextWord(t), 16)
                 node(5) = &HF
-                ' &H11 is the code that the CommandsInsteon table in Form1_Load labels "On".
-                node(6) = &H11
+                node(6) = CMD_ON
                 ' The clamps above keep Level within 0 to 255, so this narrowing to Byte cannot
                 ' overflow.
                 node(7) = Level
@@ -142,7 +141,7 @@ Partial Friend Class Form1
         DataPath = DataPath & "Deus Ex Machina\"
 
         'Important initializations first
-        Controller = 0
+        Controller = Controllers.None
         InsteonControls = False
         NumDevices = 0
         ResetFlag = False

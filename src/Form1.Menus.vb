@@ -8,15 +8,14 @@ Partial Friend Class Form1
     Private Sub mnuConfiguration_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuConfiguration.Click
         'Presets for dialog box
         Select Case Controller
-            Case 0 'No controller
+            Case Controllers.None
                 dlgConfiguration.rbNone.Checked = True
                 dlgConfiguration.numComInterface.Enabled = False
-	            dlgConfiguration.numComInterface.Enabled = False
-            Case 1 'CM11A
+            Case Controllers.CM11A
                 dlgConfiguration.rbCM11A.Checked = True
                 dlgConfiguration.numComInterface.Value = controlcm1.comport
                 dlgConfiguration.numComInterface.Enabled = True
-            Case 3 'PLM
+            Case Controllers.PowerLinc
                 dlgConfiguration.rbPLM.Checked = True
                 ' Takes the digits after "COM": "COM3" gives 3, and "COM12" gives 12.
                 dlgConfiguration.numComInterface.Value = Val(VB.Right(SerialPLM.PortName, Len(SerialPLM.PortName) - 3))
@@ -61,11 +60,11 @@ Partial Friend Class Form1
         End If
         ' The controller is only re-initialised when the selection changes. Picking the already
         ' active controller with a different port number does not reopen it.
-        If dlgConfiguration.rbCM11A.Checked = True And Controller <> 1 Then
+        If dlgConfiguration.rbCM11A.Checked = True And Controller <> Controllers.CM11A Then
             controlcm1.comport = CShort(dlgConfiguration.numComInterface.Value)
             mnuInitializeCM11A_Click(sender, New System.EventArgs())
         End If
-        If dlgConfiguration.rbPLM.Checked = True And Controller <> 3 Then 'If PLM mode selected . . .
+        If dlgConfiguration.rbPLM.Checked = True And Controller <> Controllers.PowerLinc Then
             PLM_OpenPort("COM" & dlgConfiguration.numComInterface.Value)
         End If
         If dlgConfiguration.chkW800RF.Checked = True Then 'W800RF enabled?
@@ -185,7 +184,7 @@ Partial Friend Class Form1
         Select Case Controller
             ' The command is only sent when the PLM is the active controller. For every other
             ' controller this does nothing.
-            Case 3 '3 = PLM
+            Case Controllers.PowerLinc
                 Command(0) = STX 'write start link code...
                 Command(1) = &H69 '69 = for IMEO link
                 ' Only the first two bytes (02 69) are written.
@@ -225,7 +224,7 @@ Partial Friend Class Form1
         Exit Sub
 Init_OK:   'CM11A initialization complete
         mnuInitializeCM11A.Enabled = False
-        Controller = 1
+        Controller = Controllers.CM11A
         WriteEvent(&H80FF80, "CM11A connected and initialized." & vbNewLine, True)
     End Sub
 
@@ -306,9 +305,9 @@ Init_OK:   'CM11A initialization complete
                         ' Builds an address from the stored numbers: a_Type 0, unit 0 gives "A1",
                         ' and a_Type 16, unit 4 gives "Q5". Types 0-15 (A-P) are added as X10
                         ' devices with type 1. Anything higher is added as a Variable with type 0.
-                        AddDevice(Chr(65 + a_Type) & VB6.Format((a_Unit + 1)), a, 0, 255, 255, 0, "Variable", 0, 0)
+                        AddDevice(Chr(65 + a_Type) & VB6.Format((a_Unit + 1)), a, Protocol.None, 255, 255, 0, "Variable", 0, 0)
                     Else 'x10
-                        AddDevice(Chr(65 + a_Type) & VB6.Format((a_Unit + 1)), a, 1, 255, 255, 0, "X10", 0, 0)
+                        AddDevice(Chr(65 + a_Type) & VB6.Format((a_Unit + 1)), a, Protocol.X10, 255, 255, 0, "X10", 0, 0)
                     End If
 
                 Case "Macro"
@@ -338,7 +337,7 @@ Init_OK:   'CM11A initialization complete
                         Input(Loc, a)
                         'Input Name
                         Input(Loc, b_Name)
-                        AddDevice(a, b_Name, 2, 255, 255, 0, "", 0, 0)
+                        AddDevice(a, b_Name, Protocol.Insteon1, 255, 255, 0, "", 0, 0)
                     Case "Device"
                         'Input Address
                         Input(Loc, a)

@@ -142,8 +142,8 @@ Partial Friend Class Form1
                     End If
                     ' Menus are switched only on the first IM Info after another controller was
                     ' active. Later replies are just logged.
-                    If Controller <> 3 Then 'PLM
-                        Controller = 3
+                    If Controller <> Controllers.PowerLinc Then
+                        Controller = Controllers.PowerLinc
                         mnuInitializeCM11A.Enabled = False
                         mnuClearCM11A.Enabled = False
                         WriteEvent(COLOR_STATUS, "SmartHome PLM connected at " & PLM_Address & vbCrLf)
@@ -247,20 +247,20 @@ Partial Friend Class Form1
                                 Select Case cmd2
                                     Case 0
                                         WriteEvent(COLOR_AllText, "i1" & vbCrLf)
-                                        Dev(devcnt).Protocol = 2
+                                        Dev(devcnt).Protocol = Protocol.Insteon1
 
                                     Case 1
                                         WriteEvent(COLOR_AllText, "i2" & vbCrLf)
-                                        Dev(devcnt).Protocol = 3
+                                        Dev(devcnt).Protocol = Protocol.Insteon1x2
 
                                     Case 2
                                         WriteEvent(COLOR_AllText, "i2cs" & vbCrLf)
-                                        Dev(devcnt).Protocol = 4
+                                        Dev(devcnt).Protocol = Protocol.Insteon2
 
                                     Case &HFF
                                         WriteEvent(COLOR_AllText, "no answer (probably i2cs device not linked to the PLM)" & vbCrLf)
                                         'assume this is an i2cs device
-                                        Dev(devcnt).Protocol = 4
+                                        Dev(devcnt).Protocol = Protocol.Insteon2
 
                                     ' Any other cmd2 leaves Protocol unchanged.
                                     Case Else
@@ -1433,7 +1433,7 @@ devprocessed:
                     'add to Dev database if it doesn't exist already
                     If GetDeviceNumFromAddress(deviceaddress) = 0 And deviceaddress <> PLM_Address Then
                         ' The modem's own address is never added.
-                        AddDevice(deviceaddress, "", 2, devcat, subcat, InsteonGroups(devcat, subcat), "", x(ptr + 9), 0)
+                        AddDevice(deviceaddress, "", Protocol.Insteon1, devcat, subcat, InsteonGroups(devcat, subcat), "", x(ptr + 9), 0)
                         SortDevices()
                     End If
                 End If
@@ -1452,7 +1452,7 @@ devprocessed:
                     If GetDeviceNumFromAddress(deviceaddress) = 0 Then
                         ' Unknown devices are added with DevCat and SubCat &HFF and no groups. The
                         ' Set Button and product data paths later fill in any field still at &HFF.
-                        AddDevice(deviceaddress, "", 2, 255, 255, 0, "", 0, 0)
+                        AddDevice(deviceaddress, "", Protocol.Insteon1, 255, 255, 0, "", 0, 0)
                         SortDevices()
                     End If
 

@@ -904,7 +904,7 @@ Partial Friend Class Form1
                             ' For protocol 4 devices the last of the 16 bytes is replaced by
                             ' GetChecksum's result as two hex digits. This must come after the padding
                             ' so that the byte replaced is the 16th.
-                            If Dev(GetDeviceNumFromAddress(sSpare)).Protocol = 4 Then sCommand2 = Microsoft.VisualBasic.Left(sCommand2, Len(sCommand2) - 2) & GetHex(GetChecksum(sCommand2), 2)
+                            If Dev(GetDeviceNumFromAddress(sSpare)).Protocol = Protocol.Insteon2 Then sCommand2 = Microsoft.VisualBasic.Left(sCommand2, Len(sCommand2) - 2) & GetHex(GetChecksum(sCommand2), 2)
                             Select Case Controller
 
                                 Case Controllers.None
@@ -1069,7 +1069,7 @@ Partial Friend Class Form1
                                 Case "on"
                                     ' On and faston send FF as the level byte. Off and fastoff
                                     ' send 0.
-                                    bytBuffer(3) = &H11
+                                    bytBuffer(3) = CMD_ON
                                     bytBuffer(4) = &HFF
                                     SerialPLM.Write(bytBuffer, 0, 5)
                                     WriteNoRefresh()
@@ -1077,7 +1077,7 @@ Partial Friend Class Form1
                                     WriteEvent(&HFFFF, "Scene " & sCommand & " on" & vbCrLf, False)
                                     WriteRefresh()
                                 Case "off"
-                                    bytBuffer(3) = &H13
+                                    bytBuffer(3) = CMD_OFF
                                     bytBuffer(4) = 0
                                     SerialPLM.Write(bytBuffer, 0, 5)
                                     WriteNoRefresh()
@@ -1085,7 +1085,7 @@ Partial Friend Class Form1
                                     WriteEvent(&HFFFF, "Scene " & sCommand & " off" & vbCrLf, False)
                                     WriteRefresh()
                                 Case "faston"
-                                    bytBuffer(3) = &H12
+                                    bytBuffer(3) = CMD_ON_FAST
                                     bytBuffer(4) = &HFF
                                     SerialPLM.Write(bytBuffer, 0, 5)
                                     WriteNoRefresh()
@@ -1093,7 +1093,7 @@ Partial Friend Class Form1
                                     WriteEvent(&HFFFF, "Scene " & sCommand & " faston" & vbCrLf, False)
                                     WriteRefresh()
                                 Case "fastoff"
-                                    bytBuffer(3) = &H14
+                                    bytBuffer(3) = CMD_OFF_FAST
                                     bytBuffer(4) = 0
                                     SerialPLM.Write(bytBuffer, 0, 5)
                                     WriteNoRefresh()
@@ -1182,7 +1182,7 @@ Partial Friend Class Form1
                             End If
                             ' Devices with Protocol 2 or higher take the Insteon fast command.
                             ' Lower protocols get a plain on, with no fast form.
-                            If Dev(iDevNum2).Protocol >= 2 Then
+                            If Dev(iDevNum2).Protocol >= Protocol.Insteon1 Then
                                 CommandInsteonOn(Dev(iDevNum2).Address, True)
                             Else
                                 CommandOn(iDevNum2)
@@ -1198,7 +1198,7 @@ Partial Friend Class Form1
                                 frmHack.WriteHackLog(&HFFFF, sWord & "//" & vbCrLf, 0, False)
                                 frmHack.WriteRefresh()
                             End If
-                            If Dev(iDevNum2).Protocol >= 2 Then
+                            If Dev(iDevNum2).Protocol >= Protocol.Insteon1 Then
                                 CommandInsteonOff(Dev(iDevNum2).Address, True)
                             Else
                                 CommandOff(iDevNum2)
@@ -1216,7 +1216,7 @@ Partial Friend Class Form1
                             End If
                             ' Lower protocols have no ramp, so slowon becomes a plain on. For
                             ' Insteon devices only the PowerLinc controller sends anything.
-                            If Dev(iDevNum2).Protocol < 2 Then
+                            If Dev(iDevNum2).Protocol < Protocol.Insteon1 Then
                                 CommandOn(iDevNum2)
                             Else
                                 Select Case Controller
@@ -1230,7 +1230,7 @@ Partial Friend Class Form1
                                         bytBuffer(3) = Convert.ToInt32(NextWord(sSpare), 16)
                                         bytBuffer(4) = Convert.ToInt32(NextWord(sSpare), 16)
                                         bytBuffer(5) = 15
-                                        bytBuffer(6) = &H2E
+                                        bytBuffer(6) = CMD_ONATRATE
                                         bytBuffer(7) = &HFB
                                         SerialPLM.Write(bytBuffer, 0, 8)
                                         Wait(10)
@@ -1249,7 +1249,7 @@ Partial Friend Class Form1
                                 frmHack.WriteHackLog(&HFFFF, sWord & "/..." & vbCrLf, 0, False)
                                 frmHack.WriteRefresh()
                             End If
-                            If Dev(iDevNum2).Protocol < 2 Then
+                            If Dev(iDevNum2).Protocol < Protocol.Insteon1 Then
                                 CommandOff(iDevNum2)
                             Else
                                 Select Case Controller
@@ -1263,7 +1263,7 @@ Partial Friend Class Form1
                                         bytBuffer(3) = Convert.ToInt32(NextWord(sSpare), 16)
                                         bytBuffer(4) = Convert.ToInt32(NextWord(sSpare), 16)
                                         bytBuffer(5) = 15
-                                        bytBuffer(6) = &H2F
+                                        bytBuffer(6) = CMD_OFFATRATE
                                         bytBuffer(7) = &HB
                                         SerialPLM.Write(bytBuffer, 0, 8)
                                         Wait(10)

@@ -422,13 +422,13 @@ Partial Friend Class Form1
                 If Dev(i).Device_On Then
                     ' Protocol 2 and above is sent by address through the Insteon commands, and
                     ' lower protocols go by device index.
-                    If Dev(i).Protocol >= 2 Then
+                    If Dev(i).Protocol >= Protocol.Insteon1 Then
                         CommandInsteonOff(Dev(i).Address, True)
                     Else
                         CommandOff(i)
                     End If
                 Else
-                    If Dev(i).Protocol >= 2 Then
+                    If Dev(i).Protocol >= Protocol.Insteon1 Then
                         CommandInsteonOn(Dev(i).Address, True)
                     Else
                         CommandOn(i)

@@ -138,13 +138,13 @@ Partial Friend Class Form1
                 Case 0 'on
                     ' Only devices with Protocol 2 or above show the group number in the event
                     ' text.
-                    If Not Dev(DevNum).Protocol < 2 Then
+                    If Not Dev(DevNum).Protocol < Protocol.Insteon1 Then
                         newevent = newevent & " On " & "(" & VB6.Format(group) & "): "
                     Else
                         newevent = newevent & " On: "
                     End If
                 Case 1 'off
-                    If Not Dev(DevNum).Protocol < 2 Then
+                    If Not Dev(DevNum).Protocol < Protocol.Insteon1 Then
                         newevent = newevent & " Off " & "(" & VB6.Format(group) & "): "
                     Else
                         newevent = newevent & " Off: "

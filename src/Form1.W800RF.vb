@@ -316,7 +316,7 @@ Partial Friend Class Form1
         ' the new NumDevices.
         If DevNum = 0 Then
             ' New device detected
-            AddDevice(address, "", 1, 255, 255, 0, "X10", 0, 0)
+            AddDevice(address, "", Protocol.X10, 255, 255, 0, "X10", 0, 0)
 
             DevNum = NumDevices
             ResortDevices = True
@@ -396,8 +396,8 @@ Partial Friend Class Form1
 
         lblType.Text = Dev(Num).DeviceType
 
-        ' Protocols below 2 have no category, firmware or IPK data to show.
-        If Dev(Num).Protocol < 2 Then
+        ' X10 and virtual devices have no category, firmware or IPK data to show.
+        If Dev(Num).Protocol < Protocol.Insteon1 Then
             lblDevInfo.Text = "DevCat: ----  SubCat: ----  Firmware: ----  IPK: (none)"
         Else
 
@@ -423,11 +423,11 @@ Partial Friend Class Form1
                 lblDevInfo.Text = lblDevInfo.Text & "  IPK: (none)"
             End If
             Select Case Dev(Num).Protocol
-                Case 2
+                Case Protocol.Insteon1
                     lblDevInfo.Text = lblDevInfo.Text & "  Engine: i1"
-                Case 3
+                Case Protocol.Insteon1x2
                     lblDevInfo.Text = lblDevInfo.Text & "  Engine: i2"
-                Case 4
+                Case Protocol.Insteon2
                     lblDevInfo.Text = lblDevInfo.Text & "  Engine: i2cs"
             End Select
         End If

@@ -13,7 +13,7 @@ Public Class frmDevLinks
         cmbDevices.Items.Add("00.00.00")
         cmbDevices.Items.Add("PLM")
         For i = 1 To NumDevices
-            If Dev(i).Protocol >= 2 Then
+            If Dev(i).Protocol >= Protocol.Insteon1 Then
                 If Len(Dev(i).Name) > 0 Then
                     cmbDevices.Items.Add(Dev(i).Name)
                 Else
@@ -109,7 +109,7 @@ Public Class frmDevLinks
             T(20) = Convert.ToInt32(txtData3.Text, 16)
 
             'calculate checksum for Insteon extended command
-            If Dev(GetDeviceNumFromAddress(Dev_Link_Address)).Protocol = 4 Then
+            If Dev(GetDeviceNumFromAddress(Dev_Link_Address)).Protocol = Protocol.Insteon2 Then
                 CRC = 0
                 For X = 6 To 20
                     CRC = CRC + T(X)
@@ -145,7 +145,7 @@ Public Class frmDevLinks
             Next X
 
             'calculate checksum for Insteon extended command
-            If Dev(GetDeviceNumFromAddress(Dev_Link_Address)).Protocol = 4 Then
+            If Dev(GetDeviceNumFromAddress(Dev_Link_Address)).Protocol = Protocol.Insteon2 Then
                 ' Recomputed because bytes 9, 12 and 13-20 changed since the first message.
                 CRC = 0
                 For X = 6 To 20
@@ -211,7 +211,7 @@ Public Class frmDevLinks
             T(20) = &H0
 
             'calculate checksum for Insteon extended command
-            If Dev(GetDeviceNumFromAddress(Dev_Link_Address)).Protocol = 4 Then
+            If Dev(GetDeviceNumFromAddress(Dev_Link_Address)).Protocol = Protocol.Insteon2 Then
                 CRC = 0
                 For X = 6 To 20
                     CRC = CRC + T(X)

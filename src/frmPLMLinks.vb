@@ -13,7 +13,7 @@ Public Class frmPLMLinks
 
         cmbDevices.Items.Clear()
         For i = 1 To NumDevices
-            If Dev(i).Protocol >= 2 Then
+            If Dev(i).Protocol >= Protocol.Insteon1 Then
                 If Len(Dev(i).Name) > 0 Then
                     cmbDevices.Items.Add(Dev(i).Name)
                 Else

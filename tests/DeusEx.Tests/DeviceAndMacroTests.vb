@@ -138,9 +138,9 @@ Public Class DeviceAndMacroTests
         IO.File.Delete(file)
         OnUI(Sub()
             Fresh()
-            f.AddDevice("1A.2B.3C", "Hall", 3, 1, 32, 2, "SwitchLinc", &H45, &H123)
-            f.AddDevice("A1", "Porch", 1, 255, 255, 0, "X10", 0, 0)
-            f.AddDevice("FLAG", "Flag", 0, 255, 255, 0, "Variable", 0, 0)
+            f.AddDevice("1A.2B.3C", "Hall", Protocol.Insteon1x2, 1, 32, 2, "SwitchLinc", &H45, &H123)
+            f.AddDevice("A1", "Porch", Protocol.X10, 255, 255, 0, "X10", 0, 0)
+            f.AddDevice("FLAG", "Flag", Protocol.None, 255, 255, 0, "Variable", 0, 0)
             DevMacro(1, 3) = "print ""hi"" { a, b }"
             DevMacro(2, 0) = "Hall on" & vbCrLf & "flag off"
             TimeMacro(0, 30, 1) = "Porch on"
@@ -202,7 +202,7 @@ Public Class DeviceAndMacroTests
         OnUI(Sub()
             Fresh()
             For Each a As String In {"B1 alpha", "A10 beta", "1A.2B.3C Zed", "A5 Alpha"}
-                f.AddDevice(a.Split(" "c)(0), a.Split(" "c)(1), 1, 255, 255, 0, "", 0, 0)
+                f.AddDevice(a.Split(" "c)(0), a.Split(" "c)(1), Protocol.X10, 255, 255, 0, "", 0, 0)
                 DevMacro(NumDevices, 2) = "macro of " & a.Split(" "c)(1)
             Next
             f.mnuSortAddress_Click(f, EventArgs.Empty)
@@ -219,8 +219,8 @@ Public Class DeviceAndMacroTests
     Public Sub ClearMacrosKeepsNamesAndClearAllDropsNamesAfterOK()
         OnUI(Sub()
             Fresh()
-            f.AddDevice("A1", "Porch", 1, 255, 255, 0, "X10", 0, 0)
-            f.AddDevice("B1", "Fan", 1, 255, 255, 0, "X10", 0, 0)
+            f.AddDevice("A1", "Porch", Protocol.X10, 255, 255, 0, "X10", 0, 0)
+            f.AddDevice("B1", "Fan", Protocol.X10, 255, 255, 0, "X10", 0, 0)
             DevMacro(1, 0) = "Fan on"
             DevMacro(2, 3) = "Porch off"
         End Sub)
@@ -243,7 +243,7 @@ Public Class DeviceAndMacroTests
     Public Sub X10CommandsGoThroughTheCM11AAndVirtualDevicesOnlyChangeState()
         OnUI(Sub()
             Fresh()
-            f.AddDevice("B3", "Lamp", 1, 255, 255, 0, "X10", 0, 0)
+            f.AddDevice("B3", "Lamp", Protocol.X10, 255, 255, 0, "X10", 0, 0)
             Virtuals("Flag")
             f.mnuInitializeCM11A_Click(f, EventArgs.Empty)
             Assert.Equal(1S, Field("Controller").GetValue(f))
@@ -302,8 +302,8 @@ Public Class DeviceAndMacroTests
         Dim n As Short
         OnUI(Sub()
             Fresh()
-            f.AddDevice("A1", "Porch", 1, 255, 255, 0, "X10", 0, 0)
-            f.AddDevice("B1", "Fan", 1, 255, 255, 0, "X10", 0, 0)
+            f.AddDevice("A1", "Porch", Protocol.X10, 255, 255, 0, "X10", 0, 0)
+            f.AddDevice("B1", "Fan", Protocol.X10, 255, 255, 0, "X10", 0, 0)
             n = GetDeviceNum("Fan")
             f.cmbAddress.SelectedIndex = f.cmbAddress.Items.IndexOf("B1")
             f.tabMacro.SelectedIndex = 1
@@ -527,7 +527,7 @@ Public Class DeviceAndMacroTests
     Public Sub PlmImInfoSelectsThePlmAndAStandardMessageAcrossTheRingEndUpdatesTheDevice()
         OnUI(Sub()
             Fresh()
-            f.AddDevice("1A.2B.3C", "Hall", 2, 255, 255, 0, "", 0, 0)
+            f.AddDevice("1A.2B.3C", "Hall", Protocol.Insteon1, 255, 255, 0, "", 0, 0)
             f.x_Start = 990
             f.x_LastWrite = 990
             Feed(2, &H60, &H44, &H85, &H11, 3, &H15, &H9B, 6)

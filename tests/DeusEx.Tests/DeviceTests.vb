@@ -30,10 +30,10 @@ Public Class DeviceTests
                  NumDevices = 0
                  f.cmbAddress.Items.Clear()
                  f.cmbName.Items.Clear()
-                 f.AddDevice("1A.2B.3C", "Lamp", 2, 255, 255, 0, "", 0, 0) ' as the PLM's link list adds it
-                 f.AddDevice("2B.3C.4D", "Fan", 4, 2, 9, 1, "ApplianceLinc", &H39, 0)
-                 f.AddDevice("3C.4D.5E", "Hall", 4, 1, 32, 1, "SwitchLinc Dimmer Dual-Band (600W)", &H45, 0)
-                 f.AddDevice("A1", "Porch", 1, 255, 255, 0, "X10", 0, 0)
+                 f.AddDevice("1A.2B.3C", "Lamp", Protocol.Insteon1, 255, 255, 0, "", 0, 0) ' as the PLM's link list adds it
+                 f.AddDevice("2B.3C.4D", "Fan", Protocol.Insteon2, 2, 9, 1, "ApplianceLinc", &H39, 0)
+                 f.AddDevice("3C.4D.5E", "Hall", Protocol.Insteon2, 1, 32, 1, "SwitchLinc Dimmer Dual-Band (600W)", &H45, 0)
+                 f.AddDevice("A1", "Porch", Protocol.X10, 255, 255, 0, "X10", 0, 0)
                  DevMacro(1, 0) = "print ""Lamp went on"""
                  DevMacro(4, 0) = "Lamp on"
                  DevMacro(4, 1) = "print ""Porch went off"""
