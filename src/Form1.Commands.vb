@@ -123,12 +123,12 @@ Partial Friend Class Form1
 
     Private Sub cmdOff_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOff.Click
         CommandOff(GetDeviceNumFromAddress(cmbAddress.Text))
-        WriteEvent(vbYellow, "Sent " & GetDeviceNameFromAddress(cmbAddress.Text) & " Off" & vbCrLf, True)
+        WriteEvent(Yellow, "Sent " & GetDeviceNameFromAddress(cmbAddress.Text) & " Off" & vbCrLf, True)
     End Sub
 
     Private Sub cmdOn_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOn.Click
         CommandOn(GetDeviceNumFromAddress(cmbAddress.Text))
-        WriteEvent(vbYellow, "Sent " & GetDeviceNameFromAddress(cmbAddress.Text) & " On" & vbCrLf, True)
+        WriteEvent(Yellow, "Sent " & GetDeviceNameFromAddress(cmbAddress.Text) & " On" & vbCrLf, True)
     End Sub
 
     Private Sub cmdRunMacro_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdRunMacro.Click

@@ -225,7 +225,7 @@ Partial Friend Class Form1
 Init_OK:   'CM11A initialization complete
         mnuInitializeCM11A.Enabled = False
         Controller = Controllers.CM11A
-        WriteEvent(&H80FF80, "CM11A connected and initialized." & vbNewLine, True)
+        WriteEvent(COLOR_STATUS, "CM11A connected and initialized." & vbNewLine, True)
     End Sub
 
 	Private Sub mnuLinkPLM_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLinkPLM.Click

@@ -607,38 +607,36 @@ Partial Friend Class Form1
     Public Sub WriteNoRefresh()
         ' WM_SETREDRAW 0 stops repainting while text is appended. WriteRefresh must follow to
         ' restore redraw and the saved event mask.
-        SendMessage(rtbEvent.Handle, 11, 0, 0) ' WM_SETREDRAW
+        SendMessage(rtbEvent.Handle, WM_SETREDRAW, 0, 0)
 
         rtbEvent.SuspendLayout()
         ' The mask is kept in one field, so nested WriteNoRefresh calls overwrite it.
-        eventmask = SendMessage(rtbEvent.Handle, 1083, 0, IntPtr.Zero) ' EM_GETEVENTMASK
+        eventmask = SendMessage(rtbEvent.Handle, EM_GETEVENTMASK, 0, IntPtr.Zero)
     End Sub
 
     Public Sub WriteRefresh()
-        SendMessage(rtbEvent.Handle, 11, -1, 0) ' WM_SETREDRAW
+        SendMessage(rtbEvent.Handle, WM_SETREDRAW, -1, 0)
 
         rtbEvent.ResumeLayout()
-        SendMessage(rtbEvent.Handle, 1093, 0, eventmask) ' EM_SETEVENTMASK
+        SendMessage(rtbEvent.Handle, EM_SETEVENTMASK, 0, eventmask)
         rtbEvent.Refresh()
 
 
     End Sub
 
     Private Sub W800RF_Open_Port()
-        Dim X As Exception
-
 
         ' Properly open the port
         If W800RF_CommPortNum < 1 Or W800RF_CommPortNum > 16 Then Exit Sub
 
         Try
             ' 4800 baud, 8 data bits, no parity, 1 stop bit, 4096-byte buffer.
-            W800RF_CommPort.Open((W800RF_CommPortNum), 4800, 8, Rs232.DataParity.Parity_None, Rs232.DataStopBit.StopBit_1, 4096)
+            W800RF_CommPort.Open(W800RF_CommPortNum, 4800, 8, Rs232.DataParity.Parity_None, Rs232.DataStopBit.StopBit_1, 4096)
 
             WriteNoRefresh()
-            WriteEvent(&H80FF80, "COM" & W800RF_CommPortNum & " opened." & vbCrLf)
+            WriteEvent(COLOR_STATUS, "COM" & W800RF_CommPortNum & " opened." & vbCrLf)
             Console.Write("W800RF_Open_Port gave Com opened message.")
-            WriteEvent(&H80FF80, "W800RF found on COM" & W800RF_CommPortNum & vbCrLf)
+            WriteEvent(COLOR_STATUS, "W800RF found on COM" & W800RF_CommPortNum & vbCrLf)
             WriteRefresh()
             Console.Write("W800RF_Open_Port gave W800RF found message.")
 
@@ -647,12 +645,12 @@ Partial Friend Class Form1
             Console.Write("W800RF_Open_Port enabled timer.")
             picLEDrfOff.Visible = True
 
-        Catch X
+        Catch ex As Exception
 
-            Console.Write("W800RF_Open_Port caught exception " & X.Message)
+            Console.Write("W800RF_Open_Port caught exception " & ex.Message)
             WriteNoRefresh()
             WriteEvent(&HFF&, "Can not open COM" & W800RF_CommPortNum & vbCrLf)
-            WriteEvent(&HFF&, X.Message & vbCrLf)
+            WriteEvent(&HFF&, ex.Message & vbCrLf)
             WriteEvent(&HFF&, "No W800RF Detected on COM" & W800RF_CommPortNum & vbCrLf)
             WriteRefresh()
 

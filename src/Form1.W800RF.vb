@@ -325,11 +325,11 @@ Partial Friend Class Form1
         DevName = GetDeviceNameFromAddress(address)
 
         WriteNoRefresh()
-        WriteEvent(&HFF8080, VB6.Format(TimeOfDay, "") & " ", False)
+        WriteEvent(COLOR_CMDTIME, VB6.Format(TimeOfDay) & " ", False)
         ' The hack log gets only devices that have a name.
-        If LoggedIn And Len(Dev(DevNum).Name) > 0 Then frmHack.WriteHackLog(&HFF8080, VB6.Format(TimeOfDay, "") & " ", 0, True)
-        WriteEvent(&H80FF80, DevName & " " & Commands(x10command) & vbCrLf, False)
-        If LoggedIn And Len(Dev(DevNum).Name) > 0 Then frmHack.WriteHackLog(&H80FF80, DevName & " " & HackCommands(x10command) & vbCrLf, 0, True)
+        If LoggedIn And Len(Dev(DevNum).Name) > 0 Then frmHack.WriteHackLog(COLOR_CMDTIME, VB6.Format(TimeOfDay) & " ", 0, True)
+        WriteEvent(COLOR_STATUS, DevName & " " & Commands(x10command) & vbCrLf, False)
+        If LoggedIn And Len(Dev(DevNum).Name) > 0 Then frmHack.WriteHackLog(COLOR_STATUS, DevName & " " & HackCommands(x10command) & vbCrLf, 0, True)
         WriteRefresh()
 
         Select Case x10command

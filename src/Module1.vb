@@ -30,7 +30,6 @@ Module Module1
     Public Const Yellow As Integer = &HFFFF&
     Public Const Blue As Integer = &HFF8080
     Public Const White As Integer = &HFFFFFF
-    Public Const vbYellow As Integer = Yellow
 
     ' colors of the event log (OLE colors, as WriteEvent takes them)
     Public Const COLOR_Label As Integer = &H80FF80 ' field names, green like macro labels
