@@ -146,8 +146,8 @@ Partial Friend Class Form1
         NumDevices = 0
         ResetFlag = False
         Quote = Chr(&H22S)
-        x_LastWrite = 0
-        x_Start = 0
+        RxLastWrite = 0
+        RxStart = 0
 
 
         Set_Codes()

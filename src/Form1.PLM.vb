@@ -6,10 +6,10 @@ Partial Friend Class Form1
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Decodes one modem message from the receive ring x per call. x_Start is the position just
-    ''' before the next unread byte and x_LastWrite is the last byte written, so the two are equal
+    ''' Decodes one modem message from the receive ring RxBuffer per call. RxStart is the position just
+    ''' before the next unread byte and RxLastWrite is the last byte written, so the two are equal
     ''' when nothing waits. Positions above 1000 have 1000 subtracted, so they run 1 to 1000. A
-    ''' message is consumed only once all its bytes are in, by moving x_Start past its last byte.
+    ''' message is consumed only once all its bytes are in, by moving RxStart past its last byte.
     ''' Until then the sub returns and the same STX is parsed again on the next call. Bytes after
     ''' the handled message wait for the next call.
     ''' </summary>
@@ -79,7 +79,7 @@ Partial Friend Class Form1
         Dim x10address As String
         Dim cmd As Byte
 
-        If x_Start = x_LastWrite Then Exit Sub
+        If RxStart = RxLastWrite Then Exit Sub
 
         picLEDon.Visible = True
         picLEDon.Refresh()
@@ -88,25 +88,25 @@ Partial Friend Class Form1
         ' Drops bytes until the next unread byte is STX or the ring is drained. The loop stops
         ' with one byte still unread, so that byte is tested against STX below rather than thrown
         ' away. A non-STX last byte stays in place until more bytes arrive.
-        Do Until (x(x_Start + 1) = STX Or x_Start = x_LastWrite Or x_Start + 1 = x_LastWrite)
-            Debug.WriteLine("PLM unrecognized byte " & GetHex(x(x_Start + 1), 2))
-            x_Start = x_Start + 1
-            If x_Start > 1000 Then x_Start = x_Start - 1000
+        Do Until (RxBuffer(RxStart + 1) = STX Or RxStart = RxLastWrite Or RxStart + 1 = RxLastWrite)
+            Debug.WriteLine("PLM unrecognized byte " & GetHex(RxBuffer(RxStart + 1), 2))
+            RxStart = RxStart + 1
+            If RxStart > 1000 Then RxStart = RxStart - 1000
         Loop
 
         'if there's no STX then this is not a new command or it's not here yet
-        ptr = x_Start + 1
-        If x(ptr) <> STX Then Exit Sub
+        ptr = RxStart + 1
+        If RxBuffer(ptr) <> STX Then Exit Sub
 
         'proceed with next byte being looked at
-        If x_Start <= x_LastWrite Then
+        If RxStart <= RxLastWrite Then
             ' num_bytes counts the bytes after the STX. A message whose last byte sits at ptr + N
-            ' is complete once num_bytes >= N. Example: x_Start 10, ptr 11 and x_LastWrite 21 give
+            ' is complete once num_bytes >= N. Example: RxStart 10, ptr 11 and RxLastWrite 21 give
             ' 10, which is enough for a standard message ending at ptr + 10.
-            num_bytes = x_LastWrite - ptr
+            num_bytes = RxLastWrite - ptr
         Else
-            ' Wrapped case: x_Start 995, ptr 996 and x_LastWrite 6 give 1000 + 6 - 996 = 10.
-            num_bytes = 1000 + x_LastWrite - ptr
+            ' Wrapped case: RxStart 995, ptr 996 and RxLastWrite 6 give 1000 + 6 - 996 = 10.
+            num_bytes = 1000 + RxLastWrite - ptr
         End If
 
         'if there are fewer than two characters available,
@@ -115,8 +115,8 @@ Partial Friend Class Form1
 
         ' The command byte after STX selects the message layout. Case labels mix decimal (80, 81,
         ' 82, 98) and hex: 80 is &H50, 81 is &H51, 82 is &H52 and 98 is &H62. Each case sets ptr_t
-        ' to ptr plus the offset of the message's last byte and wraps it like x_Start.
-        Select Case x(ptr + 1)
+        ' to ptr plus the offset of the message's last byte and wraps it like RxStart.
+        Select Case RxBuffer(ptr + 1)
 
             Case &H60 'IM Info
                 ' The &H60 reply has three ID bytes, DevCat, SubCat, firmware and ACK/NAK, with
@@ -124,21 +124,21 @@ Partial Friend Class Form1
                 ptr_t = ptr + 8
                 If ptr_t > 1000 Then ptr_t = ptr_t - 1000
                 If num_bytes >= 8 Then
-                    x_Start = ptr_t
+                    RxStart = ptr_t
                     WriteEvent(COLOR_Label, "PLM response to Get IM Info: PLM ID: ")
-                    PLM_Address = GetHex(x(ptr + 2), 2) & "." & GetHex(x(ptr + 3), 2) & "." & GetHex(x(ptr + 4), 2)
+                    PLM_Address = GetHex(RxBuffer(ptr + 2), 2) & "." & GetHex(RxBuffer(ptr + 3), 2) & "." & GetHex(RxBuffer(ptr + 4), 2)
                     WriteEvent(COLOR_AllText, PLM_Address)
                     WriteEvent(COLOR_Label, " Device Category: ")
-                    WriteEvent(COLOR_AllText, GetHex(x(ptr + 5), 2))
+                    WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + 5), 2))
                     WriteEvent(COLOR_Label, " Subcategory: ")
-                    WriteEvent(COLOR_AllText, GetHex(x(ptr + 6), 2))
+                    WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + 6), 2))
                     WriteEvent(COLOR_Label, " Firmware: ")
-                    WriteEvent(COLOR_AllText, GetHex(x(ptr + 7), 2))
+                    WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + 7), 2))
                     WriteEvent(COLOR_Label, " ACK/NAK: ")
-                    If x(ptr + 8) = ACK Then
-                        WriteEvent(COLOR_AllText, GetHex(x(ptr + 8), 2) & vbCrLf)
+                    If RxBuffer(ptr + 8) = ACK Then
+                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + 8), 2) & vbCrLf)
                     Else
-                        WriteEvent(COLOR_NAK, GetHex(x(ptr + 8), 2) & vbCrLf)
+                        WriteEvent(COLOR_NAK, GetHex(RxBuffer(ptr + 8), 2) & vbCrLf)
                     End If
                     ' Menus are switched only on the first IM Info after another controller was
                     ' active. Later replies are just logged.
@@ -167,12 +167,12 @@ Partial Friend Class Form1
                     ' The message is consumed here, before it is decoded. A message that is
                     ' skipped, treated as a duplicate or comes from an unknown source is still
                     ' removed from the ring.
-                    x_Start = ptr_t
-                    sourceaddress = GetHex(x(ptr + PH_Address), 2) & "." & GetHex(x(ptr + PM_Address), 2) & "." & GetHex(x(ptr + PL_Address), 2)
-                    targetaddress = GetHex(x(ptr + PHt_Address), 2) & "." & GetHex(x(ptr + PMt_Address), 2) & "." & GetHex(x(ptr + PLt_Address), 2)
-                    flags = x(ptr + PFlags)
-                    cmd1 = x(ptr + PCmd1)
-                    cmd2 = x(ptr + PCmd2)
+                    RxStart = ptr_t
+                    sourceaddress = GetHex(RxBuffer(ptr + PH_Address), 2) & "." & GetHex(RxBuffer(ptr + PM_Address), 2) & "." & GetHex(RxBuffer(ptr + PL_Address), 2)
+                    targetaddress = GetHex(RxBuffer(ptr + PHt_Address), 2) & "." & GetHex(RxBuffer(ptr + PMt_Address), 2) & "." & GetHex(RxBuffer(ptr + PLt_Address), 2)
+                    flags = RxBuffer(ptr + PFlags)
+                    cmd1 = RxBuffer(ptr + PCmd1)
+                    cmd2 = RxBuffer(ptr + PCmd2)
                     ' A message whose source is neither in the device list nor the modem itself is
                     ' consumed without logging or any state change.
                     If GetDeviceNumFromAddress(sourceaddress) = 0 And sourceaddress <> PLM_Address Then
@@ -383,9 +383,9 @@ Partial Friend Class Form1
                                     If cmd1 = 1 Then 'set button pressed
 
                                         'get extra identifying data from the broadcast
-                                        devcat = x(ptr + PHt_Address)
-                                        subcat = x(ptr + PMt_Address)
-                                        firmware = x(ptr + PLt_Address)
+                                        devcat = RxBuffer(ptr + PHt_Address)
+                                        subcat = RxBuffer(ptr + PMt_Address)
+                                        firmware = RxBuffer(ptr + PLt_Address)
                                         WriteEvent(COLOR_STATUS, msg & " broadcast 'Set Button Pressed' DevCat: " & GetHex(devcat, 2) & " SubCat: " & GetHex(subcat, 2) & " Firmware: " & GetHex(firmware, 2) & vbCrLf)
 
                                         'fill in properties of the device if they are not defined
@@ -438,7 +438,7 @@ Partial Friend Class Form1
                                     If flags And &H40 Then
                                         If flags And &H80 Then
                                             'group broadcast - the group is in the low byte of the target address
-                                            groupx = x(ptr + PLt_Address)
+                                            groupx = RxBuffer(ptr + PLt_Address)
                                             'if dup, ignore, else process
                                             If cmd1 = Dev(devcnt).LastCommand And groupx = Dev(devcnt).LastGroup Then
                                                 ' A repeat of the same command, group and message
@@ -798,7 +798,7 @@ Partial Friend Class Form1
                         End If
                     End If
 ' Duplicate group messages jump here and skip the state update, log, sound, macros and Last
-' fields. The message was already consumed when x_Start was set.
+' fields. The message was already consumed when RxStart was set.
 devprocessed:
                 End If
 
@@ -808,15 +808,15 @@ devprocessed:
                 ptr_t = ptr + 24
                 If ptr_t > 1000 Then ptr_t = ptr_t - 1000
                 If num_bytes >= 24 Then
-                    x_Start = ptr_t
-                    sourceaddress = GetHex(x(ptr + PH_Address), 2) & "." & GetHex(x(ptr + PM_Address), 2) & "." & GetHex(x(ptr + PL_Address), 2)
-                    targetaddress = GetHex(x(ptr + PHt_Address), 2) & "." & GetHex(x(ptr + PMt_Address), 2) & "." & GetHex(x(ptr + PLt_Address), 2)
+                    RxStart = ptr_t
+                    sourceaddress = GetHex(RxBuffer(ptr + PH_Address), 2) & "." & GetHex(RxBuffer(ptr + PM_Address), 2) & "." & GetHex(RxBuffer(ptr + PL_Address), 2)
+                    targetaddress = GetHex(RxBuffer(ptr + PHt_Address), 2) & "." & GetHex(RxBuffer(ptr + PMt_Address), 2) & "." & GetHex(RxBuffer(ptr + PLt_Address), 2)
                     ' devcnt is 0 for an unlisted source. Every device update below requires
                     ' devcnt > 0.
                     devcnt = GetDeviceNumFromAddress(sourceaddress)
-                    flags = x(ptr + PFlags)
-                    cmd1 = x(ptr + PCmd1)
-                    cmd2 = x(ptr + PCmd2)
+                    flags = RxBuffer(ptr + PFlags)
+                    cmd1 = RxBuffer(ptr + PCmd1)
+                    cmd2 = RxBuffer(ptr + PCmd2)
 
                     ' cmd1 3 with cmd2 0 is a product data response. Only fields that are still
                     ' unknown are filled in, so stored values are not overwritten.
@@ -828,23 +828,23 @@ devprocessed:
                             ' The product key is D2, D3 and D4 taken high byte first: 01 02 03
                             ' gives 65536 + 512 + 3 = 66051. IPK 0 means not yet known. The
                             ' largest value, 16777215, fits in Integer.
-                            Dev(devcnt).IPK = 65536 * x(ptr + PUserData2) + 256 * x(ptr + PUserData3) + x(ptr + PUserData4)
+                            Dev(devcnt).IPK = 65536 * RxBuffer(ptr + PUserData2) + 256 * RxBuffer(ptr + PUserData3) + RxBuffer(ptr + PUserData4)
                         End If
                         'get devcat
-                        If Dev(devcnt).DevCat = &HFF Then Dev(devcnt).DevCat = x(ptr + PUserData5)
+                        If Dev(devcnt).DevCat = &HFF Then Dev(devcnt).DevCat = RxBuffer(ptr + PUserData5)
                         'check if subcat defined, and if not set other stuff
                         If Dev(devcnt).SubCat = &HFF Then
                             ' Firmware is replaced only together with an unknown SubCat. The Set
                             ' Button path instead tests Firmware for 0.
-                            Dev(devcnt).SubCat = x(ptr + PUserData6)
-                            Dev(devcnt).Firmware = x(ptr + PUserData7)
+                            Dev(devcnt).SubCat = RxBuffer(ptr + PUserData6)
+                            Dev(devcnt).Firmware = RxBuffer(ptr + PUserData7)
                             If Dev(devcnt).Groups < 2 Then
                                 'Only set the number of groups if it's not already set
                                 'Either the EDIT device number is set or by default this will be set to 1!!!
-                                Dev(devcnt).Groups = InsteonGroups((x(ptr + PUserData5)), x(ptr + PUserData6))
+                                Dev(devcnt).Groups = InsteonGroups((RxBuffer(ptr + PUserData5)), RxBuffer(ptr + PUserData6))
                             End If
                             If (Dev(devcnt).DeviceType = "") Or (Dev(devcnt).DeviceType = "Unknown") Then
-                                Dev(devcnt).DeviceType = InsteonDeviceType((x(ptr + PUserData5)), x(ptr + PUserData6))
+                                Dev(devcnt).DeviceType = InsteonDeviceType((RxBuffer(ptr + PUserData5)), RxBuffer(ptr + PUserData6))
                                 grdDevices.set_TextMatrix(devcnt - 1, 4, Dev(devcnt).DeviceType)
                             End If
                         End If
@@ -858,7 +858,7 @@ devprocessed:
                     ' D2 selects the ALL-Link database operation: 0 request, 1 record response, 2
                     ' write.
                     If cmd1 = &H2F And devcnt > 0 Then
-                        Select Case x(ptr + PUserData2)
+                        Select Case RxBuffer(ptr + PUserData2)
                             Case 0
                                 ' A request starts a fresh dump of this device's database unless a
                                 ' single-entry update is pending.
@@ -874,17 +874,17 @@ devprocessed:
                                     ' stored twice. Only the low byte is compared, and the first
                                     ' record is never replaced.
                                     Dev_Links = Dev_Links + 1
-                                    If Dev_Link(Dev_Links - 1).LByteAddress = x(ptr + PUserData4) And Dev_Links > 1 Then
+                                    If Dev_Link(Dev_Links - 1).LByteAddress = RxBuffer(ptr + PUserData4) And Dev_Links > 1 Then
                                         Dev_Links = Dev_Links - 1
                                     End If
-                                    Dev_Link(Dev_Links).HByteAddress = x(ptr + PUserData3)
-                                    Dev_Link(Dev_Links).LByteAddress = x(ptr + PUserData4)
-                                    Dev_Link(Dev_Links).Flags = x(ptr + PUserData6)
-                                    Dev_Link(Dev_Links).Group = x(ptr + PUserData7)
-                                    Dev_Link(Dev_Links).Address = GetHex(x(ptr + PUserData8), 2) & "." & GetHex(x(ptr + PUserData9), 2) & "." & GetHex(x(ptr + PUserData10), 2)
-                                    Dev_Link(Dev_Links).Data1 = x(ptr + PUserData11)
-                                    Dev_Link(Dev_Links).Data2 = x(ptr + PUserData12)
-                                    Dev_Link(Dev_Links).Data3 = x(ptr + PUserData13)
+                                    Dev_Link(Dev_Links).HByteAddress = RxBuffer(ptr + PUserData3)
+                                    Dev_Link(Dev_Links).LByteAddress = RxBuffer(ptr + PUserData4)
+                                    Dev_Link(Dev_Links).Flags = RxBuffer(ptr + PUserData6)
+                                    Dev_Link(Dev_Links).Group = RxBuffer(ptr + PUserData7)
+                                    Dev_Link(Dev_Links).Address = GetHex(RxBuffer(ptr + PUserData8), 2) & "." & GetHex(RxBuffer(ptr + PUserData9), 2) & "." & GetHex(RxBuffer(ptr + PUserData10), 2)
+                                    Dev_Link(Dev_Links).Data1 = RxBuffer(ptr + PUserData11)
+                                    Dev_Link(Dev_Links).Data2 = RxBuffer(ptr + PUserData12)
+                                    Dev_Link(Dev_Links).Data3 = RxBuffer(ptr + PUserData13)
                                     ' A record with link flags 0 ends the dump, and the list form
                                     ' is then refreshed or shown.
                                     If Dev_Link(Dev_Links).Flags = 0 Then
@@ -900,15 +900,15 @@ devprocessed:
                                     End If
                                 Else
                                     'update the link
-                                    Dev_Link(UpdatingDevLink).Flags = x(ptr + PUserData6)
+                                    Dev_Link(UpdatingDevLink).Flags = RxBuffer(ptr + PUserData6)
                                     ' UpdatingDevLink is the 1-based index of the entry being
                                     ' rewritten. Its reply overwrites that entry in place and list
                                     ' row UpdatingDevLink - 1.
-                                    Dev_Link(UpdatingDevLink).Group = x(ptr + PUserData7)
-                                    Dev_Link(UpdatingDevLink).Address = GetHex(x(ptr + PUserData8), 2) & "." & GetHex(x(ptr + PUserData9), 2) & "." & GetHex(x(ptr + PUserData10), 2)
-                                    Dev_Link(UpdatingDevLink).Data1 = x(ptr + PUserData11)
-                                    Dev_Link(UpdatingDevLink).Data2 = x(ptr + PUserData12)
-                                    Dev_Link(UpdatingDevLink).Data3 = x(ptr + PUserData13)
+                                    Dev_Link(UpdatingDevLink).Group = RxBuffer(ptr + PUserData7)
+                                    Dev_Link(UpdatingDevLink).Address = GetHex(RxBuffer(ptr + PUserData8), 2) & "." & GetHex(RxBuffer(ptr + PUserData9), 2) & "." & GetHex(RxBuffer(ptr + PUserData10), 2)
+                                    Dev_Link(UpdatingDevLink).Data1 = RxBuffer(ptr + PUserData11)
+                                    Dev_Link(UpdatingDevLink).Data2 = RxBuffer(ptr + PUserData12)
+                                    Dev_Link(UpdatingDevLink).Data3 = RxBuffer(ptr + PUserData13)
 
                                     'update the text list
                                     frmDevLinks.lstLinks.Items.Item(UpdatingDevLink - 1) = GetHex(Dev_Link(UpdatingDevLink).Flags, 2) _
@@ -1025,29 +1025,29 @@ devprocessed:
                                     WriteEvent(COLOR_AllText, " Product Data Response")
                                     WriteEvent(COLOR_Label, " Data: ")
                                     ' D1 to D14 are offsets 11 to 24. ptr_t is free for use as a
-                                    ' loop counter here, since x_Start was already set from it.
+                                    ' loop counter here, since RxStart was already set from it.
                                     For ptr_t = 11 To 24
-                                        WriteEvent(COLOR_AllText, GetHex(x(ptr + ptr_t), 2) & " ")
+                                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + ptr_t), 2) & " ")
                                     Next ptr_t
                                     ' The Product Key shows D2 to D4, the same bytes stored as IPK
                                     ' above.
-                                    WriteEvent(COLOR_AllText, "--> Product Key " & GetHex(x(ptr + 12), 2) & GetHex(x(ptr + 13), 2) & GetHex(x(ptr + 14), 2))
+                                    WriteEvent(COLOR_AllText, "--> Product Key " & GetHex(RxBuffer(ptr + 12), 2) & GetHex(RxBuffer(ptr + 13), 2) & GetHex(RxBuffer(ptr + 14), 2))
 
                                     'get devcat
-                                    WriteEvent(COLOR_AllText, " DevCat: " & GetHex(x(ptr + PUserData5), 2))
-                                    WriteEvent(COLOR_AllText, " SubCat: " & GetHex(x(ptr + PUserData6), 2))
-                                    WriteEvent(COLOR_AllText, " Firmware: " & GetHex(x(ptr + PUserData7), 2))
+                                    WriteEvent(COLOR_AllText, " DevCat: " & GetHex(RxBuffer(ptr + PUserData5), 2))
+                                    WriteEvent(COLOR_AllText, " SubCat: " & GetHex(RxBuffer(ptr + PUserData6), 2))
+                                    WriteEvent(COLOR_AllText, " Firmware: " & GetHex(RxBuffer(ptr + PUserData7), 2))
 
 
                                 Case 1   'fx username response
                                     WriteEvent(COLOR_AllText, " FX Username Response")
                                     WriteEvent(COLOR_Label, " D1-D8 FX Command Username: ")
                                     For ptr_t = 11 To 18
-                                        WriteEvent(COLOR_AllText, GetHex(x(ptr + ptr_t), 2) & " ")
+                                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + ptr_t), 2) & " ")
                                     Next ptr_t
                                     WriteEvent(COLOR_Label, " D9-D14: ")
                                     For ptr_t = 19 To 24
-                                        WriteEvent(COLOR_AllText, GetHex(x(ptr + ptr_t), 2) & " ")
+                                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + ptr_t), 2) & " ")
                                     Next ptr_t
 
 
@@ -1056,15 +1056,15 @@ devprocessed:
                                     WriteEvent(COLOR_Label, " D1-D8 FX Command Username: ")
                                     msg = ""
                                     For ptr_t = 11 To 24
-                                        WriteEvent(COLOR_AllText, GetHex(x(ptr + ptr_t), 2) & " ")
+                                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + ptr_t), 2) & " ")
                                     Next ptr_t
                                     ' The text is read up to the first 0 byte, or all 14 bytes
                                     ' when there is none.
                                     For ptr_t = 11 To 24
-                                        If x(ptr + ptr_t) = &H0 Then
+                                        If RxBuffer(ptr + ptr_t) = &H0 Then
                                             Exit For
                                         Else
-                                            msg = msg & Chr(x(ptr + ptr_t))
+                                            msg = msg & Chr(RxBuffer(ptr + ptr_t))
                                         End If
                                     Next ptr_t
                                     WriteEvent(COLOR_AllText, Quote & msg & Quote)
@@ -1076,13 +1076,13 @@ devprocessed:
                                     WriteEvent(COLOR_Label, " D1-D8 FX Command Username: ")
                                     msg = ""
                                     For ptr_t = 11 To 24
-                                        WriteEvent(COLOR_AllText, GetHex(x(ptr + ptr_t), 2) & " ")
+                                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + ptr_t), 2) & " ")
                                     Next ptr_t
                                     For ptr_t = 11 To 24
-                                        If x(ptr + ptr_t) = &H0 Then
+                                        If RxBuffer(ptr + ptr_t) = &H0 Then
                                             Exit For
                                         Else
-                                            msg = msg & Chr(x(ptr + ptr_t))
+                                            msg = msg & Chr(RxBuffer(ptr + ptr_t))
                                         End If
                                     Next ptr_t
                                     WriteEvent(COLOR_AllText, Quote & msg & Quote)
@@ -1091,120 +1091,120 @@ devprocessed:
                                     WriteEvent(COLOR_AllText, " Set ALL-Link Command Alias")
                                     WriteEvent(COLOR_Label, " Data: ")
                                     For ptr_t = 11 To 24
-                                        WriteEvent(COLOR_AllText, GetHex(x(ptr + ptr_t), 2) & " ")
+                                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + ptr_t), 2) & " ")
                                     Next ptr_t
 
                                 Case 5 'set all-link command extended data
                                     WriteEvent(COLOR_AllText, " Set ALL-Link Command Alias Extended Data")
                                     WriteEvent(COLOR_Label, " Data: ")
                                     For ptr_t = 11 To 24
-                                        WriteEvent(COLOR_AllText, GetHex(x(ptr + ptr_t), 2) & " ")
+                                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + ptr_t), 2) & " ")
                                     Next ptr_t
 
                                 Case Else
                                     WriteEvent(COLOR_AllText, " (unrecognized product data response)")
                                     WriteEvent(COLOR_Label, " Data: ")
                                     For ptr_t = 11 To 24
-                                        WriteEvent(COLOR_AllText, GetHex(x(ptr + ptr_t), 2) & " ")
+                                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + ptr_t), 2) & " ")
                                     Next ptr_t
 
                             End Select
-                        ElseIf cmd1 = &H2E And x(ptr + PUserData2) = 1 Then
+                        ElseIf cmd1 = &H2E And RxBuffer(ptr + PUserData2) = 1 Then
                             ' The field layout is chosen from the DevCat and SubCat stored for the
                             ' device, not from the message itself.
                             If Dev(devcnt).DevCat = 0 And Dev(devcnt).SubCat = 4 Then
                                 'i2 keypadlinc
                                 WriteEvent(COLOR_Label, "Button: ")
-                                WriteEvent(COLOR_AllText, GetHex(x(ptr + PUserData1), 2) & " ")
+                                WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + PUserData1), 2) & " ")
                                 ' Offsets 13, 15, 17, 19 and 21 start five house/unit pairs in D3
                                 ' to D12. &H20 in the first byte of a pair is shown as None.
                                 For ptr_t = 13 To 21 Step 2
                                     WriteEvent(COLOR_Label, "X10 house/unit: ")
-                                    If x(ptr + ptr_t) = &H20 Then
+                                    If RxBuffer(ptr + ptr_t) = &H20 Then
                                         WriteEvent(COLOR_AllText, "None ")
                                     Else
-                                        WriteEvent(COLOR_AllText, GetHex(x(ptr + ptr_t), 2) & " " & GetHex(x(ptr + ptr_t + 1), 2) & " ")
+                                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + ptr_t), 2) & " " & GetHex(RxBuffer(ptr + ptr_t + 1), 2) & " ")
                                     End If
                                 Next ptr_t
                             ElseIf Dev(devcnt).DevCat = 0 And Dev(devcnt).SubCat = 5 Then
                                 WriteEvent(COLOR_Label, "Button: ")
-                                WriteEvent(COLOR_AllText, GetHex(x(ptr + PUserData1), 2) & " ")
+                                WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + PUserData1), 2) & " ")
                                 WriteEvent(COLOR_Label, "Awake(sec): ")
-                                WriteEvent(COLOR_AllText, GetHex(x(ptr + PUserData3), 2) & " ")
+                                WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + PUserData3), 2) & " ")
                                 WriteEvent(COLOR_Label, "Heartbeat (x12.5min): ")
-                                WriteEvent(COLOR_AllText, GetHex(x(ptr + PUserData4), 2) & " ")
+                                WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + PUserData4), 2) & " ")
                                 WriteEvent(COLOR_Label, "Heartbeat messages: ")
-                                WriteEvent(COLOR_AllText, GetHex(x(ptr + PUserData5), 2) & " ")
+                                WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + PUserData5), 2) & " ")
                                 WriteEvent(COLOR_Label, "All-Link trigger bitmap: ")
-                                WriteEvent(COLOR_AllText, GetHex(x(ptr + PUserData6), 2) & " ")
+                                WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + PUserData6), 2) & " ")
 
                             ElseIf Dev(devcnt).DevCat = 1 Or Dev(devcnt).DevCat = 2 Then
                                 If (Dev(devcnt).DevCat = 2 And (Dev(devcnt).SubCat = 5 Or Dev(devcnt).SubCat = 15)) _
                                     Or (Dev(devcnt).DevCat = 1 And (Dev(devcnt).SubCat = 9 Or Dev(devcnt).SubCat = 12 Or Dev(devcnt).SubCat = &H1B Or Dev(devcnt).SubCat = &H1C)) Then
                                     'keypadlinc dimmer, 6 or 8 button LED
                                     WriteEvent(COLOR_Label, "Button: ")
-                                    WriteEvent(COLOR_AllText, GetHex(x(ptr + PUserData1), 2) & " ")
+                                    WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + PUserData1), 2) & " ")
                                     WriteEvent(COLOR_Label, "LED-follow mask: ")
-                                    WriteEvent(COLOR_AllText, GetHex(x(ptr + PUserData3), 2) & " ")
+                                    WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + PUserData3), 2) & " ")
                                     WriteEvent(COLOR_Label, "LED-off mask: ")
-                                    WriteEvent(COLOR_AllText, GetHex(x(ptr + PUserData4), 2) & " ")
+                                    WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + PUserData4), 2) & " ")
                                     WriteEvent(COLOR_Label, "X10: ")
                                     ' &H20 in D5 is shown as no X10 address.
-                                    If x(ptr + PUserData5) = &H20 Then
+                                    If RxBuffer(ptr + PUserData5) = &H20 Then
                                         WriteEvent(COLOR_AllText, "None ")
                                     Else
-                                        WriteEvent(COLOR_AllText, GetHex(x(ptr + PUserData5), 2) & " " & GetHex(x(ptr + PUserData6), 2) & " ")
+                                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + PUserData5), 2) & " " & GetHex(RxBuffer(ptr + PUserData6), 2) & " ")
                                     End If
                                     WriteEvent(COLOR_Label, "Ramp Rate: ")
-                                    WriteEvent(COLOR_AllText, GetHex(x(ptr + PUserData7), 2) & " ")
+                                    WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + PUserData7), 2) & " ")
                                     WriteEvent(COLOR_Label, "On Level: ")
-                                    WriteEvent(COLOR_AllText, GetHex(x(ptr + PUserData8), 2) & " ")
+                                    WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + PUserData8), 2) & " ")
                                     WriteEvent(COLOR_Label, "Global LED Brightness: ")
-                                    WriteEvent(COLOR_AllText, GetHex(x(ptr + PUserData9), 2) & " ")
+                                    WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + PUserData9), 2) & " ")
                                     WriteEvent(COLOR_Label, "Non-Toggle Bitmap: ")
-                                    WriteEvent(COLOR_AllText, GetHex(x(ptr + PUserData10), 2) & " ")
+                                    WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + PUserData10), 2) & " ")
                                     WriteEvent(COLOR_Label, "LED State Bitmap: ")
-                                    WriteEvent(COLOR_AllText, GetHex(x(ptr + PUserData11), 2) & " ")
+                                    WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + PUserData11), 2) & " ")
                                     WriteEvent(COLOR_Label, "X10-All Bitmap: ")
-                                    WriteEvent(COLOR_AllText, GetHex(x(ptr + PUserData12), 2) & " ")
+                                    WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + PUserData12), 2) & " ")
                                     WriteEvent(COLOR_Label, "Non-Toggle On/Off Bitmap: ")
-                                    WriteEvent(COLOR_AllText, GetHex(x(ptr + PUserData13), 2) & " ")
+                                    WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + PUserData13), 2) & " ")
                                     WriteEvent(COLOR_Label, "Trigger All-Link Bitmap: ")
-                                    WriteEvent(COLOR_AllText, GetHex(x(ptr + PUserData14), 2) & " ")
+                                    WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + PUserData14), 2) & " ")
 
                                 Else
                                     WriteEvent(COLOR_Label, "Button/Group: ")
-                                    WriteEvent(COLOR_AllText, GetHex(x(ptr + PUserData1), 2) & " ")
+                                    WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + PUserData1), 2) & " ")
 
                                     WriteEvent(COLOR_Label, "X10: ")
-                                    If x(ptr + PUserData5) = &H20 Then
+                                    If RxBuffer(ptr + PUserData5) = &H20 Then
                                         WriteEvent(COLOR_AllText, "None ")
                                     Else
-                                        WriteEvent(COLOR_AllText, GetHex(x(ptr + PUserData5), 2) & " " & GetHex(x(ptr + PUserData6), 2) & " ")
+                                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + PUserData5), 2) & " " & GetHex(RxBuffer(ptr + PUserData6), 2) & " ")
                                     End If
                                     WriteEvent(COLOR_Label, "Ramp Rate: ")
-                                    WriteEvent(COLOR_AllText, GetHex(x(ptr + PUserData7), 2) & " ")
+                                    WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + PUserData7), 2) & " ")
                                     WriteEvent(COLOR_Label, "On Level: ")
-                                    WriteEvent(COLOR_AllText, GetHex(x(ptr + PUserData8), 2) & " ")
+                                    WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + PUserData8), 2) & " ")
 
 
                                     WriteEvent(COLOR_Label, "Signal-to-Noise: ")
-                                    WriteEvent(COLOR_AllText, GetHex(x(ptr + PUserData9), 2) & " ")
+                                    WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + PUserData9), 2) & " ")
 
                                 End If
                             End If
                             WriteEvent(COLOR_Label, " Data: ")
                             For ptr_t = 11 To 24
-                                WriteEvent(COLOR_AllText, GetHex(x(ptr + ptr_t), 2) & " ")
+                                WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + ptr_t), 2) & " ")
                             Next ptr_t
                         ElseIf cmd1 = &H2F Then
-                            Select Case x(ptr + PUserData2)
+                            Select Case RxBuffer(ptr + PUserData2)
 
                                 Case 0
                                     WriteEvent(COLOR_AllText, " ALDB Record Request")
                                     WriteEvent(COLOR_Label, " Address: ")
-                                    WriteEvent(COLOR_AllText, GetHex(x(ptr + PUserData3), 2) & " " & GetHex(x(ptr + PUserData4), 2) & " ")
-                                    If x(ptr + PUserData5) = 0 Then
+                                    WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + PUserData3), 2) & " " & GetHex(RxBuffer(ptr + PUserData4), 2) & " ")
+                                    If RxBuffer(ptr + PUserData5) = 0 Then
                                         WriteEvent(COLOR_Label, "Get: ")
                                         WriteEvent(COLOR_AllText, "All Records ")
                                     Else
@@ -1213,43 +1213,43 @@ devprocessed:
                                     End If
                                     WriteEvent(COLOR_Label, " Data: ")
                                     For ptr_t = 11 To 24
-                                        WriteEvent(COLOR_AllText, GetHex(x(ptr + ptr_t), 2) & " ")
+                                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + ptr_t), 2) & " ")
                                     Next ptr_t
 
                                 Case 1
 
                                     WriteEvent(COLOR_AllText, " ALDB Record Response")
                                     WriteEvent(COLOR_Label, " Address: ")
-                                    WriteEvent(COLOR_AllText, GetHex(x(ptr + PUserData3), 2) & " " & GetHex(x(ptr + PUserData4), 2) & " ")
+                                    WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + PUserData3), 2) & " " & GetHex(RxBuffer(ptr + PUserData4), 2) & " ")
                                     WriteEvent(COLOR_Label, " Record: ")
                                     For ptr_t = 16 To 23
-                                        WriteEvent(COLOR_AllText, GetHex(x(ptr + ptr_t), 2) & " ")
+                                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + ptr_t), 2) & " ")
                                     Next ptr_t
                                     WriteEvent(COLOR_Label, " Data: ")
                                     For ptr_t = 11 To 24
-                                        WriteEvent(COLOR_AllText, GetHex(x(ptr + ptr_t), 2) & " ")
+                                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + ptr_t), 2) & " ")
                                     Next ptr_t
 
                                 Case 2
                                     WriteEvent(COLOR_AllText, " ALDB Write Record")
                                     WriteEvent(COLOR_Label, " Address: ")
-                                    WriteEvent(COLOR_AllText, GetHex(x(ptr + PUserData3), 2) & " " & GetHex(x(ptr + PUserData4), 2) & " ")
+                                    WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + PUserData3), 2) & " " & GetHex(RxBuffer(ptr + PUserData4), 2) & " ")
                                     WriteEvent(COLOR_Label, " #Bytes: ")
-                                    WriteEvent(COLOR_AllText, GetHex(x(ptr + PUserData5), 2) & " ")
+                                    WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + PUserData5), 2) & " ")
                                     WriteEvent(COLOR_Label, " Record: ")
                                     For ptr_t = 16 To 23
-                                        WriteEvent(COLOR_AllText, GetHex(x(ptr + ptr_t), 2) & " ")
+                                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + ptr_t), 2) & " ")
                                     Next ptr_t
                                     WriteEvent(COLOR_Label, " Data: ")
                                     For ptr_t = 11 To 24
-                                        WriteEvent(COLOR_AllText, GetHex(x(ptr + ptr_t), 2) & " ")
+                                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + ptr_t), 2) & " ")
                                     Next ptr_t
 
                             End Select
                         Else
                             WriteEvent(COLOR_Label, " Data: ")
                             For ptr_t = 11 To 24
-                                WriteEvent(COLOR_AllText, GetHex(x(ptr + ptr_t), 2) & " ")
+                                WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + ptr_t), 2) & " ")
                             Next ptr_t
                         End If
 
@@ -1264,13 +1264,13 @@ devprocessed:
                 ptr_t = ptr + 3
                 If ptr_t > 1000 Then ptr_t = ptr_t - 1000
                 If num_bytes >= 3 Then
-                    x_Start = ptr_t
+                    RxStart = ptr_t
                     If mnuShowDetail.Checked Then WriteEvent(COLOR_Label, "PLM: X10 Received: ")
-                    house = X10House_from_PLM(x(ptr + PX10House) And &HF0)
-                    cmd = x(ptr + PX10House + 1)
+                    house = X10House_from_PLM(RxBuffer(ptr + PX10House) And &HF0)
+                    cmd = RxBuffer(ptr + PX10House + 1)
                     If cmd = 0 Then
                         'unit # code
-                        x10device = X10Device_from_PLM(x(ptr + PX10House) And &HF)
+                        x10device = X10Device_from_PLM(RxBuffer(ptr + PX10House) And &HF)
                         ' + binds tighter than &, so x10device + 1 is added before the join: house
                         ' 0 and unit index 4 give "A5". Units are shown 1-based, and the house is
                         ' an offset from "A".
@@ -1279,7 +1279,7 @@ devprocessed:
                         PLM_LastX10Device = x10device
                     ElseIf cmd = &H3F Or cmd = &H80 Then
                         'address in this case is the x10device stored for this house code
-                        x10device = (x(ptr + PX10House) And &HF) + 1
+                        x10device = (RxBuffer(ptr + PX10House) And &HF) + 1
                         ' x10device now holds a command index into Commands (low nibble + 1), not
                         ' a unit. The target unit is the last one remembered from any address
                         ' message, whatever its house code.
@@ -1291,7 +1291,7 @@ devprocessed:
                         picLEDon.Visible = False
                         X10_Received(x10address, x10device, 4)
                     Else
-                        If mnuShowDetail.Checked Then WriteEvent(COLOR_AllText, "Unrecognized X10: " & GetHex(x(ptr + PX10House), 2) & " " & GetHex(x(ptr + PX10House + 1), 2) & vbCrLf)
+                        If mnuShowDetail.Checked Then WriteEvent(COLOR_AllText, "Unrecognized X10: " & GetHex(RxBuffer(ptr + PX10House), 2) & " " & GetHex(RxBuffer(ptr + PX10House + 1), 2) & vbCrLf)
                     End If
                 End If
 
@@ -1303,52 +1303,52 @@ devprocessed:
                 If ptr_t > 1000 Then ptr_t = ptr_t - 1000
                 If num_bytes >= 8 Then
                     ' Flag bit &H10 marks an extended echo of 23 bytes, ending at ptr + 22.
-                    If x(ptr + 5) And &H10 Then
+                    If RxBuffer(ptr + 5) And &H10 Then
                         'extended message
                         ptr_t = ptr + 22
                         If ptr_t > 1000 Then ptr_t = ptr_t - 1000
                         ' If the extended echo is not all in yet, nothing is consumed and the next
                         ' call checks again.
                         If num_bytes >= 22 Then
-                            x_Start = ptr_t
+                            RxStart = ptr_t
                             If mnuShowDetail.Checked Then
                                 WriteEvent(COLOR_Label, "PLM: Sent Insteon message (extended): ")
                                 For ptr_t = 0 To 22
-                                    WriteEvent(COLOR_AllText, GetHex(x(ptr + ptr_t), 2) & " ")
+                                    WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + ptr_t), 2) & " ")
                                 Next ptr_t
                                 WriteEvent(COLOR_AllText, vbCrLf)
                             End If
                         End If
                     Else
-                        x_Start = ptr_t
+                        RxStart = ptr_t
                         msg = ""
                         ' msg holds all 9 bytes, including ACK/NAK, for the log and the debug
                         ' lines.
                         For ptr_t = 0 To 8
-                            msg = msg & GetHex(x(ptr + ptr_t), 2) & " "
+                            msg = msg & GetHex(RxBuffer(ptr + ptr_t), 2) & " "
                         Next ptr_t
                         If mnuShowDetail.Checked Then
                             WriteEvent(COLOR_Label, "PLM: Sent Insteon message (standard): ")
                             WriteEvent(COLOR_AllText, msg)
                             WriteEvent(COLOR_AllText, vbCrLf)
                         End If
-                        If x(ptr + 8) = NAK Then
+                        If RxBuffer(ptr + 8) = NAK Then
                             'resend - this should be handled here instead of in UpdateDevice
-                            Debug.Print("NAK - resending Insteon Standard Message " & msg & " next byte " & GetHex(x(ptr + 9), 2))
+                            Debug.Print("NAK - resending Insteon Standard Message " & msg & " next byte " & GetHex(RxBuffer(ptr + 9), 2))
                             ' Only one resend per failure. The first NAK resends the 8 echoed
                             ' bytes, STX to cmd2, and sets retrying_nak. A NAK to that resend
                             ' clears the flag and gives up, and an ACK also clears it.
                             If Not retrying_nak Then
                                 retrying_nak = True
                                 For ptr_t = 0 To 7
-                                    myword(ptr_t) = x(ptr + ptr_t)
+                                    myword(ptr_t) = RxBuffer(ptr + ptr_t)
                                 Next ptr_t
                                 SerialPLM.Write(myword, 0, 8)
                             Else
                                 retrying_nak = False
                             End If
-                        ElseIf x(ptr + 8) = ACK Then
-                            Debug.Print("ACK - sent Insteon Standard Message OK " & msg & " next byte " & GetHex(x(ptr + 9), 2))
+                        ElseIf RxBuffer(ptr + 8) = ACK Then
+                            Debug.Print("ACK - sent Insteon Standard Message OK " & msg & " next byte " & GetHex(RxBuffer(ptr + 9), 2))
                             retrying_nak = False
                         End If
                     End If
@@ -1360,36 +1360,36 @@ devprocessed:
                 ptr_t = ptr + 4
                 If ptr_t > 1000 Then ptr_t = ptr_t - 1000
                 If num_bytes >= 4 Then
-                    x_Start = ptr_t
+                    RxStart = ptr_t
                     If mnuShowDetail.Checked Then
-                        Debug.WriteLine("PLM: 02 63 " & GetHex(x(ptr + 2), 2) & " " & GetHex(x(ptr + 3), 2) & " " & GetHex(x(ptr + 4), 2))
+                        Debug.WriteLine("PLM: 02 63 " & GetHex(RxBuffer(ptr + 2), 2) & " " & GetHex(RxBuffer(ptr + 3), 2) & " " & GetHex(RxBuffer(ptr + 4), 2))
                         WriteEvent(COLOR_Label, "PLM: X10 Sent: ")
-                        house = X10House_from_PLM(x(ptr + PX10House) And &HF0)
-                        cmd = x(ptr + PX10House + 1)
+                        house = X10House_from_PLM(RxBuffer(ptr + PX10House) And &HF0)
+                        cmd = RxBuffer(ptr + PX10House + 1)
                         If cmd = 0 Then
                             'unit # code
-                            x10device = X10Device_from_PLM(x(ptr + PX10House) And &HF)
+                            x10device = X10Device_from_PLM(RxBuffer(ptr + PX10House) And &HF)
                             WriteEvent(COLOR_AllText, Chr(Asc("A") + house) & x10device + 1)
                         ElseIf cmd = &H3F Or cmd = &H80 Then
                             'address in this case is the x10device stored for this house code
-                            x10device = (x(ptr + PX10House) And &HF) + 1
+                            x10device = (RxBuffer(ptr + PX10House) And &HF) + 1
                             If x10device > -1 And x10device < 17 Then
                                 WriteEvent(COLOR_AllText, Chr(Asc("A") + house) & " " & Commands(x10device))
                             Else
-                                WriteEvent(COLOR_AllText, Chr(Asc("A") + house) & " unrecognized command " & GetHex(x(ptr + PX10House) And &HF, 2))
+                                WriteEvent(COLOR_AllText, Chr(Asc("A") + house) & " unrecognized command " & GetHex(RxBuffer(ptr + PX10House) And &HF, 2))
                             End If
                         Else
-                            WriteEvent(COLOR_AllText, "Unrecognized X10: " & GetHex(x(ptr + PX10House), 2) & " " & GetHex(x(ptr + PX10House + 1), 2))
+                            WriteEvent(COLOR_AllText, "Unrecognized X10: " & GetHex(RxBuffer(ptr + PX10House), 2) & " " & GetHex(RxBuffer(ptr + PX10House + 1), 2))
                         End If
 
                         WriteEvent(COLOR_Label, " ACK/NAK: ")
-                        ack_nak = x(ptr + 4)
+                        ack_nak = RxBuffer(ptr + 4)
                         If ack_nak = ACK Then
                             WriteEvent(COLOR_AllText, "06 (sent)" & vbCrLf)
                         ElseIf ack_nak = NAK Then
                             WriteEvent(COLOR_NAK, "15 (failed)" & vbCrLf)
                         Else
-                            WriteEvent(COLOR_AllText, GetHex(x(ptr + 4), 2) & " (?)" & vbCrLf)
+                            WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + 4), 2) & " (?)" & vbCrLf)
                         End If
                     End If
                 End If
@@ -1400,14 +1400,14 @@ devprocessed:
                 ptr_t = ptr + 9
                 If ptr_t > 1000 Then ptr_t = ptr_t - 1000
                 If num_bytes >= 9 Then
-                    x_Start = ptr_t
-                    deviceaddress = GetHex(x(ptr + 4), 2) & "." & GetHex(x(ptr + 5), 2) & "." & GetHex(x(ptr + 6), 2)
-                    devcat = x(ptr + 7)
-                    subcat = x(ptr + 8)
+                    RxStart = ptr_t
+                    deviceaddress = GetHex(RxBuffer(ptr + 4), 2) & "." & GetHex(RxBuffer(ptr + 5), 2) & "." & GetHex(RxBuffer(ptr + 6), 2)
+                    devcat = RxBuffer(ptr + 7)
+                    subcat = RxBuffer(ptr + 8)
                     If mnuShowDetail.Checked Then
                         WriteEvent(COLOR_Label, "PLM: ALL-Linking Complete: 0x53 Link Code: ")
-                        WriteEvent(COLOR_AllText, GetHex(x(ptr + 2), 2))
-                        Select Case x(ptr + 2)
+                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + 2), 2))
+                        Select Case RxBuffer(ptr + 2)
                             Case 0
                                 WriteEvent(COLOR_AllText, " (responder)")
                             Case 1
@@ -1416,7 +1416,7 @@ devprocessed:
                                 WriteEvent(COLOR_AllText, " (deleted)")
                         End Select
                         WriteEvent(COLOR_Label, " Group: ")
-                        WriteEvent(COLOR_AllText, GetHex(x(ptr + 3), 2))
+                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + 3), 2))
                         WriteEvent(COLOR_Label, " ID: ")
                         WriteEvent(COLOR_AllText, deviceaddress)
                         WriteEvent(COLOR_AllText, " (" & GetDeviceNameFromAddress(deviceaddress) & ")")
@@ -1425,15 +1425,15 @@ devprocessed:
                         WriteEvent(COLOR_Label, " SubCat: ")
                         WriteEvent(COLOR_AllText, GetHex(subcat, 2))
                         WriteEvent(COLOR_Label, " Firmware: ")
-                        WriteEvent(COLOR_AllText, GetHex(x(ptr + 9), 2))
-                        If x(ptr + 9) = &HFF Then WriteEvent(COLOR_AllText, " (all newer devices = FF)")
+                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + 9), 2))
+                        If RxBuffer(ptr + 9) = &HFF Then WriteEvent(COLOR_AllText, " (all newer devices = FF)")
                         WriteEvent(COLOR_AllText, vbCrLf)
                     End If
 
                     'add to Dev database if it doesn't exist already
                     If GetDeviceNumFromAddress(deviceaddress) = 0 And deviceaddress <> PLM_Address Then
                         ' The modem's own address is never added.
-                        AddDevice(deviceaddress, "", Protocol.Insteon1, devcat, subcat, InsteonGroups(devcat, subcat), "", x(ptr + 9), 0)
+                        AddDevice(deviceaddress, "", Protocol.Insteon1, devcat, subcat, InsteonGroups(devcat, subcat), "", RxBuffer(ptr + 9), 0)
                         SortDevices()
                     End If
                 End If
@@ -1445,9 +1445,9 @@ devprocessed:
                 ptr_t = ptr + 9
                 If ptr_t > 1000 Then ptr_t = ptr_t - 1000
                 If num_bytes >= 9 Then
-                    x_Start = ptr_t
+                    RxStart = ptr_t
 
-                    deviceaddress = GetHex(x(ptr + 4), 2) & "." & GetHex(x(ptr + 5), 2) & "." & GetHex(x(ptr + 6), 2)
+                    deviceaddress = GetHex(RxBuffer(ptr + 4), 2) & "." & GetHex(RxBuffer(ptr + 5), 2) & "." & GetHex(RxBuffer(ptr + 6), 2)
                     'add to Dev database if it doesn't exist already
                     If GetDeviceNumFromAddress(deviceaddress) = 0 Then
                         ' Unknown devices are added with DevCat and SubCat &HFF and no groups. The
@@ -1458,14 +1458,14 @@ devprocessed:
 
                     If mnuShowDetail.Checked Then
                         WriteEvent(COLOR_Label, "PLM: ALL-Link Record response: 0x57 Flags: ")
-                        WriteEvent(COLOR_AllText, GetHex(x(ptr + 2), 2))
+                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + 2), 2))
                         WriteEvent(COLOR_Label, " Group: ")
-                        WriteEvent(COLOR_AllText, GetHex(x(ptr + 3), 2))
+                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + 3), 2))
                         WriteEvent(COLOR_Label, " Address: ")
                         WriteEvent(COLOR_AllText, deviceaddress)
                         WriteEvent(COLOR_AllText, " (" & GetDeviceNameFromAddress(deviceaddress) & ")")
                         WriteEvent(COLOR_Label, " Data: ")
-                        WriteEvent(COLOR_AllText, GetHex(x(ptr + 7), 2) & " " & GetHex(x(ptr + 8), 2) & " " & GetHex(x(ptr + 9), 2) & vbCrLf)
+                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + 7), 2) & " " & GetHex(RxBuffer(ptr + 8), 2) & " " & GetHex(RxBuffer(ptr + 9), 2) & vbCrLf)
                     End If
 
                     ' PLM_Links is the 1-based slot for this record. It is set to 1 by the ACK to
@@ -1473,11 +1473,11 @@ devprocessed:
                     ' the Get Next request itself, so the dump runs 69, 57, 6A, 57 and so on until
                     ' a NAK.
                     PLM_Link(PLM_Links).Address = deviceaddress
-                    PLM_Link(PLM_Links).Flags = x(ptr + 2)
-                    PLM_Link(PLM_Links).Group = x(ptr + 3)
-                    PLM_Link(PLM_Links).Data1 = x(ptr + 7)
-                    PLM_Link(PLM_Links).Data2 = x(ptr + 8)
-                    PLM_Link(PLM_Links).Data3 = x(ptr + 9)
+                    PLM_Link(PLM_Links).Flags = RxBuffer(ptr + 2)
+                    PLM_Link(PLM_Links).Group = RxBuffer(ptr + 3)
+                    PLM_Link(PLM_Links).Data1 = RxBuffer(ptr + 7)
+                    PLM_Link(PLM_Links).Data2 = RxBuffer(ptr + 8)
+                    PLM_Link(PLM_Links).Data3 = RxBuffer(ptr + 9)
 
                     'ask for next 0x57
                     myword(0) = STX
@@ -1492,7 +1492,7 @@ devprocessed:
                 ' so it is consumed without a further check.
                 ptr_t = ptr + 1
                 If ptr_t > 1000 Then ptr_t = ptr_t - 1000
-                x_Start = ptr_t
+                RxStart = ptr_t
                 WriteEvent(COLOR_Label, "PLM: User Reset 0x55" & vbCrLf)
 
             Case &H56 'ALL-Link (Group Broadcast) Cleanup Failure Report
@@ -1501,14 +1501,14 @@ devprocessed:
                 ptr_t = ptr + 6
                 If ptr_t > 1000 Then ptr_t = ptr_t - 1000
                 If num_bytes >= 6 Then
-                    x_Start = ptr_t
+                    RxStart = ptr_t
 
-                    targetaddress = GetHex(x(ptr + 4), 2) & "." & GetHex(x(ptr + 5), 2) & "." & GetHex(x(ptr + 6), 2)
+                    targetaddress = GetHex(RxBuffer(ptr + 4), 2) & "." & GetHex(RxBuffer(ptr + 5), 2) & "." & GetHex(RxBuffer(ptr + 6), 2)
                     If mnuShowDetail.Checked Then
                         WriteEvent(COLOR_Label, "PLM: ALL-Link (Group Broadcast) Cleanup Failure Report 0x56 Data: ")
-                        WriteEvent(COLOR_AllText, GetHex(x(ptr + 2), 2))
+                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + 2), 2))
                         WriteEvent(COLOR_Label, " Group: ")
-                        WriteEvent(COLOR_AllText, GetHex(x(ptr + 3), 2))
+                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + 3), 2))
                         WriteEvent(COLOR_Label, " Address: ")
                         WriteEvent(COLOR_AllText, targetaddress & " (" & GetDeviceNameFromAddress(targetaddress) & ")" & vbCrLf)
                     End If
@@ -1519,23 +1519,23 @@ devprocessed:
                 ptr_t = ptr + 5
                 If ptr_t > 1000 Then ptr_t = ptr_t - 1000
                 If num_bytes >= 5 Then
-                    x_Start = ptr_t
+                    RxStart = ptr_t
                     If mnuShowDetail.Checked Then
 
                         WriteEvent(COLOR_Label, "PLM: Sent Group Broadcast: 0x61 Group: ")
-                        WriteEvent(COLOR_AllText, GetHex(x(ptr + 2), 2))
+                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + 2), 2))
                         WriteEvent(COLOR_Label, " Command1: ")
-                        WriteEvent(COLOR_AllText, GetHex(x(ptr + 3), 2))
+                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + 3), 2))
                         WriteEvent(COLOR_Label, " Command2 (Group): ")
-                        WriteEvent(COLOR_AllText, GetHex(x(ptr + 4), 2))
+                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + 4), 2))
                         WriteEvent(COLOR_Label, " ACK/NAK: ")
-                        ack_nak = x(ptr + 5)
+                        ack_nak = RxBuffer(ptr + 5)
                         If ack_nak = ACK Then
                             WriteEvent(COLOR_AllText, "06 (sent)" & vbCrLf)
                         ElseIf ack_nak = NAK Then
                             WriteEvent(COLOR_NAK, "15 (failed)" & vbCrLf)
                         Else
-                            WriteEvent(COLOR_AllText, GetHex(x(ptr + 5), 2) & " (?)" & vbCrLf)
+                            WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + 5), 2) & " (?)" & vbCrLf)
                         End If
                     End If
                 End If
@@ -1544,24 +1544,24 @@ devprocessed:
                 ptr_t = ptr + 5
                 If ptr_t > 1000 Then ptr_t = ptr_t - 1000
                 If num_bytes >= 5 Then
-                    x_Start = ptr_t
+                    RxStart = ptr_t
                     If mnuShowDetail.Checked Then
 
                         WriteEvent(COLOR_Label, "PLM: Set Host Device Category: 0x66 DevCat: ")
-                        WriteEvent(COLOR_AllText, GetHex(x(ptr + 2), 2))
+                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + 2), 2))
                         WriteEvent(COLOR_Label, " SubCat: ")
-                        WriteEvent(COLOR_AllText, GetHex(x(ptr + 3), 2))
+                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + 3), 2))
                         WriteEvent(COLOR_Label, " Firmware: ")
-                        WriteEvent(COLOR_AllText, GetHex(x(ptr + 4), 2))
-                        If x(ptr + 4) = &HFF Then WriteEvent(COLOR_AllText, " (all newer devices = FF)")
+                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + 4), 2))
+                        If RxBuffer(ptr + 4) = &HFF Then WriteEvent(COLOR_AllText, " (all newer devices = FF)")
                         WriteEvent(COLOR_Label, " ACK/NAK: ")
-                        ack_nak = x(ptr + 5)
+                        ack_nak = RxBuffer(ptr + 5)
                         If ack_nak = ACK Then
                             WriteEvent(COLOR_AllText, "06 (executed correctly)" & vbCrLf)
                         ElseIf ack_nak = NAK Then
                             WriteEvent(COLOR_NAK, "15 (failed)" & vbCrLf)
                         Else
-                            WriteEvent(COLOR_AllText, GetHex(x(ptr + 5), 2) & " (?)" & vbCrLf)
+                            WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + 5), 2) & " (?)" & vbCrLf)
                         End If
                     End If
                 End If
@@ -1570,19 +1570,19 @@ devprocessed:
                 ptr_t = ptr + 5
                 If ptr_t > 1000 Then ptr_t = ptr_t - 1000
                 If num_bytes >= 5 Then
-                    x_Start = ptr_t
+                    RxStart = ptr_t
                     WriteEvent(COLOR_Label, "PLM: Get IM Configuration: 0x73 Flags: ")
-                    WriteEvent(COLOR_AllText, GetHex(x(ptr + 2), 2))
-                    If x(ptr + 2) And &H80 Then WriteEvent(COLOR_AllText, " (no button linking)")
-                    If x(ptr + 2) And &H40 Then WriteEvent(COLOR_AllText, " (monitor mode)")
-                    If x(ptr + 2) And &H20 Then WriteEvent(COLOR_AllText, " (manual LED control)")
-                    If x(ptr + 2) And &H10 Then WriteEvent(COLOR_AllText, " (disable deadman comm feature)")
-                    If (x(ptr + 2) And &HF0) = 0 Then WriteEvent(COLOR_AllText, " (default)")
+                    WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + 2), 2))
+                    If RxBuffer(ptr + 2) And &H80 Then WriteEvent(COLOR_AllText, " (no button linking)")
+                    If RxBuffer(ptr + 2) And &H40 Then WriteEvent(COLOR_AllText, " (monitor mode)")
+                    If RxBuffer(ptr + 2) And &H20 Then WriteEvent(COLOR_AllText, " (manual LED control)")
+                    If RxBuffer(ptr + 2) And &H10 Then WriteEvent(COLOR_AllText, " (disable deadman comm feature)")
+                    If (RxBuffer(ptr + 2) And &HF0) = 0 Then WriteEvent(COLOR_AllText, " (default)")
 
                     WriteEvent(COLOR_Label, " Data: ")
-                    WriteEvent(COLOR_AllText, GetHex(x(ptr + 3), 2) & " " & GetHex(x(ptr + 4), 2))
+                    WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + 3), 2) & " " & GetHex(RxBuffer(ptr + 4), 2))
                     WriteEvent(COLOR_Label, " ACK: ")
-                    WriteEvent(COLOR_AllText, GetHex(x(ptr + 5), 2) & vbCrLf)
+                    WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + 5), 2) & vbCrLf)
 
                 End If
 
@@ -1591,10 +1591,10 @@ devprocessed:
                 ptr_t = ptr + 4
                 If ptr_t > 1000 Then ptr_t = ptr_t - 1000
                 If num_bytes >= 4 Then
-                    x_Start = ptr_t
+                    RxStart = ptr_t
                     WriteEvent(COLOR_Label, "PLM: Start ALL-Linking 0x64 Code: ")
-                    WriteEvent(COLOR_AllText, GetHex(x(ptr + 2), 2))
-                    Select Case x(ptr + 2)
+                    WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + 2), 2))
+                    Select Case RxBuffer(ptr + 2)
                         Case 0
                             WriteEvent(COLOR_AllText, " (PLM is responder)")
                         Case 1
@@ -1605,15 +1605,15 @@ devprocessed:
                             WriteEvent(COLOR_AllText, " (deleted)")
                     End Select
                     WriteEvent(COLOR_Label, " Group: ")
-                    WriteEvent(COLOR_AllText, GetHex(x(ptr + 3), 2))
+                    WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + 3), 2))
                     WriteEvent(COLOR_Label, " ACK/NAK: ")
-                    ack_nak = x(ptr + 4)
+                    ack_nak = RxBuffer(ptr + 4)
                     If ack_nak = ACK Then
                         WriteEvent(COLOR_AllText, "06 (executed correctly)" & vbCrLf)
                     ElseIf ack_nak = NAK Then
                         WriteEvent(COLOR_NAK, "15 (failed)" & vbCrLf)
                     Else
-                        WriteEvent(COLOR_AllText, GetHex(x(ptr + 4), 2) & " (?)" & vbCrLf)
+                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + 4), 2) & " (?)" & vbCrLf)
                     End If
 
                 End If
@@ -1622,10 +1622,10 @@ devprocessed:
                 ptr_t = ptr + 4
                 If ptr_t > 1000 Then ptr_t = ptr_t - 1000
                 If num_bytes >= 4 Then
-                    x_Start = ptr_t
+                    RxStart = ptr_t
                     WriteEvent(COLOR_Label, "PLM: Set Insteon ACK message 0x71 ")
                     For ptr_t = 2 To 4
-                        WriteEvent(COLOR_AllText, GetHex(x(ptr + ptr_t), 2) & " ")
+                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + ptr_t), 2) & " ")
                     Next ptr_t
                     WriteEvent(COLOR_AllText, vbCrLf)
                 End If
@@ -1636,10 +1636,10 @@ devprocessed:
                 ptr_t = ptr + 3
                 If ptr_t > 1000 Then ptr_t = ptr_t - 1000
                 If num_bytes >= 3 Then
-                    x_Start = ptr_t
+                    RxStart = ptr_t
                     WriteEvent(COLOR_Label, "PLM: ")
                     For ptr_t = 0 To 3
-                        WriteEvent(COLOR_AllText, GetHex(x(ptr + ptr_t), 2) & " ")
+                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + ptr_t), 2) & " ")
                     Next ptr_t
                     WriteEvent(COLOR_AllText, vbCrLf)
                 End If
@@ -1649,15 +1649,15 @@ devprocessed:
                 ptr_t = ptr + 2
                 If ptr_t > 1000 Then ptr_t = ptr_t - 1000
                 If num_bytes >= 2 Then
-                    x_Start = ptr_t
+                    RxStart = ptr_t
                     If mnuShowDetail.Checked Then
                         WriteEvent(COLOR_Label, "PLM: ALL-Link (Group Broadcast) Cleanup Status Report 0x58 ACK/NAK: ")
-                        If x(ptr + 2) = ACK Then
+                        If RxBuffer(ptr + 2) = ACK Then
                             WriteEvent(COLOR_AllText, "06 (completed)" & vbCrLf)
-                        ElseIf x(ptr + 2) = NAK Then
+                        ElseIf RxBuffer(ptr + 2) = NAK Then
                             WriteEvent(COLOR_NAK, "15 (interrupted)" & vbCrLf)
                         Else
-                            WriteEvent(COLOR_AllText, GetHex(x(ptr + 2), 2) & " (?)" & vbCrLf)
+                            WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + 2), 2) & " (?)" & vbCrLf)
                         End If
                     End If
                 End If
@@ -1667,10 +1667,10 @@ devprocessed:
                 ptr_t = ptr + 2
                 If ptr_t > 1000 Then ptr_t = ptr_t - 1000
                 If num_bytes >= 2 Then
-                    x_Start = ptr_t
+                    RxStart = ptr_t
                     WriteEvent(COLOR_Label, "PLM: ")
                     For ptr_t = 0 To 2
-                        WriteEvent(COLOR_AllText, GetHex(x(ptr + ptr_t), 2) & " ")
+                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + ptr_t), 2) & " ")
                     Next ptr_t
                     WriteEvent(COLOR_AllText, vbCrLf)
                 End If
@@ -1679,14 +1679,14 @@ devprocessed:
                 ptr_t = ptr + 2
                 If ptr_t > 1000 Then ptr_t = ptr_t - 1000
                 If num_bytes >= 2 Then
-                    x_Start = ptr_t
+                    RxStart = ptr_t
                     WriteEvent(COLOR_Label, "PLM: Cancel ALL-Linking 0x65 ACK/NAK: ")
-                    If x(ptr + 2) = ACK Then
+                    If RxBuffer(ptr + 2) = ACK Then
                         WriteEvent(COLOR_AllText, "06 (success)" & vbCrLf)
-                    ElseIf x(ptr + 2) = NAK Then
+                    ElseIf RxBuffer(ptr + 2) = NAK Then
                         WriteEvent(COLOR_NAK, "15 (failed)" & vbCrLf)
                     Else
-                        WriteEvent(COLOR_AllText, GetHex(x(ptr + 2), 2) & " (?)" & vbCrLf)
+                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + 2), 2) & " (?)" & vbCrLf)
                     End If
 
                 End If
@@ -1695,18 +1695,18 @@ devprocessed:
                 ptr_t = ptr + 2
                 If ptr_t > 1000 Then ptr_t = ptr_t - 1000
                 If num_bytes >= 2 Then
-                    x_Start = ptr_t
+                    RxStart = ptr_t
                     ' ACK means the first record follows as a &H57 and is stored at index 1. NAK
                     ' means the database is empty.
-                    If x(ptr + 2) = ACK Then
+                    If RxBuffer(ptr + 2) = ACK Then
                         PLM_Links = 1
                     Else
                         PLM_Links = 0
                     End If
                     If mnuShowDetail.Checked Then
                         WriteEvent(COLOR_Label, "PLM: 0x69 Get First ALL-Link record: ")
-                        WriteEvent(COLOR_AllText, GetHex(x(ptr + 2), 2))
-                        Select Case x(ptr + 2)
+                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + 2), 2))
+                        Select Case RxBuffer(ptr + 2)
                             Case ACK
                                 WriteEvent(COLOR_AllText, " (ACK)")
                             Case NAK
@@ -1718,7 +1718,7 @@ devprocessed:
                     ' The PLM links form is refreshed or shown when the dump ends with a NAK, but
                     ' only if it was requested through Open_EditPLM. Open_EditPLM is cleared here,
                     ' so a later dump does not reopen the form.
-                    If x(ptr + 2) = NAK And Open_EditPLM Then
+                    If RxBuffer(ptr + 2) = NAK And Open_EditPLM Then
                         Open_EditPLM = False
                         If frmPLMLinks.Visible Then
                             'refresh it
@@ -1734,13 +1734,13 @@ devprocessed:
                 ptr_t = ptr + 2
                 If ptr_t > 1000 Then ptr_t = ptr_t - 1000
                 If num_bytes >= 2 Then
-                    x_Start = ptr_t
+                    RxStart = ptr_t
                     ' A NAK leaves PLM_Links at the number of records stored.
-                    If x(ptr + 2) = ACK Then PLM_Links = PLM_Links + 1
+                    If RxBuffer(ptr + 2) = ACK Then PLM_Links = PLM_Links + 1
                     If mnuShowDetail.Checked Then
                         WriteEvent(COLOR_Label, "PLM: 0x6A Get Next ALL-Link record: ")
-                        WriteEvent(COLOR_AllText, GetHex(x(ptr + 2), 2))
-                        Select Case x(ptr + 2)
+                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + 2), 2))
+                        Select Case RxBuffer(ptr + 2)
                             Case ACK
                                 WriteEvent(COLOR_AllText, " (ACK)")
                             Case NAK
@@ -1749,7 +1749,7 @@ devprocessed:
                         WriteEvent(COLOR_AllText, vbCrLf)
                     End If
 
-                    If x(ptr + 2) = NAK And Open_EditPLM Then
+                    If RxBuffer(ptr + 2) = NAK And Open_EditPLM Then
                         Open_EditPLM = False
                         If frmPLMLinks.Visible Then
                             'refresh it
@@ -1767,12 +1767,12 @@ devprocessed:
                 ptr_t = ptr + 11
                 If ptr_t > 1000 Then ptr_t = ptr_t - 1000
                 If num_bytes >= 11 Then
-                    x_Start = ptr_t
-                    targetaddress = GetHex(x(ptr + 5), 2) & "." & GetHex(x(ptr + 6), 2) & "." & GetHex(x(ptr + 7), 2)
+                    RxStart = ptr_t
+                    targetaddress = GetHex(RxBuffer(ptr + 5), 2) & "." & GetHex(RxBuffer(ptr + 6), 2) & "." & GetHex(RxBuffer(ptr + 7), 2)
                     If mnuShowDetail.Checked Then
                         WriteEvent(COLOR_Label, "PLM: Manage ALL-Link Record 0x6F: Code: ")
-                        WriteEvent(COLOR_AllText, GetHex(x(ptr + 2), 2))
-                        Select Case x(ptr + 2)
+                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + 2), 2))
+                        Select Case RxBuffer(ptr + 2)
                             Case 0
                                 WriteEvent(COLOR_AllText, " (Check for record)")
                             Case 1
@@ -1789,21 +1789,21 @@ devprocessed:
                                 WriteEvent(COLOR_AllText, " (?)")
                         End Select
                         WriteEvent(COLOR_Label, " Link Flags: ")
-                        WriteEvent(COLOR_AllText, GetHex(x(ptr + 3), 2))
+                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + 3), 2))
                         WriteEvent(COLOR_Label, " Group: ")
-                        WriteEvent(COLOR_AllText, GetHex(x(ptr + 4), 2))
+                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + 4), 2))
                         WriteEvent(COLOR_Label, " Address: ")
                         WriteEvent(COLOR_AllText, targetaddress & " (" & GetDeviceNameFromAddress(targetaddress) & ")")
                         WriteEvent(COLOR_Label, " Link Data: ")
-                        WriteEvent(COLOR_AllText, GetHex(x(ptr + 8), 2) & " " & GetHex(x(ptr + 9), 2) & " " & GetHex(x(ptr + 10), 2))
+                        WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + 8), 2) & " " & GetHex(RxBuffer(ptr + 9), 2) & " " & GetHex(RxBuffer(ptr + 10), 2))
                         WriteEvent(COLOR_Label, " ACK/NAK: ")
-                        Select Case x(ptr + 11)
+                        Select Case RxBuffer(ptr + 11)
                             Case ACK
                                 WriteEvent(COLOR_AllText, "06 (executed correctly)" & vbCrLf)
                             Case NAK
                                 WriteEvent(COLOR_NAK, "15 (failed)" & vbCrLf)
                             Case Else
-                                WriteEvent(COLOR_AllText, GetHex(x(ptr + 11), 2) & " (?)" & vbCrLf)
+                                WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + 11), 2) & " (?)" & vbCrLf)
                         End Select
                     End If
                 End If
@@ -1812,13 +1812,13 @@ devprocessed:
                 ' Only the STX is skipped, so the scan at the top resynchronises on the next STX.
                 ' Without this the same bytes would be parsed on every call. The bytes printed
                 ' below are not consumed.
-                x_Start = x_Start + 1
-                If x_Start > 1000 Then x_Start = x_Start - 1000
+                RxStart = RxStart + 1
+                If RxStart > 1000 Then RxStart = RxStart - 1000
                 WriteEvent(COLOR_Label, "PLM: Unrecognized command received: ")
-                Debug.WriteLine("Unrecognized command received " & GetHex(x(ptr), 2) & " " & GetHex(x(ptr + 1), 2) & " " & GetHex(x(ptr + 2), 2))
+                Debug.WriteLine("Unrecognized command received " & GetHex(RxBuffer(ptr), 2) & " " & GetHex(RxBuffer(ptr + 1), 2) & " " & GetHex(RxBuffer(ptr + 2), 2))
 
                 For ptr_t = 0 To num_bytes
-                    WriteEvent(COLOR_AllText, GetHex(x(ptr + ptr_t), 2))
+                    WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + ptr_t), 2))
                 Next ptr_t
 
         End Select

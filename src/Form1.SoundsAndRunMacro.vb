@@ -194,16 +194,16 @@ RunMacro_error:
         Dim serialInvoker As mySerialDelegate = New mySerialDelegate(AddressOf PLM) 'use the delegate as the invoking object for delegate synchronization
         Do While SerialPLM.BytesToRead <> 0
             ' Runs on the serial port's worker thread; incoming bytes go into a ring at indexes 1
-            ' to 1000, and x must hold at least index 1030.
-            x(x_LastWrite + 1) = SerialPLM.ReadByte
+            ' to 1000, and RxBuffer must hold at least index 1030.
+            RxBuffer(RxLastWrite + 1) = SerialPLM.ReadByte
             ' Zeroes a byte nine places ahead of the newest one, so a reader scanning forward
             ' meets a 0 past the fresh data.
-            x(x_LastWrite + 10) = 0
+            RxBuffer(RxLastWrite + 10) = 0
             ' Bytes at indexes 1 to 30 are also copied to 1001 to 1030, so a message that wraps
             ' past 1000 can still be read in one forward pass.
-            If x_LastWrite < 30 Then x(x_LastWrite + 1001) = x(x_LastWrite + 1) 'put the first chars into the end of the array so that chars that "wrap around" can be interpreted
-            x_LastWrite = x_LastWrite + 1
-            If x_LastWrite > 1000 Then x_LastWrite = 1
+            If RxLastWrite < 30 Then RxBuffer(RxLastWrite + 1001) = RxBuffer(RxLastWrite + 1) 'put the first chars into the end of the array so that chars that "wrap around" can be interpreted
+            RxLastWrite = RxLastWrite + 1
+            If RxLastWrite > 1000 Then RxLastWrite = 1
         Loop
         ' Only the delegate call is queued here; PLM then runs on the form's thread, which may be
         ' after more bytes have arrived.

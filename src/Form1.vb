@@ -49,16 +49,10 @@ Partial Friend Class Form1
         Dim ManualChangeDirection As Short
 
         Public PLM_running As Boolean
-        ''' <summary>
-        ''' The upper bound is 1030, so the array has 1031 bytes, indices 0 to 1030. Public so code
-        ''' outside the form can reach it.
-        ''' </summary>
-        Public x(1030) As Byte
-        ''' <summary>
-        ''' Short holds up to 32767, which covers every index of x.
-        ''' </summary>
-        Public x_LastWrite As Short
-        Public x_Start As Short
+        ' PLM receive ring (see PLM): bytes at 1 to 1000, the first 30 repeated at 1001 to 1030
+        Public RxBuffer(1030) As Byte
+        Public RxLastWrite As Short
+        Public RxStart As Short
         Public retrying_nak As Boolean
 
         Dim gTimeCounter As Decimal

@@ -514,11 +514,11 @@ Public Class DeviceAndMacroTests
     ' Puts bytes into the receive ring exactly as SerialPLM_DataReceived does, then runs the decoder.
     Private Sub Feed(ByVal ParamArray bytes() As Byte)
         For Each b As Byte In bytes
-            f.x(f.x_LastWrite + 1) = b
-            f.x(f.x_LastWrite + 10) = 0
-            If f.x_LastWrite < 30 Then f.x(f.x_LastWrite + 1001) = f.x(f.x_LastWrite + 1)
-            f.x_LastWrite = f.x_LastWrite + 1
-            If f.x_LastWrite > 1000 Then f.x_LastWrite = 1
+            f.RxBuffer(f.RxLastWrite + 1) = b
+            f.RxBuffer(f.RxLastWrite + 10) = 0
+            If f.RxLastWrite < 30 Then f.RxBuffer(f.RxLastWrite + 1001) = f.RxBuffer(f.RxLastWrite + 1)
+            f.RxLastWrite = f.RxLastWrite + 1
+            If f.RxLastWrite > 1000 Then f.RxLastWrite = 1
         Next
         f.PLM()
     End Sub
@@ -528,8 +528,8 @@ Public Class DeviceAndMacroTests
         OnUI(Sub()
             Fresh()
             f.AddDevice("1A.2B.3C", "Hall", Protocol.Insteon1, 255, 255, 0, "", 0, 0)
-            f.x_Start = 990
-            f.x_LastWrite = 990
+            f.RxStart = 990
+            f.RxLastWrite = 990
             Feed(2, &H60, &H44, &H85, &H11, 3, &H15, &H9B, 6)
             Assert.Equal(3S, Field("Controller").GetValue(f))
             Assert.Equal("44.85.11", PLM_Address)
@@ -539,7 +539,7 @@ Public Class DeviceAndMacroTests
             Feed(2, &H50, &H1A, &H2B, &H3C, &H44, &H85, &H11, &HF, &H13, 0)
             Assert.Equal({False, True}, {Dev(1).Device_On, Dev(1).Level = 0})
             Assert.Equal({"Off", "0"}, {Cell(0, 2), Cell(0, 3)})
-            Assert.Equal(f.x_LastWrite, f.x_Start)
+            Assert.Equal(f.RxLastWrite, f.RxStart)
             Feed(2, &H50, &H1A, &H2B, &H3C, &H44, &H85, &H11, &HF, &H17, 1) ' held up: the level ramps on tmrManualChange
             Dim detail As Boolean = f.mnuShowDetail.Checked
             f.mnuShowDetail.Checked = False
