@@ -61,9 +61,9 @@ Partial Friend Class Form1
 
         Dim sourceaddress As String
         Dim targetaddress As String
-        Dim test As Boolean
+        Dim IsShownDevice As Boolean
 
-        Dim devcnt, devcnt2 As Short
+        Dim devnum, groupcount As Short
         Dim devcat As Byte
         Dim subcat, firmware As Byte
 
@@ -180,12 +180,11 @@ Partial Friend Class Form1
                         'or might be a dup message
                     Else
 
-                        ' test marks the device currently shown in cmbAddress. Only that device's
-                        ' detail view is refreshed.
+                        ' Only the device shown in cmbAddress has its detail view refreshed.
                         If sourceaddress = cmbAddress.Text Then
-                            test = True
+                            IsShownDevice = True
                         Else
-                            test = False
+                            IsShownDevice = False
                         End If
 
                         If mnuShowDetail.Checked Then
@@ -229,9 +228,9 @@ Partial Friend Class Form1
                         End If
 
 
-                        ' Dev is indexed from 1 and grid rows from 0, hence devcnt - 1 in the grid
+                        ' Dev is indexed from 1 and grid rows from 0, hence devnum - 1 in the grid
                         ' calls below.
-                        devcnt = GetDeviceNumFromAddress(sourceaddress)
+                        devnum = GetDeviceNumFromAddress(sourceaddress)
 
 
                         Select Case cmd1
@@ -247,34 +246,34 @@ Partial Friend Class Form1
                                 Select Case cmd2
                                     Case 0
                                         WriteEvent(COLOR_AllText, "i1" & vbCrLf)
-                                        Dev(devcnt).Protocol = Protocol.Insteon1
+                                        Dev(devnum).Protocol = Protocol.Insteon1
 
                                     Case 1
                                         WriteEvent(COLOR_AllText, "i2" & vbCrLf)
-                                        Dev(devcnt).Protocol = Protocol.Insteon1x2
+                                        Dev(devnum).Protocol = Protocol.Insteon1x2
 
                                     Case 2
                                         WriteEvent(COLOR_AllText, "i2cs" & vbCrLf)
-                                        Dev(devcnt).Protocol = Protocol.Insteon2
+                                        Dev(devnum).Protocol = Protocol.Insteon2
 
                                     Case &HFF
                                         WriteEvent(COLOR_AllText, "no answer (probably i2cs device not linked to the PLM)" & vbCrLf)
                                         'assume this is an i2cs device
-                                        Dev(devcnt).Protocol = Protocol.Insteon2
+                                        Dev(devnum).Protocol = Protocol.Insteon2
 
                                     ' Any other cmd2 leaves Protocol unchanged.
                                     Case Else
                                         WriteEvent(COLOR_AllText, "(nonstandard response: " & GetHex(cmd2, 2) & ")" & vbCrLf)
                                 End Select
-                                If test Then UpdateDeviceDetails(devcnt)
+                                If IsShownDevice Then UpdateDeviceDetails(devnum)
 
                         End Select
 
                         'process command to device
-                        msg = Dev(devcnt).Name
+                        msg = Dev(devnum).Name
                         ' msg is the display name used in log lines, sounds and macros. Unnamed
                         ' devices fall back to their address.
-                        If msg = "" Then msg = Dev(devcnt).Address
+                        If msg = "" Then msg = Dev(devnum).Address
 
                         ' Level and on/off state are updated for every message type except one
                         ' with both the FLAG_ACK and FLAG_NAK bits set.
@@ -283,52 +282,52 @@ Partial Friend Class Form1
                             Select Case cmd1
 
                                 Case CMD_ON_FAST, CMD_ON
-                                    Dev(devcnt).Device_On = True
+                                    Dev(devnum).Device_On = True
                                     ' Bit &H40 marks an ALL-Link group message. For these cmd2 is
                                     ' not read as a level, and group on is recorded as 100.
                                     If (flags And &H40) = &H40 Then
-                                        Dev(devcnt).Level = 100
+                                        Dev(devnum).Level = 100
                                     Else
                                         ' Maps cmd2 0 to 255 onto 0 to 100: 255 / 2.55 = 100, and
                                         ' 128 / 2.55 ≈ 50.2 before it is stored in Level.
-                                        Dev(devcnt).Level = cmd2 / 2.55
+                                        Dev(devnum).Level = cmd2 / 2.55
                                     End If
 
                                 Case CMD_ONATRATE
 
-                                    Dev(devcnt).Device_On = True
+                                    Dev(devnum).Device_On = True
                                     If (flags And &H40) = &H40 Then
-                                        Dev(devcnt).Level = 100
+                                        Dev(devnum).Level = 100
                                     Else
                                         ' Only the high nibble of cmd2 is read as a level here.
                                         ' Forcing the low nibble to F makes &HF0 give 255 / 2.55 =
                                         ' 100 and &H70 give 127 / 2.55 ≈ 49.8.
-                                        Dev(devcnt).Level = (cmd2 Or &HF) / 2.55
+                                        Dev(devnum).Level = (cmd2 Or &HF) / 2.55
                                     End If
 
                                 Case CMD_OFF_FAST, CMD_OFF, CMD_OFFATRATE
-                                    Dev(devcnt).Device_On = False
-                                    Dev(devcnt).Level = 0
+                                    Dev(devnum).Device_On = False
+                                    Dev(devnum).Level = 0
 
                                 Case CMD_BRIGHT 'bright continue
 
-                                    Dev(devcnt).Device_On = True
+                                    Dev(devnum).Device_On = True
                                     ' Each bright or dim step moves the level by 3, clamped to
                                     ' 0..100. Bright always marks the device on. Dim marks it off
                                     ' only on reaching 0.
-                                    Dev(devcnt).Level = Dev(devcnt).Level + 3
-                                    If Dev(devcnt).Level > 100 Then
-                                        Dev(devcnt).Level = 100
+                                    Dev(devnum).Level = Dev(devnum).Level + 3
+                                    If Dev(devnum).Level > 100 Then
+                                        Dev(devnum).Level = 100
                                     End If
 
                                 Case CMD_DIM 'dim continue
 
-                                    Dev(devcnt).Level = Dev(devcnt).Level - 3
-                                    If Dev(devcnt).Level < 0 Then
-                                        Dev(devcnt).Level = 0
+                                    Dev(devnum).Level = Dev(devnum).Level - 3
+                                    If Dev(devnum).Level < 0 Then
+                                        Dev(devnum).Level = 0
                                     End If
-                                    If Dev(devcnt).Level = 0 Then
-                                        Dev(devcnt).Device_On = False
+                                    If Dev(devnum).Level = 0 Then
+                                        Dev(devnum).Device_On = False
                                     End If
 
                             End Select
@@ -338,39 +337,39 @@ Partial Friend Class Form1
                             ' Checking is set when the status request is sent at stop manual
                             ' change.
                             If (flags And &HE0) = FLAG_ACK Then
-                                If Dev(devcnt).Checking Then
+                                If Dev(devnum).Checking Then
                                     'if link dump is active then don't assume device is off when
                                     'it's actually on
-                                    Dev(devcnt).Level = cmd2 / 2.55
-                                    If Dev(devcnt).Level > 0 Then
-                                        Dev(devcnt).Device_On = True
+                                    Dev(devnum).Level = cmd2 / 2.55
+                                    If Dev(devnum).Level > 0 Then
+                                        Dev(devnum).Device_On = True
                                     Else
-                                        Dev(devcnt).Device_On = False
+                                        Dev(devnum).Device_On = False
                                     End If
                                 End If
                             End If
 
-                            If Dev(devcnt).Device_On Then
-                                grdDevices.set_TextMatrix(devcnt - 1, 2, "On")
+                            If Dev(devnum).Device_On Then
+                                grdDevices.set_TextMatrix(devnum - 1, 2, "On")
                             Else
-                                grdDevices.set_TextMatrix(devcnt - 1, 2, "Off")
+                                grdDevices.set_TextMatrix(devnum - 1, 2, "Off")
                             End If
 
                             ' Column 2 shows On/Off, column 3 the level and column 4 the device
                             ' type.
-                            grdDevices.set_TextMatrix(devcnt - 1, 3, VB6.Format(Dev(devcnt).Level))
+                            grdDevices.set_TextMatrix(devnum - 1, 3, VB6.Format(Dev(devnum).Level))
 
                         End If
                         ' A reply while Checking clears Checking and records LastCommand 0 and
                         ' group 0. It also bypasses the logging, sound and macro dispatch below,
                         ' so the status reply never fires a macro.
-                        If Dev(devcnt).Checking Then
+                        If Dev(devnum).Checking Then
 
-                            Dev(devcnt).Checking = False
-                            Dev(devcnt).LastCommand = 0
-                            Dev(devcnt).LastFlags = flags And &HE0
-                            Dev(devcnt).LastTime = Now
-                            Dev(devcnt).LastGroup = 0
+                            Dev(devnum).Checking = False
+                            Dev(devnum).LastCommand = 0
+                            Dev(devnum).LastFlags = flags And &HE0
+                            Dev(devnum).LastTime = Now
+                            Dev(devnum).LastGroup = 0
 
                         Else
 
@@ -389,45 +388,45 @@ Partial Friend Class Form1
                                         WriteEvent(COLOR_STATUS, msg & " broadcast 'Set Button Pressed' DevCat: " & GetHex(devcat, 2) & " SubCat: " & GetHex(subcat, 2) & " Firmware: " & GetHex(firmware, 2) & vbCrLf)
 
                                         'fill in properties of the device if they are not defined
-                                        devcnt2 = Dev(devcnt).Groups
-                                        ' devcnt2 starts as the stored group count. It is zeroed
+                                        groupcount = Dev(devnum).Groups
+                                        ' groupcount starts as the stored group count. It is zeroed
                                         ' when DevCat or SubCat was unknown (&HFF), so Groups is
                                         ' recomputed from the new category. A stored count of 0
                                         ' also triggers the recompute.
-                                        If Dev(devcnt).DevCat = &HFF Then
-                                            Dev(devcnt).DevCat = devcat
-                                            devcnt2 = 0
+                                        If Dev(devnum).DevCat = &HFF Then
+                                            Dev(devnum).DevCat = devcat
+                                            groupcount = 0
                                         End If
-                                        If Dev(devcnt).SubCat = &HFF Then
-                                            Dev(devcnt).SubCat = subcat
-                                            devcnt2 = 0
+                                        If Dev(devnum).SubCat = &HFF Then
+                                            Dev(devnum).SubCat = subcat
+                                            groupcount = 0
                                         End If
                                         ' Here Firmware 0 means unknown, while DevCat and SubCat
                                         ' use &HFF.
-                                        If Dev(devcnt).Firmware = 0 Then
-                                            Dev(devcnt).Firmware = firmware
+                                        If Dev(devnum).Firmware = 0 Then
+                                            Dev(devnum).Firmware = firmware
                                         End If
-                                        If devcnt2 = 0 Then
-                                            Dev(devcnt).Groups = InsteonGroups(devcat, subcat)
+                                        If groupcount = 0 Then
+                                            Dev(devnum).Groups = InsteonGroups(devcat, subcat)
                                         End If
                                         ' DeviceType is filled only when it is empty or "Unknown",
                                         ' so a type already set is kept.
-                                        If (Dev(devcnt).DeviceType = "") Or (Dev(devcnt).DeviceType = "Unknown") Then
-                                            Dev(devcnt).DeviceType = InsteonDeviceType(devcat, subcat)
-                                            grdDevices.set_TextMatrix(devcnt - 1, 4, Dev(devcnt).DeviceType)
+                                        If (Dev(devnum).DeviceType = "") Or (Dev(devnum).DeviceType = "Unknown") Then
+                                            Dev(devnum).DeviceType = InsteonDeviceType(devcat, subcat)
+                                            grdDevices.set_TextMatrix(devnum - 1, 4, Dev(devnum).DeviceType)
                                         End If
 
-                                        If test Then UpdateDeviceDetails(devcnt)
+                                        If IsShownDevice Then UpdateDeviceDetails(devnum)
                                     Else
                                         WriteEvent(COLOR_STATUS, msg & " broadcast command " & GetHex(cmd1, 2) & vbCrLf)
 
                                     End If
                                     ' Broadcasts are recorded with group 0, and the group
                                     ' duplicate checks compare against these fields.
-                                    Dev(devcnt).LastCommand = cmd1
-                                    Dev(devcnt).LastFlags = flags And &HE0
-                                    Dev(devcnt).LastTime = Now
-                                    Dev(devcnt).LastGroup = 0
+                                    Dev(devnum).LastCommand = cmd1
+                                    Dev(devnum).LastFlags = flags And &HE0
+                                    Dev(devnum).LastTime = Now
+                                    Dev(devnum).LastGroup = 0
 
                                 Case FLAG_DIRECT, FLAG_GROUPCLEANUP, FLAG_GROUPBROADCAST
 
@@ -440,26 +439,26 @@ Partial Friend Class Form1
                                             'group broadcast - the group is in the low byte of the target address
                                             groupx = RxBuffer(ptr + PLt_Address)
                                             'if dup, ignore, else process
-                                            If cmd1 = Dev(devcnt).LastCommand And groupx = Dev(devcnt).LastGroup Then
+                                            If cmd1 = Dev(devnum).LastCommand And groupx = Dev(devnum).LastGroup Then
                                                 ' A repeat of the same command, group and message
                                                 ' type less than 1 apart by DateDiff in seconds is
                                                 ' treated as a duplicate and skipped.
-                                                If (flags And &HE0) = Dev(devcnt).LastFlags Then
-                                                    If DateDiff(DateInterval.Second, Dev(devcnt).LastTime, Now) < 1 Then GoTo devprocessed
+                                                If (flags And &HE0) = Dev(devnum).LastFlags Then
+                                                    If DateDiff(DateInterval.Second, Dev(devnum).LastTime, Now) < 1 Then GoTo devprocessed
                                                 End If
                                             End If
                                         Else
                                             '(ADDRESS), Cmd1 = Device Cmd, Cmd2 = Group #
                                             groupx = cmd2
-                                            If cmd1 = Dev(devcnt).LastCommand And groupx = Dev(devcnt).LastGroup Then
-                                                If (Dev(devcnt).LastFlags And &HE0) = FLAG_GROUPBROADCAST Then
+                                            If cmd1 = Dev(devnum).LastCommand And groupx = Dev(devnum).LastGroup Then
+                                                If (Dev(devnum).LastFlags And &HE0) = FLAG_GROUPBROADCAST Then
                                                     ' A group cleanup that follows a group broadcast
                                                     ' with the same command and group within 3 seconds
                                                     ' repeats a command already acted on, so it is
                                                     ' skipped. Skipped messages do not update the Last
                                                     ' fields, so every later cleanup is still measured
                                                     ' from the original broadcast.
-                                                    If DateDiff(DateInterval.Second, Dev(devcnt).LastTime, Now) < 3 Then GoTo devprocessed
+                                                    If DateDiff(DateInterval.Second, Dev(devnum).LastTime, Now) < 3 Then GoTo devprocessed
                                                 End If
                                             End If
                                         End If
@@ -471,10 +470,10 @@ Partial Friend Class Form1
                                     ' These fields are recorded before logging and macros run.
                                     ' They drive the duplicate checks above for the next message
                                     ' from this device.
-                                    Dev(devcnt).LastCommand = cmd1
-                                    Dev(devcnt).LastFlags = flags And &HE0
-                                    Dev(devcnt).LastTime = Now
-                                    Dev(devcnt).LastGroup = groupx
+                                    Dev(devnum).LastCommand = cmd1
+                                    Dev(devnum).LastFlags = flags And &HE0
+                                    Dev(devnum).LastTime = Now
+                                    Dev(devnum).LastGroup = groupx
 
                                     WriteEvent(COLOR_CMDTIME, VB6.Format(TimeOfDay) & " ")
                                     If groupx > 0 Then
@@ -490,7 +489,7 @@ Partial Friend Class Form1
                                     ' The activity log gets one line per named device: * on, /
                                     ' off, + bright, - dim, S? status request and ~ anything else,
                                     ' each followed by the group number.
-                                    If LoggedIn And Len(Dev(devcnt).Name) > 0 Then
+                                    If LoggedIn And Len(Dev(devnum).Name) > 0 Then
                                         frmHack.WriteNoRefresh()
                                         frmHack.WriteHackLog(COLOR_CMDTIME, VB6.Format(TimeOfDay) & " ", 0, True)
                                         Select Case cmd1
@@ -518,7 +517,7 @@ Partial Friend Class Form1
 
                                         Case CMD_ON, CMD_ON_FAST, CMD_ONATRATE
                                             ' All unnamed devices share the "Undefined" sound.
-                                            If Dev(devcnt).Name = "" Then
+                                            If Dev(devnum).Name = "" Then
                                                 PlaySound("Undefined")
                                             Else
                                                 PlaySound(msg)
@@ -533,7 +532,7 @@ Partial Friend Class Form1
                                             End If
 
                                         Case CMD_OFF_FAST, CMD_OFF, CMD_OFFATRATE
-                                            If Dev(devcnt).Name = "" Then
+                                            If Dev(devnum).Name = "" Then
                                                 PlaySound("Undefined")
                                             Else
                                                 PlaySound(msg)
@@ -564,7 +563,7 @@ Partial Friend Class Form1
                                             ' to RunMacro for dim and bright above; cmd2 0 selects
                                             ' 2. The timer runs until a stop manual change (&H18)
                                             ' arrives.
-                                            ManualChange = devcnt
+                                            ManualChange = devnum
                                             ManualChangeGroup = groupx
                                             If cmd2 = 0 Then
                                                 ManualChangeDirection = 2
@@ -583,10 +582,10 @@ Partial Friend Class Form1
 
                                             ' Checking makes the ACK reply to the request below
                                             ' update the level and bypass the macros.
-                                            Dev(devcnt).Checking = True
+                                            Dev(devnum).Checking = True
 
                                             'send an Insteon Standard command to the address of the device
-                                            msg = Replace(Dev(devcnt).Address, ".", " ")
+                                            msg = Replace(Dev(devnum).Address, ".", " ")
                                             ' msg now holds the address with spaces and is
                                             ' consumed by NextWord, so past this point it no
                                             ' longer holds the display name. The message is eight
@@ -632,11 +631,11 @@ Partial Friend Class Form1
                                                 WriteEvent(COLOR_STATUS, "LED Disabled (Set Operating Flag 02 to change)" & vbCrLf)
                                             End If
 
-                                            Select Case Dev(devcnt).DevCat
+                                            Select Case Dev(devnum).DevCat
 
                                                 Case 0 'controller
 
-                                                    Select Case Dev(devcnt).SubCat
+                                                    Select Case Dev(devnum).SubCat
 
                                                         Case 4, 6
                                                             If cmd2 And &H4 Then
@@ -674,7 +673,7 @@ Partial Friend Class Form1
                                                         WriteEvent(COLOR_STATUS, "Resume Dim Disabled (Set Operating Flag 04 to change)" & vbCrLf)
                                                     End If
 
-                                                    Select Case Dev(devcnt).SubCat
+                                                    Select Case Dev(devnum).SubCat
 
                                                         Case 9, 10, 12, &H1B, &H1C '8-button wall remote
                                                             If cmd2 And &H8 Then
@@ -708,7 +707,7 @@ Partial Friend Class Form1
                                                     End Select
                                                 Case 2 'relay/appliance
 
-                                                    Select Case Dev(devcnt).SubCat
+                                                    Select Case Dev(devnum).SubCat
                                                         Case &HE 'On/Off module in timer mode
                                                             ' For SubCat &HE a set &H4 bit is shown as the
                                                             ' countdown timer disabled. On other relays the same
@@ -779,19 +778,19 @@ Partial Friend Class Form1
                                     End Select
 
 
-                                    Dev(devcnt).LastCommand = cmd1
-                                    Dev(devcnt).LastFlags = flags And &HE0
-                                    Dev(devcnt).LastTime = Now
-                                    Dev(devcnt).LastGroup = 0
+                                    Dev(devnum).LastCommand = cmd1
+                                    Dev(devnum).LastFlags = flags And &HE0
+                                    Dev(devnum).LastTime = Now
+                                    Dev(devnum).LastGroup = 0
 
                                 Case FLAG_NAK, FLAG_NAKGROUPCLEANUP
                                     WriteEvent(COLOR_CMDTIME, VB6.Format(TimeOfDay) & " ")
                                     WriteEvent(COLOR_STATUS, GetDeviceNameFromAddress(sourceaddress))
                                     WriteEvent(COLOR_NAK, " NAK to command " & GetHex(cmd1, 2) & " (" & CommandsInsteon(cmd1) & ")" & vbCrLf)
-                                    Dev(devcnt).LastCommand = cmd1
-                                    Dev(devcnt).LastFlags = flags And &HE0
-                                    Dev(devcnt).LastTime = Now
-                                    Dev(devcnt).LastGroup = 0
+                                    Dev(devnum).LastCommand = cmd1
+                                    Dev(devnum).LastFlags = flags And &HE0
+                                    Dev(devnum).LastTime = Now
+                                    Dev(devnum).LastGroup = 0
 
 
                             End Select
@@ -811,45 +810,45 @@ devprocessed:
                     RxStart = ptr_t
                     sourceaddress = GetHex(RxBuffer(ptr + PH_Address), 2) & "." & GetHex(RxBuffer(ptr + PM_Address), 2) & "." & GetHex(RxBuffer(ptr + PL_Address), 2)
                     targetaddress = GetHex(RxBuffer(ptr + PHt_Address), 2) & "." & GetHex(RxBuffer(ptr + PMt_Address), 2) & "." & GetHex(RxBuffer(ptr + PLt_Address), 2)
-                    ' devcnt is 0 for an unlisted source. Every device update below requires
-                    ' devcnt > 0.
-                    devcnt = GetDeviceNumFromAddress(sourceaddress)
+                    ' devnum is 0 for an unlisted source. Every device update below requires
+                    ' devnum > 0.
+                    devnum = GetDeviceNumFromAddress(sourceaddress)
                     flags = RxBuffer(ptr + PFlags)
                     cmd1 = RxBuffer(ptr + PCmd1)
                     cmd2 = RxBuffer(ptr + PCmd2)
 
                     ' cmd1 3 with cmd2 0 is a product data response. Only fields that are still
                     ' unknown are filled in, so stored values are not overwritten.
-                    If cmd1 = &H3 And cmd2 = 0 And devcnt > 0 Then
+                    If cmd1 = &H3 And cmd2 = 0 And devnum > 0 Then
                         'product data response, update device if mapped
                         Debug.Print("PDR received, updating device." & vbCrLf)
                         'get iPK
-                        If Dev(devcnt).IPK = 0 Then
+                        If Dev(devnum).IPK = 0 Then
                             ' The product key is D2, D3 and D4 taken high byte first: 01 02 03
                             ' gives 65536 + 512 + 3 = 66051. IPK 0 means not yet known. The
                             ' largest value, 16777215, fits in Integer.
-                            Dev(devcnt).IPK = 65536 * RxBuffer(ptr + PUserData2) + 256 * RxBuffer(ptr + PUserData3) + RxBuffer(ptr + PUserData4)
+                            Dev(devnum).IPK = 65536 * RxBuffer(ptr + PUserData2) + 256 * RxBuffer(ptr + PUserData3) + RxBuffer(ptr + PUserData4)
                         End If
                         'get devcat
-                        If Dev(devcnt).DevCat = &HFF Then Dev(devcnt).DevCat = RxBuffer(ptr + PUserData5)
+                        If Dev(devnum).DevCat = &HFF Then Dev(devnum).DevCat = RxBuffer(ptr + PUserData5)
                         'check if subcat defined, and if not set other stuff
-                        If Dev(devcnt).SubCat = &HFF Then
+                        If Dev(devnum).SubCat = &HFF Then
                             ' Firmware is replaced only together with an unknown SubCat. The Set
                             ' Button path instead tests Firmware for 0.
-                            Dev(devcnt).SubCat = RxBuffer(ptr + PUserData6)
-                            Dev(devcnt).Firmware = RxBuffer(ptr + PUserData7)
-                            If Dev(devcnt).Groups < 2 Then
+                            Dev(devnum).SubCat = RxBuffer(ptr + PUserData6)
+                            Dev(devnum).Firmware = RxBuffer(ptr + PUserData7)
+                            If Dev(devnum).Groups < 2 Then
                                 'Only set the number of groups if it's not already set
                                 'Either the EDIT device number is set or by default this will be set to 1!!!
-                                Dev(devcnt).Groups = InsteonGroups((RxBuffer(ptr + PUserData5)), RxBuffer(ptr + PUserData6))
+                                Dev(devnum).Groups = InsteonGroups((RxBuffer(ptr + PUserData5)), RxBuffer(ptr + PUserData6))
                             End If
-                            If (Dev(devcnt).DeviceType = "") Or (Dev(devcnt).DeviceType = "Unknown") Then
-                                Dev(devcnt).DeviceType = InsteonDeviceType((RxBuffer(ptr + PUserData5)), RxBuffer(ptr + PUserData6))
-                                grdDevices.set_TextMatrix(devcnt - 1, 4, Dev(devcnt).DeviceType)
+                            If (Dev(devnum).DeviceType = "") Or (Dev(devnum).DeviceType = "Unknown") Then
+                                Dev(devnum).DeviceType = InsteonDeviceType((RxBuffer(ptr + PUserData5)), RxBuffer(ptr + PUserData6))
+                                grdDevices.set_TextMatrix(devnum - 1, 4, Dev(devnum).DeviceType)
                             End If
                         End If
                         If sourceaddress = cmbAddress.Text Then
-                            UpdateDeviceDetails(devcnt)
+                            UpdateDeviceDetails(devnum)
                         End If
 
 
@@ -857,13 +856,13 @@ devprocessed:
 
                     ' D2 selects the ALL-Link database operation: 0 request, 1 record response, 2
                     ' write.
-                    If cmd1 = &H2F And devcnt > 0 Then
+                    If cmd1 = &H2F And devnum > 0 Then
                         Select Case RxBuffer(ptr + PUserData2)
                             Case 0
                                 ' A request starts a fresh dump of this device's database unless a
                                 ' single-entry update is pending.
                                 If UpdatingDevLink = 0 Then
-                                    Dev_Link_Address = Dev(devcnt).Address
+                                    Dev_Link_Address = Dev(devnum).Address
                                     Dev_Links = 0
                                 End If
                             Case 1
@@ -1112,7 +1111,7 @@ devprocessed:
                         ElseIf cmd1 = &H2E And RxBuffer(ptr + PUserData2) = 1 Then
                             ' The field layout is chosen from the DevCat and SubCat stored for the
                             ' device, not from the message itself.
-                            If Dev(devcnt).DevCat = 0 And Dev(devcnt).SubCat = 4 Then
+                            If Dev(devnum).DevCat = 0 And Dev(devnum).SubCat = 4 Then
                                 'i2 keypadlinc
                                 WriteEvent(COLOR_Label, "Button: ")
                                 WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + PUserData1), 2) & " ")
@@ -1126,7 +1125,7 @@ devprocessed:
                                         WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + ptr_t), 2) & " " & GetHex(RxBuffer(ptr + ptr_t + 1), 2) & " ")
                                     End If
                                 Next ptr_t
-                            ElseIf Dev(devcnt).DevCat = 0 And Dev(devcnt).SubCat = 5 Then
+                            ElseIf Dev(devnum).DevCat = 0 And Dev(devnum).SubCat = 5 Then
                                 WriteEvent(COLOR_Label, "Button: ")
                                 WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + PUserData1), 2) & " ")
                                 WriteEvent(COLOR_Label, "Awake(sec): ")
@@ -1138,9 +1137,9 @@ devprocessed:
                                 WriteEvent(COLOR_Label, "All-Link trigger bitmap: ")
                                 WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + PUserData6), 2) & " ")
 
-                            ElseIf Dev(devcnt).DevCat = 1 Or Dev(devcnt).DevCat = 2 Then
-                                If (Dev(devcnt).DevCat = 2 And (Dev(devcnt).SubCat = 5 Or Dev(devcnt).SubCat = 15)) _
-                                    Or (Dev(devcnt).DevCat = 1 And (Dev(devcnt).SubCat = 9 Or Dev(devcnt).SubCat = 12 Or Dev(devcnt).SubCat = &H1B Or Dev(devcnt).SubCat = &H1C)) Then
+                            ElseIf Dev(devnum).DevCat = 1 Or Dev(devnum).DevCat = 2 Then
+                                If (Dev(devnum).DevCat = 2 And (Dev(devnum).SubCat = 5 Or Dev(devnum).SubCat = 15)) _
+                                    Or (Dev(devnum).DevCat = 1 And (Dev(devnum).SubCat = 9 Or Dev(devnum).SubCat = 12 Or Dev(devnum).SubCat = &H1B Or Dev(devnum).SubCat = &H1C)) Then
                                     'keypadlinc dimmer, 6 or 8 button LED
                                     WriteEvent(COLOR_Label, "Button: ")
                                     WriteEvent(COLOR_AllText, GetHex(RxBuffer(ptr + PUserData1), 2) & " ")
