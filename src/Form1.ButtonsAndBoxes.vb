@@ -361,8 +361,6 @@ Partial Friend Class Form1
 	End Sub
 	
 	Private Sub cmbCommandToSend_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmbCommandToSend.SelectedIndexChanged
-		Dim SlaveCode As Integer
-		
 		If IsInitializing Then Exit Sub
 		
 		If InsteonControls = True Then
@@ -433,7 +431,6 @@ Partial Friend Class Form1
 		Dim Changed As Boolean
 		Dim CurrentName As String
 		Dim Addr As Short
-		Dim CurrentNumDevices As Short
 		Dim i As Short
 		
 		' Only a typed name that isn't already in the list renames the device in the selected grid
@@ -515,11 +512,7 @@ Partial Friend Class Form1
 		Dim PLMcmd As String
 		Dim Addr As Short
 		Dim CommandNum As Short
-		Dim Checksum As Short
-		
 		Dim cmd(7) As Byte
-		Dim House As Short
-		Dim ID As Short
 		
 		' All three Insteon protocols compare greater than or equal to Insteon1, so this branch
 		' covers each of them.

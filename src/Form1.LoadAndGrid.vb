@@ -10,22 +10,22 @@ Partial Friend Class Form1
     ' dx 3.0.0 - added instead of using MseralPort1 object
     Sub CommandInsteonDim(ByRef Address As String, ByRef Level As Short)
         ' dx 3.0.0
-        Dim node(7) As Byte 'Array to transmit: first byte is address (1), next two bytes are unit (2), fourth byte is command (1)
-        Dim n As Short 'index into Dev array, used to retrieve dim level
-        Dim t As String 'temp variable for conversion from hex
+        Dim Message(7) As Byte
+        Dim DevNum As Short 'index into Dev array, used to retrieve dim level
+        Dim s As String 'temp variable for conversion from hex
         'Send message
-        n = GetDeviceNumFromAddress(Address)
+        DevNum = GetDeviceNumFromAddress(Address)
         ' 0 is treated as no matching device; the device entries used elsewhere start at 1.
-        If n = 0 Then Exit Sub
+        If DevNum = 0 Then Exit Sub
         ' The byte sent is the current level minus the requested one, not the requested level
         ' itself. With current 80 and requested 30 the difference is 50; a request above the
         ' current level gives a negative value, which the next line sets to 0.
-        Level = Dev(n).Level - Level 'Get the difference from current level to new level
+        Level = Dev(DevNum).Level - Level 'Get the difference from current level to new level
 
         If Level < 0 Then Level = 0
         ' Level is ByRef, so the caller's variable ends up holding this scaled value. 50 * 2.55 =
         ' 127.5, which Short conversion rounds to even, giving 128; 100 gives 255.
-        Level = Level * 2.55 ' Covert to Insteon percentage (PLM wants 0=off to 0xff=100%)
+        Level = Level * 2.55 ' Convert to Insteon percentage (PLM wants 0=off to 0xff=100%)
         If Level > 255 Then Level = 255
 
         ' Only the PowerLinc transmits; any other controller leaves without sending anything.
@@ -35,20 +35,20 @@ Partial Friend Class Form1
             Case Controllers.PowerLinc
                 picLEDtransmitOn.Visible = True
                 picLEDtransmitOn.Refresh()
-                node(0) = STX
-                node(1) = &H62
-                t = Replace(Address, ".", " ")
+                Message(0) = STX
+                Message(1) = &H62
+                s = Replace(Address, ".", " ")
                 ' The address is dotted hex such as "AA.BB.CC", split into three words. A part
                 ' that is not hex makes Convert.ToInt32 throw, and nothing here catches it.
-                node(2) = Convert.ToInt32(NextWord(t), 16)
-                node(3) = Convert.ToInt32(NextWord(t), 16)
-                node(4) = Convert.ToInt32(NextWord(t), 16)
-                node(5) = &HF
-                node(6) = CMD_ON
+                Message(2) = Convert.ToInt32(NextWord(s), 16)
+                Message(3) = Convert.ToInt32(NextWord(s), 16)
+                Message(4) = Convert.ToInt32(NextWord(s), 16)
+                Message(5) = &HF
+                Message(6) = CMD_ON
                 ' The clamps above keep Level within 0 to 255, so this narrowing to Byte cannot
                 ' overflow.
-                node(7) = Level
-                SerialPLM.Write(node, 0, 8)
+                Message(7) = Level
+                SerialPLM.Write(Message, 0, 8)
                 Wait(200)
                 picLEDtransmitOn.Visible = False
             Case Else
@@ -474,9 +474,7 @@ Partial Friend Class Form1
 	
     Private Sub grdDevices_EnterCell(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles grdDevices.EnterCell
         Dim daddress As String
-        Dim num As Short
         daddress = grdDevices.get_TextMatrix(grdDevices.Row, 0)
-        num = GetDeviceNumFromAddress(daddress)
         cmbAddress.Text = daddress
         cmbAddress_SelectedIndexChanged(cmbAddress, New System.EventArgs())
 

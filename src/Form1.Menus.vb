@@ -253,12 +253,12 @@ Init_OK:   'CM11A initialization complete
     Public Sub mnuOpen_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuOpen.Click
         Dim a As String = ""
         Dim b_Name As String = ""
-        Dim s As String
+        Dim DeviceType As String
         Dim a_Type, a_Unit, a_Meaning As Short
         Dim Loc As Integer
-        Dim d_Type, d_Status, d_Dim, d_Bright, d_Preset As Byte
-        Dim d_Meaning As Integer
-        Dim day, hour, minute As Short
+        Dim DevProtocol, DevCat, SubCat, Groups, Firmware As Byte
+        Dim IPK As Integer
+        Dim Hr, Min, AMPM As Short
 
         ' A non-empty Opening loads that path without a dialog. Errors on that path jump to
         ' OpenStartError, which exits without a message.
@@ -342,16 +342,16 @@ Init_OK:   'CM11A initialization complete
                         'Input Address
                         Input(Loc, a)
                         Input(Loc, b_Name)
-                        Input(Loc, d_Type)
-                        Input(Loc, d_Status)
-                        Input(Loc, d_Dim)
-                        Input(Loc, d_Bright)
-                        s = ""
-                        Input(Loc, s)
-                        Input(Loc, d_Preset)
-                        Input(Loc, d_Meaning)
+                        Input(Loc, DevProtocol)
+                        Input(Loc, DevCat)
+                        Input(Loc, SubCat)
+                        Input(Loc, Groups)
+                        DeviceType = ""
+                        Input(Loc, DeviceType)
+                        Input(Loc, Firmware)
+                        Input(Loc, IPK)
                         'Add to Program
-                        AddDevice(UCase(a), b_Name, d_Type, d_Status, d_Dim, d_Bright, s, d_Preset, d_Meaning)
+                        AddDevice(UCase(a), b_Name, DevProtocol, DevCat, SubCat, Groups, DeviceType, Firmware, IPK)
 
                     Case "Macro"
                         'Input Address
@@ -374,11 +374,11 @@ Init_OK:   'CM11A initialization complete
             Input(Loc, a)
             Select Case a
                 Case "TimeMacro"
-                    Input(Loc, day) 'day of the week 1-7 (Sunday=1)
-                    Input(Loc, hour) 'Hour 0-23 (Noon = 12, Midnight = 0)
-                    Input(Loc, minute) 'Minute 0-59
+                    Input(Loc, Hr) 'Hour 0-11 (Noon and Midnight = 0)
+                    Input(Loc, Min) 'Minute 0-59
+                    Input(Loc, AMPM) '0 AM, 1 PM, 2 interval
                     Input(Loc, a)
-                    TimeMacro(day, hour, minute) = StringReplace(a, "''", Quote)
+                    TimeMacro(Hr, Min, AMPM) = StringReplace(a, "''", Quote)
                 Case Else
                     'case else ignore this character
             End Select

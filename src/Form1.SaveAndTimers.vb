@@ -415,7 +415,7 @@ Partial Friend Class Form1
 
         ' This is True for seconds whose value mod 4 is 0 or 1, so pulsing devices toggle only
         ' during those seconds. Flashing devices toggle on every tick.
-        PulseNow = If(Second(TimeOfDay) Mod 4 < 2, True, False)
+        PulseNow = Second(TimeOfDay) Mod 4 < 2
 
         For i = 1 To NumDevices
             If Dev(i).Flashing Then
@@ -499,7 +499,7 @@ Partial Friend Class Form1
                 PrintString &= " PM: "
             End If
 
-            ParseMacro((TimeMacro(Hr, Min, AMPM)), PrintString, 0, "")
+            ParseMacro(TimeMacro(Hr, Min, AMPM), PrintString, 0, "")
 
         End If
 

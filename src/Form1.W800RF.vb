@@ -46,7 +46,6 @@ Partial Friend Class Form1
         Dim intByte3 As Short
         Dim intUnit As Integer
         Dim i As Short
-        Dim ErrDesc As String
 
         Try
             If sData = "" Then Exit Function
@@ -73,7 +72,6 @@ Partial Friend Class Form1
                 Exit Function
             End Try
 
-            ErrDesc = "1. (Bytes(1) Xor Bytes(2)) = 15"
             ' Security frames complement only the low nibble between bytes 1 and 2 (XOR 15).
             ' Standard X10 frames complement the whole byte (XOR 255, checked further down).
             If (intByte(1) Xor intByte(2)) = 15 Then
@@ -97,7 +95,6 @@ Partial Friend Class Form1
                 Catch ex As Exception
                     WriteEvent(&HFF, "Decode_W800RF error 1. (Bytes(1) Xor Bytes(2)) errored:" & ex.Message & vbCrLf, True)
                 End Try
-                ErrDesc = "2. intByte3 = 0 Or intByte3 = 32 Or intByte3 = 160"
                 ' These DS10 codes differ from their OFF pair below only in the lowest bit, so bit
                 ' 0 set means OFF.
                 If intByte3 = 0 Or intByte3 = 32 Or intByte3 = 160 Then
@@ -176,7 +173,6 @@ Partial Friend Class Form1
                         Return False
                 End Select
 
-                ErrDesc = "3. gDevice.Device_Code = intUnit"
                 ' Security devices have no house code. The whole address goes into Device_Code.
                 gDevice.House_Code = ""
                 gDevice.Device_Code = CStr(intUnit)

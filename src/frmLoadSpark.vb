@@ -19,11 +19,9 @@ Friend Class frmLoadSpark
 		Dim i As Integer
 		Dim lngRequired As Integer
 		Dim strManagementCode As String
-		Dim strPath As String
 
 		lngRequired = 0
 		If lstSparks.SelectedItems.Count > 0 Then
-			strPath = lstSparks.SelectedItem.ToString
 			' Entries are looked up one above the list position. The code shows only the first
 			' selected entry, as three 6-digit hex fields: Block1 3, Block2 1F and Block3 A give
 			' "000003-00001F-00000A".
