@@ -142,7 +142,7 @@ Partial Friend Class Form1
 	Private Sub btnPlaylistClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPlaylistClear.Click
 		AxWindowsMediaPlayer1.currentPlaylist.clear()
 		lstPlaylist.Items.Clear()
-		WriteEvent(&HFFFF, "Media player playlist has been cleared." & vbCrLf, True)
+		WriteEvent(Yellow, "Media player playlist has been cleared." & vbCrLf, True)
 	End Sub
 	
 	Private Sub chkLoop_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -174,7 +174,7 @@ Partial Friend Class Form1
 		
 		' 0 means the address text matched no device.
 		If Addr = 0 Then
-			WriteEvent(255, "Error: selected device not found in database." & vbNewLine, True)
+			WriteEvent(Red, "Error: selected device not found in database." & vbNewLine, True)
 			Exit Sub
 		End If
 		
@@ -500,12 +500,12 @@ Partial Friend Class Form1
 	
 	Private Sub cmdBright_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdBright.Click
 		CommandBright(GetDeviceNumFromAddress(cmbAddress.Text), Val(TxtDim.Text))
-		WriteEvent(65535, "Sent " & GetDeviceNameFromAddress(cmbAddress.Text) & " Bright " & TxtDim.Text & "%" & vbNewLine, True)
+		WriteEvent(Yellow, "Sent " & GetDeviceNameFromAddress(cmbAddress.Text) & " Bright " & TxtDim.Text & "%" & vbNewLine, True)
 	End Sub
 	
 	Private Sub cmdDim_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdDim.Click
 		CommandDim(GetDeviceNumFromAddress(cmbAddress.Text), Val(TxtDim.Text))
-		WriteEvent(65535, "Sent " & GetDeviceNameFromAddress(cmbAddress.Text) & " Dim " & TxtDim.Text & "%" & vbNewLine, True)
+		WriteEvent(Yellow, "Sent " & GetDeviceNameFromAddress(cmbAddress.Text) & " Dim " & TxtDim.Text & "%" & vbNewLine, True)
 	End Sub
 	
 	Private Sub cmdExec_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdExec.Click
@@ -532,7 +532,7 @@ Partial Friend Class Form1
 			' value. Every other command sends Cmd2 unchanged.
 			Select Case CommandNum - 17
 				Case 0, 1, 2, 3
-					WriteEvent(65535, "Sent " & GetDeviceNameFromAddress(cmbAddress.Text) & " " & VB6.GetItemString(cmbCommandToSend, cmbCommandToSend.SelectedIndex) & " " & txtCmd2.Text & vbNewLine, True)
+					WriteEvent(Yellow, "Sent " & GetDeviceNameFromAddress(cmbAddress.Text) & " " & VB6.GetItemString(cmbCommandToSend, cmbCommandToSend.SelectedIndex) & " " & txtCmd2.Text & vbNewLine, True)
 					If Controller = Controllers.PowerLinc Then
 						picLEDtransmitOn.Visible = True
 						picLEDtransmitOn.Refresh()
@@ -559,7 +559,7 @@ Partial Friend Class Form1
 						Wait(190)
 					End If
 				Case 4, 5
-					WriteEvent(65535, "Sent " & GetDeviceNameFromAddress(cmbAddress.Text) & " " & VB6.GetItemString(cmbCommandToSend, cmbCommandToSend.SelectedIndex) & " (one step)" & vbNewLine, True)
+					WriteEvent(Yellow, "Sent " & GetDeviceNameFromAddress(cmbAddress.Text) & " " & VB6.GetItemString(cmbCommandToSend, cmbCommandToSend.SelectedIndex) & " (one step)" & vbNewLine, True)
 					If Controller = Controllers.PowerLinc Then
 						picLEDtransmitOn.Visible = True
 						picLEDtransmitOn.Refresh()
@@ -579,7 +579,7 @@ Partial Friend Class Form1
 						Wait(190)
 					End If
 				Case Else
-					WriteEvent(65535, "Sent " & GetDeviceNameFromAddress(cmbAddress.Text) & " " & VB6.GetItemString(cmbCommandToSend, cmbCommandToSend.SelectedIndex) & " " & txtCmd2.Text & vbNewLine, True)
+					WriteEvent(Yellow, "Sent " & GetDeviceNameFromAddress(cmbAddress.Text) & " " & VB6.GetItemString(cmbCommandToSend, cmbCommandToSend.SelectedIndex) & " " & txtCmd2.Text & vbNewLine, True)
 					If Controller = Controllers.PowerLinc Then
 						picLEDtransmitOn.Visible = True
 						picLEDtransmitOn.Refresh()
@@ -608,18 +608,18 @@ Partial Friend Class Form1
 			Select Case CommandNum
 				Case 2
 					CommandOn(Addr)
-					WriteEvent(65535, "Sent " & GetDeviceNameFromAddress(cmbAddress.Text) & " " & Commands(CommandNum + 1) & vbNewLine, True)
+					WriteEvent(Yellow, "Sent " & GetDeviceNameFromAddress(cmbAddress.Text) & " " & Commands(CommandNum + 1) & vbNewLine, True)
 				Case 3
 					CommandOff(Addr)
-					WriteEvent(65535, "Sent " & GetDeviceNameFromAddress(cmbAddress.Text) & " " & Commands(CommandNum + 1) & vbNewLine, True)
+					WriteEvent(Yellow, "Sent " & GetDeviceNameFromAddress(cmbAddress.Text) & " " & Commands(CommandNum + 1) & vbNewLine, True)
 				Case 4
 					CommandDim(Addr, Val(txtCmd2.Text))
-					WriteEvent(65535, "Sent " & GetDeviceNameFromAddress(cmbAddress.Text) & " " & Commands(CommandNum + 1) & " " & txtCmd2.Text & "%" & vbNewLine, True)
+					WriteEvent(Yellow, "Sent " & GetDeviceNameFromAddress(cmbAddress.Text) & " " & Commands(CommandNum + 1) & " " & txtCmd2.Text & "%" & vbNewLine, True)
 				Case 5
 					CommandBright(Addr, Val(txtCmd2.Text))
-					WriteEvent(65535, "Sent " & GetDeviceNameFromAddress(cmbAddress.Text) & " " & Commands(CommandNum + 1) & " " & txtCmd2.Text & "%" & vbNewLine, True)
+					WriteEvent(Yellow, "Sent " & GetDeviceNameFromAddress(cmbAddress.Text) & " " & Commands(CommandNum + 1) & " " & txtCmd2.Text & "%" & vbNewLine, True)
 				Case Else
-					WriteEvent(65535, "Sent " & GetDeviceNameFromAddress(cmbAddress.Text) & " " & Commands(CommandNum + 1) & " " & txtCmd2.Text & "%" & vbNewLine, True)
+					WriteEvent(Yellow, "Sent " & GetDeviceNameFromAddress(cmbAddress.Text) & " " & Commands(CommandNum + 1) & " " & txtCmd2.Text & "%" & vbNewLine, True)
 					
 					Select Case Controller
 						Case Controllers.CM11A

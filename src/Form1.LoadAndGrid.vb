@@ -84,7 +84,7 @@ Partial Friend Class Form1
             Loop Until eventArgs.devices = ""
         Catch ex As Exception
             ' An exception drops any addresses not yet decoded in this event.
-            WriteEvent(255, "Error decoding X10 event: device " & eventArgs.devices & ", command " & VB6.Format(eventArgs.command) & ", extra " & eventArgs.extra & vbCrLf, True)
+            WriteEvent(Red, "Error decoding X10 event: device " & eventArgs.devices & ", command " & VB6.Format(eventArgs.command) & ", extra " & eventArgs.extra & vbCrLf, True)
         End Try
         Wait(10)
         picLEDon.Visible = False
@@ -464,10 +464,10 @@ Partial Friend Class Form1
             cmbAddress_SelectedIndexChanged(cmbAddress, New System.EventArgs())
             If (grdDevices.Text = "On") Then
                 CommandOff(Address)
-                WriteEvent(65535, "Sent " & GetDeviceNameFromAddress(cmbAddress.Text) & " Off" & vbCrLf, True)
+                WriteEvent(Yellow, "Sent " & GetDeviceNameFromAddress(cmbAddress.Text) & " Off" & vbCrLf, True)
             Else
                 CommandOn(Address)
-                WriteEvent(65535, "Sent " & GetDeviceNameFromAddress(cmbAddress.Text) & " On" & vbCrLf, True)
+                WriteEvent(Yellow, "Sent " & GetDeviceNameFromAddress(cmbAddress.Text) & " On" & vbCrLf, True)
             End If
         End If
     End Sub
@@ -493,10 +493,10 @@ Partial Friend Class Form1
                 Case 2 'Status column
                     If (grdDevices.Text = "On") Then
                         CommandOff(Address)
-                        WriteEvent(65535, "Sent " & GetDeviceNameFromAddress(cmbAddress.Text) & " Off" & vbCrLf, True)
+                        WriteEvent(Yellow, "Sent " & GetDeviceNameFromAddress(cmbAddress.Text) & " Off" & vbCrLf, True)
                     Else
                         CommandOn(Address)
-                        WriteEvent(65535, "Sent " & GetDeviceNameFromAddress(cmbAddress.Text) & " On" & vbCrLf, True)
+                        WriteEvent(Yellow, "Sent " & GetDeviceNameFromAddress(cmbAddress.Text) & " On" & vbCrLf, True)
                     End If
             End Select
         End If

@@ -141,7 +141,7 @@ Partial Friend Class Form1
                 PrintLine(INI, "Left panel width:" & splMain.SplitterDistance)
                 PrintLine(INI, "Device list panel height:" & splDevMac.SplitterDistance)
             Catch ex As Exception
-                WriteEvent(255, "Error adjusting splitter position based on INI file. Try opening the configuration to save a new INI file.", True)
+                WriteEvent(Red, "Error adjusting splitter position based on INI file. Try opening the configuration to save a new INI file.", True)
             End Try
 
 
@@ -206,14 +206,14 @@ Partial Friend Class Form1
         Select Case retval
             Case 0 'No error
             Case 1 'COM initialized, but no response from CM11A
-                WriteEvent(&HFF, "COM port initialized, but no response from CM11A." & vbNewLine, True)
+                WriteEvent(Red, "COM port initialized, but no response from CM11A." & vbNewLine, True)
             ' These three codes are all reported as a port that is probably already open.
             Case 8000, 8005, 8013 'COM port error (probably already open)
-                WriteEvent(&HFF, "COM port error " & VB6.Format(retval) & " (COM port probably is already open)." & vbNewLine, True)
+                WriteEvent(Red, "COM port error " & VB6.Format(retval) & " (COM port probably is already open)." & vbNewLine, True)
             Case 8002 'Invalid port number
-                WriteEvent(&HFF, "COM port error " & VB6.Format(retval) & " (Invalid port number.)" & vbNewLine, True)
+                WriteEvent(Red, "COM port error " & VB6.Format(retval) & " (Invalid port number.)" & vbNewLine, True)
             Case Else
-                WriteEvent(&HFF, "COM port error " & VB6.Format(retval) & " (unknown error)." & vbNewLine, True)
+                WriteEvent(Red, "COM port error " & VB6.Format(retval) & " (unknown error)." & vbNewLine, True)
         End Select
         'Return if error
         If retval = 0 Then
@@ -463,14 +463,14 @@ OpenStartError:
                 If DevMacroRunning(i, c) = True Then
                     numrunning = numrunning + 1
                     If Dev(i).Name <> "" Then
-                        WriteEvent(&HFF, "Macro: " & Dev(i).Name & " " & Commands(3 + c) & " is currently running." & vbNewLine, True)
+                        WriteEvent(Red, "Macro: " & Dev(i).Name & " " & Commands(3 + c) & " is currently running." & vbNewLine, True)
                     Else
-                        WriteEvent(&HFF, "Macro: " & Dev(i).Address & " " & Commands(3 + c) & " is currently running." & vbNewLine, True)
+                        WriteEvent(Red, "Macro: " & Dev(i).Address & " " & Commands(3 + c) & " is currently running." & vbNewLine, True)
                     End If
                 End If
             Next c
         Next i
-        WriteEvent(&HFF, "Total number of macros currently running: " & CStr(numrunning) & vbNewLine, True)
+        WriteEvent(Red, "Total number of macros currently running: " & CStr(numrunning) & vbNewLine, True)
 
     End Sub
 
@@ -509,8 +509,8 @@ OpenStartError:
         ' cleared.
         ResetFlag = True
 
-        WriteEvent(&HFFFF, "Stopping all macros..." & vbNewLine, True)
-        frmHack.WriteHackLog(&HFFFF, "Stopping all macros..." & vbNewLine, 0, True)
+        WriteEvent(Yellow, "Stopping all macros..." & vbNewLine, True)
+        frmHack.WriteHackLog(Yellow, "Stopping all macros..." & vbNewLine, 0, True)
 
         starttime = VB.Timer
         stoptime = starttime + 10
@@ -529,8 +529,8 @@ OpenStartError:
             End While
         End If
         ResetFlag = False
-        WriteEvent(&HFFFF, "All macros stopped. Returning to normal operation." & vbNewLine, True)
-        frmHack.WriteHackLog(&HFFFF, "All macros stopped. Returning to normal operation." & vbNewLine, 0, True)
+        WriteEvent(Yellow, "All macros stopped. Returning to normal operation." & vbNewLine, True)
+        frmHack.WriteHackLog(Yellow, "All macros stopped. Returning to normal operation." & vbNewLine, 0, True)
     End Sub
 
 End Class

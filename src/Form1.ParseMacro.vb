@@ -60,12 +60,12 @@ Partial Friend Class Form1
                         iIf = iIf - 1
                     End If
                 Loop Until iIf = 0 Or Macro = ""
-                If mnuDebug.Checked Then WriteEvent(&HFF, "Debug: " & MacroLabel & "else - skipping to endif" & vbCrLf, True)
+                If mnuDebug.Checked Then WriteEvent(Red, "Debug: " & MacroLabel & "else - skipping to endif" & vbCrLf, True)
 
             ElseIf sWord = "endif" Then
                 ' An "endif" is only a marker. Reaching it as a word means its block ran, so there
                 ' is nothing to do.
-                If mnuDebug.Checked Then WriteEvent(&HFF, "Debug: " & MacroLabel & "endif" & vbCrLf, True)
+                If mnuDebug.Checked Then WriteEvent(Red, "Debug: " & MacroLabel & "endif" & vbCrLf, True)
 
             ElseIf sWord = "if" Or sWord = "and" Or sWord = "or" Then
 
@@ -82,7 +82,7 @@ Partial Friend Class Form1
                     ' Built-in tests take no operator and must be followed directly by then, and
                     ' or or.
                     If sSpare <> "then" And sSpare <> "and" And sSpare <> "or" Then
-                        WriteEvent(&HFF, "Error in macro. Expected 'then' after 'if " & sCommand & "'. " & sWord & sCommand & sTest & sSpare & Macro & vbCrLf, True)
+                        WriteEvent(Red, "Error in macro. Expected 'then' after 'if " & sCommand & "'. " & sWord & sCommand & sTest & sSpare & Macro & vbCrLf, True)
                         Macro = ""
                     Else
                         bTest = False
@@ -90,42 +90,42 @@ Partial Friend Class Form1
                             Case "random"
                                 ' Rnd gives values in [0, 1), so this is true about half the time.
                                 If Rnd() > 0.5# Then bTest = True
-                                If mnuDebug.Checked Then WriteEvent(&HFF, "Debug: " & MacroLabel & sWord & " Random " & sSpare & ":" & VB6.Format(bTest) & vbCrLf, True)
+                                If mnuDebug.Checked Then WriteEvent(Red, "Debug: " & MacroLabel & sWord & " Random " & sSpare & ":" & VB6.Format(bTest) & vbCrLf, True)
                             Case "monday"
                                 ' Today uses the local date, so day tests follow the machine's
                                 ' clock and time zone.
                                 If Today.DayOfWeek = System.DayOfWeek.Monday Then bTest = True
-                                If mnuDebug.Checked Then WriteEvent(&HFF, "Debug: " & MacroLabel & sWord & " Monday " & sSpare & ":" & VB6.Format(bTest) & vbCrLf, True)
+                                If mnuDebug.Checked Then WriteEvent(Red, "Debug: " & MacroLabel & sWord & " Monday " & sSpare & ":" & VB6.Format(bTest) & vbCrLf, True)
                             Case "tuesday"
                                 If Today.DayOfWeek = System.DayOfWeek.Tuesday Then bTest = True
-                                If mnuDebug.Checked Then WriteEvent(&HFF, "Debug: " & MacroLabel & sWord & " Tuesday " & sSpare & ":" & VB6.Format(bTest) & vbCrLf, True)
+                                If mnuDebug.Checked Then WriteEvent(Red, "Debug: " & MacroLabel & sWord & " Tuesday " & sSpare & ":" & VB6.Format(bTest) & vbCrLf, True)
                             Case "wednesday"
                                 If Today.DayOfWeek = System.DayOfWeek.Wednesday Then bTest = True
-                                If mnuDebug.Checked Then WriteEvent(&HFF, "Debug: " & MacroLabel & sWord & " Wednesday " & sSpare & ":" & VB6.Format(bTest) & vbCrLf, True)
+                                If mnuDebug.Checked Then WriteEvent(Red, "Debug: " & MacroLabel & sWord & " Wednesday " & sSpare & ":" & VB6.Format(bTest) & vbCrLf, True)
                             Case "thursday"
                                 If Today.DayOfWeek = System.DayOfWeek.Thursday Then bTest = True
-                                If mnuDebug.Checked Then WriteEvent(&HFF, "Debug: " & MacroLabel & sWord & " Thursday " & sSpare & ":" & VB6.Format(bTest) & vbCrLf, True)
+                                If mnuDebug.Checked Then WriteEvent(Red, "Debug: " & MacroLabel & sWord & " Thursday " & sSpare & ":" & VB6.Format(bTest) & vbCrLf, True)
                             Case "friday"
                                 If Today.DayOfWeek = System.DayOfWeek.Friday Then bTest = True
-                                If mnuDebug.Checked Then WriteEvent(&HFF, "Debug: " & MacroLabel & sWord & " Friday " & sSpare & ":" & VB6.Format(bTest) & vbCrLf, True)
+                                If mnuDebug.Checked Then WriteEvent(Red, "Debug: " & MacroLabel & sWord & " Friday " & sSpare & ":" & VB6.Format(bTest) & vbCrLf, True)
                             Case "saturday"
                                 If Today.DayOfWeek = System.DayOfWeek.Saturday Then bTest = True
-                                If mnuDebug.Checked Then WriteEvent(&HFF, "Debug: " & MacroLabel & sWord & " Saturday " & sSpare & ":" & VB6.Format(bTest) & vbCrLf, True)
+                                If mnuDebug.Checked Then WriteEvent(Red, "Debug: " & MacroLabel & sWord & " Saturday " & sSpare & ":" & VB6.Format(bTest) & vbCrLf, True)
                             Case "sunday"
                                 If Today.DayOfWeek = System.DayOfWeek.Sunday Then bTest = True
-                                If mnuDebug.Checked Then WriteEvent(&HFF, "Debug: " & MacroLabel & sWord & " Sunday " & sSpare & ":" & VB6.Format(bTest) & vbCrLf, True)
+                                If mnuDebug.Checked Then WriteEvent(Red, "Debug: " & MacroLabel & sWord & " Sunday " & sSpare & ":" & VB6.Format(bTest) & vbCrLf, True)
                             Case "weekend"
                                 ' Saturday and Sunday count as weekend. Every other day counts as
                                 ' weekday.
                                 If Today.DayOfWeek = System.DayOfWeek.Sunday Or Today.DayOfWeek = System.DayOfWeek.Saturday Then bTest = True
-                                If mnuDebug.Checked Then WriteEvent(&HFF, "Debug: " & MacroLabel & sWord & " weekend " & sSpare & ":" & VB6.Format(bTest) & vbCrLf, True)
+                                If mnuDebug.Checked Then WriteEvent(Red, "Debug: " & MacroLabel & sWord & " weekend " & sSpare & ":" & VB6.Format(bTest) & vbCrLf, True)
                             Case "weekday"
                                 If Today.DayOfWeek <> System.DayOfWeek.Sunday And Today.DayOfWeek <> System.DayOfWeek.Saturday Then bTest = True
-                                If mnuDebug.Checked Then WriteEvent(&HFF, "Debug: " & MacroLabel & sWord & " weekday " & sSpare & ":" & VB6.Format(bTest) & vbCrLf, True)
+                                If mnuDebug.Checked Then WriteEvent(Red, "Debug: " & MacroLabel & sWord & " weekday " & sSpare & ":" & VB6.Format(bTest) & vbCrLf, True)
                             Case Else
                                 ' The word was neither a device nor a known test, so the rest of
                                 ' the macro is dropped.
-                                WriteEvent(&HFF, "Error in macro. Expected a device code or name after 'if'. " & sWord & " " & sCommand & " " & sSpare & " " & Macro & vbCrLf, True)
+                                WriteEvent(Red, "Error in macro. Expected a device code or name after 'if'. " & sWord & " " & sCommand & " " & sSpare & " " & Macro & vbCrLf, True)
                                 Macro = ""
                         End Select
                     End If
@@ -138,71 +138,71 @@ Partial Friend Class Form1
                         Case "then"
                             sSpare = "then"
                             If Dev(iDevNum).Device_On = True Then bTest = True
-                            If mnuDebug.Checked Then WriteEvent(&HFF, "Debug: " & MacroLabel & sWord & " " & sCommand & " " & sSpare & ": " & VB6.Format(bTest) & vbCrLf, True)
+                            If mnuDebug.Checked Then WriteEvent(Red, "Debug: " & MacroLabel & sWord & " " & sCommand & " " & sSpare & ": " & VB6.Format(bTest) & vbCrLf, True)
                         Case "and"
                             sSpare = "and"
                             If Dev(iDevNum).Device_On = True Then bTest = True
-                            If mnuDebug.Checked Then WriteEvent(&HFF, "Debug: " & MacroLabel & sWord & " " & sCommand & " " & sSpare & ": " & VB6.Format(bTest) & vbCrLf, True)
+                            If mnuDebug.Checked Then WriteEvent(Red, "Debug: " & MacroLabel & sWord & " " & sCommand & " " & sSpare & ": " & VB6.Format(bTest) & vbCrLf, True)
                         Case "or"
                             sSpare = "or"
                             If Dev(iDevNum).Device_On = True Then bTest = True
-                            If mnuDebug.Checked Then WriteEvent(&HFF, "Debug: " & MacroLabel & sWord & " " & sCommand & " " & sSpare & ": " & VB6.Format(bTest) & vbCrLf, True)
+                            If mnuDebug.Checked Then WriteEvent(Red, "Debug: " & MacroLabel & sWord & " " & sCommand & " " & sSpare & ": " & VB6.Format(bTest) & vbCrLf, True)
                         Case "on"
                             sSpare = NextWord(Macro)
                             If sSpare <> "then" And sSpare <> "and" And sSpare <> "or" Then
-                                WriteEvent(&HFF, "Error in macro. Expected 'then' after 'if " & sCommand & "'. " & sWord & " " & sCommand & sTest & sSpare & Macro & vbCrLf, True)
+                                WriteEvent(Red, "Error in macro. Expected 'then' after 'if " & sCommand & "'. " & sWord & " " & sCommand & sTest & sSpare & Macro & vbCrLf, True)
                                 Macro = ""
                             Else
                                 If Dev(iDevNum).Device_On = True Then bTest = True
-                                If mnuDebug.Checked Then WriteEvent(&HFF, "Debug: " & MacroLabel & sWord & " " & sCommand & " on " & sSpare & ": " & VB6.Format(bTest) & vbCrLf, True)
+                                If mnuDebug.Checked Then WriteEvent(Red, "Debug: " & MacroLabel & sWord & " " & sCommand & " on " & sSpare & ": " & VB6.Format(bTest) & vbCrLf, True)
                             End If
                         Case "off"
                             sSpare = NextWord(Macro)
                             If sSpare <> "then" And sSpare <> "and" And sSpare <> "or" Then
-                                WriteEvent(&HFF, "Error in macro. Expected 'then' after 'if " & sCommand & "'. " & sWord & " " & sCommand & sTest & sSpare & Macro & vbCrLf, True)
+                                WriteEvent(Red, "Error in macro. Expected 'then' after 'if " & sCommand & "'. " & sWord & " " & sCommand & sTest & sSpare & Macro & vbCrLf, True)
                                 Macro = ""
                             Else
                                 ' The "off" test is simply the opposite of Device_On. There is no
                                 ' separate off state.
                                 If Dev(iDevNum).Device_On = False Then bTest = True
-                                If mnuDebug.Checked Then WriteEvent(&HFF, "Debug: " & MacroLabel & sWord & " " & sCommand & " off " & sSpare & ": " & VB6.Format(bTest) & vbCrLf, True)
+                                If mnuDebug.Checked Then WriteEvent(Red, "Debug: " & MacroLabel & sWord & " " & sCommand & " off " & sSpare & ": " & VB6.Format(bTest) & vbCrLf, True)
                             End If
                         Case "<"
                             sCommand2 = NextWord(Macro)
                             ' IsNumeric is checked before Val because Val turns a non-number into
                             ' 0, which would silently compare against zero.
                             If IsNumeric(sCommand2) = False Then
-                                WriteEvent(&HFF, "Error in macro. Expected a number after 'if " & sCommand & "'. " & sWord & " " & sCommand & sTest & sCommand2 & Macro & vbCrLf, True)
+                                WriteEvent(Red, "Error in macro. Expected a number after 'if " & sCommand & "'. " & sWord & " " & sCommand & sTest & sCommand2 & Macro & vbCrLf, True)
                                 Macro = ""
                             Else
                                 sSpare = NextWord(Macro)
                                 If sSpare <> "then" And sSpare <> "and" And sSpare <> "or" Then
-                                    WriteEvent(&HFF, "Error in macro. Expected 'then' after 'if " & sCommand & "'. " & sWord & " " & sCommand & sTest & sCommand2 & sSpare & Macro & vbCrLf, True)
+                                    WriteEvent(Red, "Error in macro. Expected 'then' after 'if " & sCommand & "'. " & sWord & " " & sCommand & sTest & sCommand2 & sSpare & Macro & vbCrLf, True)
                                     Macro = ""
                                 Else
                                     ' This is a strict comparison. With Level 50, "< 50" is false
                                     ' and "< 51" is true.
                                     If Dev(iDevNum).Level < Val(sCommand2) Then bTest = True
-                                    If mnuDebug.Checked Then WriteEvent(&HFF, "Debug: " & MacroLabel & sWord & " " & sCommand & " < " & sCommand2 & " " & sSpare & ": " & VB6.Format(bTest) & vbCrLf, True)
+                                    If mnuDebug.Checked Then WriteEvent(Red, "Debug: " & MacroLabel & sWord & " " & sCommand & " < " & sCommand2 & " " & sSpare & ": " & VB6.Format(bTest) & vbCrLf, True)
                                 End If
                             End If
                         Case ">"
                             sCommand2 = NextWord(Macro)
                             If IsNumeric(sCommand2) = False Then
-                                WriteEvent(&HFF, "Error in macro. Expected a number after 'if " & sCommand & "'. " & sWord & " " & sCommand & sTest & sCommand2 & Macro & vbCrLf, True)
+                                WriteEvent(Red, "Error in macro. Expected a number after 'if " & sCommand & "'. " & sWord & " " & sCommand & sTest & sCommand2 & Macro & vbCrLf, True)
                                 Macro = ""
                             Else
                                 sSpare = NextWord(Macro)
                                 If sSpare <> "then" And sSpare <> "and" And sSpare <> "or" Then
-                                    WriteEvent(&HFF, "Error in macro. Expected 'then' after 'if " & sCommand & "'. " & sWord & " " & sCommand & sTest & sCommand2 & sSpare & Macro & vbCrLf, True)
+                                    WriteEvent(Red, "Error in macro. Expected 'then' after 'if " & sCommand & "'. " & sWord & " " & sCommand & sTest & sCommand2 & sSpare & Macro & vbCrLf, True)
                                     Macro = ""
                                 Else
                                     If Dev(iDevNum).Level > Val(sCommand2) Then bTest = True
-                                    If mnuDebug.Checked Then WriteEvent(&HFF, "Debug: " & MacroLabel & sWord & " " & sCommand & " > " & sCommand2 & " " & sSpare & ": " & VB6.Format(bTest) & vbCrLf, True)
+                                    If mnuDebug.Checked Then WriteEvent(Red, "Debug: " & MacroLabel & sWord & " " & sCommand & " > " & sCommand2 & " " & sSpare & ": " & VB6.Format(bTest) & vbCrLf, True)
                                 End If
                             End If
                         Case Else
-                            WriteEvent(&HFF, "Error in macro. Expected 'on', 'off', '>', '<' or 'then' after 'if " & sCommand & "'. if " & sCommand & sTest & Macro & vbCrLf, True)
+                            WriteEvent(Red, "Error in macro. Expected 'on', 'off', '>', '<' or 'then' after 'if " & sCommand & "'. if " & sCommand & sTest & Macro & vbCrLf, True)
                             Macro = ""
                     End Select
                 End If
@@ -267,29 +267,29 @@ Partial Friend Class Form1
                 iDevNum = GetDeviceNumFromAddress(sCommand)
                 If iDevNum = 0 Then iDevNum = GetDeviceNumFromName(sCommand)
                 If iDevNum = 0 Then
-                    WriteEvent(&HFF, "Error in macro. Expected a device code or name after 'macro'. " & sWord & " " & sCommand & " " & Macro & vbCrLf, True)
+                    WriteEvent(Red, "Error in macro. Expected a device code or name after 'macro'. " & sWord & " " & sCommand & " " & Macro & vbCrLf, True)
                     Macro = ""
                 Else
                     sSpare = NextWord(Macro)
                     Select Case sSpare
                         Case "on"
-                            If mnuDebug.Checked = True Then WriteEvent(&HFF, "Debug: " & MacroLabel & "Running macro " & sCommand & " on" & vbCrLf, True)
+                            If mnuDebug.Checked = True Then WriteEvent(Red, "Debug: " & MacroLabel & "Running macro " & sCommand & " on" & vbCrLf, True)
                             ' The second RunMacro argument encodes the verb: 0 is on, 1 is off, 2
                             ' is dim and 3 is bright.
                             RunMacro(sCommand, 0, 0, "macro")
                         Case "off"
-                            If mnuDebug.Checked = True Then WriteEvent(&HFF, "Debug: " & MacroLabel & "Running macro " & sCommand & " off" & vbCrLf, True)
+                            If mnuDebug.Checked = True Then WriteEvent(Red, "Debug: " & MacroLabel & "Running macro " & sCommand & " off" & vbCrLf, True)
                             RunMacro(sCommand, 1, 0, "macro")
                         Case "dim"
-                            If mnuDebug.Checked = True Then WriteEvent(&HFF, "Debug: " & MacroLabel & "Running macro " & sCommand & " dim" & vbCrLf, True)
+                            If mnuDebug.Checked = True Then WriteEvent(Red, "Debug: " & MacroLabel & "Running macro " & sCommand & " dim" & vbCrLf, True)
                             RunMacro(sCommand, 2, 0, "macro")
                         Case "bright"
-                            If mnuDebug.Checked = True Then WriteEvent(&HFF, "Debug: " & MacroLabel & "Running macro " & sCommand & " bright" & vbCrLf, True)
+                            If mnuDebug.Checked = True Then WriteEvent(Red, "Debug: " & MacroLabel & "Running macro " & sCommand & " bright" & vbCrLf, True)
                             RunMacro(sCommand, 3, 0, "macro")
                         Case Else
                             ' An unknown verb after "macro" is logged but the rest of this macro
                             ' still runs.
-                            WriteEvent(&HFF, "Error in macro. Expected 'on', 'off', 'bright', or 'dim' after 'macro " & sCommand & "' in macro " & sCommand & sSpare & Macro & vbCrLf, True)
+                            WriteEvent(Red, "Error in macro. Expected 'on', 'off', 'bright', or 'dim' after 'macro " & sCommand & "' in macro " & sCommand & sSpare & Macro & vbCrLf, True)
                     End Select
                 End If
 
@@ -298,7 +298,7 @@ Partial Friend Class Form1
                 sCommand = NextWord(Macro)
                 iDevNum = GetDeviceNum(sCommand)
                 If iDevNum = 0 Then
-                    WriteEvent(&HFF, "Error in macro. Expected a device code or name after 'flash'. " & sWord & " " & sCommand & " " & Macro & vbCrLf, True)
+                    WriteEvent(Red, "Error in macro. Expected a device code or name after 'flash'. " & sWord & " " & sCommand & " " & Macro & vbCrLf, True)
                     Macro = ""
                 Else
                     Dev(iDevNum).Flashing = True
@@ -306,13 +306,13 @@ Partial Friend Class Form1
                     ' the status column that flash, noflash, pulse and nopulse all write to.
                     grdDevices.set_TextMatrix(iDevNum - 1, 5, "Flashing")
                     WriteNoRefresh()
-                    WriteEvent(&H80FF80, MacroLabel, True)
-                    WriteEvent(&HFFFF, "flash " & sCommand & vbCrLf, True)
+                    WriteEvent(Green, MacroLabel, True)
+                    WriteEvent(Yellow, "flash " & sCommand & vbCrLf, True)
                     WriteRefresh()
                     If LoggedIn Then
                         frmHack.WriteNoRefresh()
-                        frmHack.WriteHackLog(&H80FF80, "Program ", 0, False)
-                        frmHack.WriteHackLog(&HFFFF, "flash " & sCommand & vbCrLf, 0, False)
+                        frmHack.WriteHackLog(Green, "Program ", 0, False)
+                        frmHack.WriteHackLog(Yellow, "flash " & sCommand & vbCrLf, 0, False)
                         frmHack.WriteRefresh()
                     End If
                 End If
@@ -322,7 +322,7 @@ Partial Friend Class Form1
                 sCommand = NextWord(Macro)
                 iDevNum = GetDeviceNum(sCommand)
                 If iDevNum = 0 Then
-                    WriteEvent(&HFF, "Error in macro. Expected a device code or name after 'noflash'. " & sWord & " " & sCommand & " " & Macro & vbCrLf, True)
+                    WriteEvent(Red, "Error in macro. Expected a device code or name after 'noflash'. " & sWord & " " & sCommand & " " & Macro & vbCrLf, True)
                     Macro = ""
                 Else
                     Dev(iDevNum).Flashing = False
@@ -330,13 +330,13 @@ Partial Friend Class Form1
                     ' shown for the same device.
                     grdDevices.set_TextMatrix(iDevNum - 1, 5, "")
                     WriteNoRefresh()
-                    WriteEvent(&H80FF80, MacroLabel, True)
-                    WriteEvent(&HFFFF, "noflash " & sCommand & vbCrLf, True)
+                    WriteEvent(Green, MacroLabel, True)
+                    WriteEvent(Yellow, "noflash " & sCommand & vbCrLf, True)
                     WriteRefresh()
                     If LoggedIn Then
                         frmHack.WriteNoRefresh()
-                        frmHack.WriteHackLog(&H80FF80, "Program ", 0, False)
-                        frmHack.WriteHackLog(&HFFFF, "noflash " & sCommand & vbCrLf, 0, False)
+                        frmHack.WriteHackLog(Green, "Program ", 0, False)
+                        frmHack.WriteHackLog(Yellow, "noflash " & sCommand & vbCrLf, 0, False)
                         frmHack.WriteRefresh()
                     End If
                 End If
@@ -346,20 +346,20 @@ Partial Friend Class Form1
                 sCommand = NextWord(Macro)
                 iDevNum = GetDeviceNum(sCommand)
                 If iDevNum = 0 Then
-                    WriteEvent(&HFF, "Error in macro. Expected a device code or name after 'nopulse'. " & sWord & " " & sCommand & " " & Macro & vbCrLf, True)
+                    WriteEvent(Red, "Error in macro. Expected a device code or name after 'nopulse'. " & sWord & " " & sCommand & " " & Macro & vbCrLf, True)
                     Macro = ""
                 Else
                     Dev(iDevNum).Pulsing = False
                     ' Like noflash, this clears column 5 whatever it showed.
                     grdDevices.set_TextMatrix(iDevNum - 1, 5, "")
                     WriteNoRefresh()
-                    WriteEvent(&H80FF80, MacroLabel, False)
-                    WriteEvent(&HFFFF, "nopulse " & sCommand & vbCrLf, False)
+                    WriteEvent(Green, MacroLabel, False)
+                    WriteEvent(Yellow, "nopulse " & sCommand & vbCrLf, False)
                     WriteRefresh()
                     If LoggedIn Then
                         frmHack.WriteNoRefresh()
-                        frmHack.WriteHackLog(&H80FF80, "Program ", 0, False)
-                        frmHack.WriteHackLog(&HFFFF, "nopulse " & sCommand & vbCrLf, 0, False)
+                        frmHack.WriteHackLog(Green, "Program ", 0, False)
+                        frmHack.WriteHackLog(Yellow, "nopulse " & sCommand & vbCrLf, 0, False)
                         frmHack.WriteRefresh()
                     End If
                 End If
@@ -367,7 +367,7 @@ Partial Friend Class Form1
             ElseIf sWord = "play" Then
 
                 sCommand = NextWord(Macro)
-                If mnuDebug.Checked = True Then WriteEvent(&HFF, "Debug: " & MacroLabel & "Playing " & sCommand & vbCrLf, True)
+                If mnuDebug.Checked = True Then WriteEvent(Red, "Debug: " & MacroLabel & "Playing " & sCommand & vbCrLf, True)
                 PlaySound(sCommand)
 
             ElseIf sWord = "playlist" Then
@@ -400,7 +400,7 @@ Partial Friend Class Form1
                             If AxWindowsMediaPlayer1.playState <> WMPLib.WMPPlayState.wmppsPlaying Then AxWindowsMediaPlayer1.Ctlcontrols.play()
                         End If
                     Else
-                        WriteEvent(255, "Error in macro. Found start quote after playlist, but no end quote. playlist " & Macro & vbCrLf, True)
+                        WriteEvent(Red, "Error in macro. Found start quote after playlist, but no end quote. playlist " & Macro & vbCrLf, True)
                         Macro = ""
                     End If
                 Else
@@ -408,35 +408,35 @@ Partial Friend Class Form1
                     Select Case sCommand
                         Case "stop"
                             AxWindowsMediaPlayer1.Ctlcontrols.stop()
-                            WriteEvent(&HFFFF, "Media player stopped." & vbCrLf, True)
+                            WriteEvent(Yellow, "Media player stopped." & vbCrLf, True)
                         Case "pause"
                             AxWindowsMediaPlayer1.Ctlcontrols.pause()
-                            WriteEvent(&HFFFF, "Media player paused." & vbCrLf, True)
+                            WriteEvent(Yellow, "Media player paused." & vbCrLf, True)
                         Case "clear"
                             AxWindowsMediaPlayer1.currentPlaylist.clear()
-                            WriteEvent(&HFFFF, "Media player playlist has been cleared." & vbCrLf, True)
+                            WriteEvent(Yellow, "Media player playlist has been cleared." & vbCrLf, True)
                         Case "start", "play"
                             AxWindowsMediaPlayer1.Ctlcontrols.play()
-                            WriteEvent(&HFFFF, "Media player started." & vbCrLf, True)
+                            WriteEvent(Yellow, "Media player started." & vbCrLf, True)
                         Case "next"
                             AxWindowsMediaPlayer1.Ctlcontrols.next()
                         Case "previous"
                             AxWindowsMediaPlayer1.Ctlcontrols.previous()
                         Case "shuffle"
                             AxWindowsMediaPlayer1.settings.setMode("shuffle", True)
-                            WriteEvent(&HFFFF, "Media player shuffle mode on." & vbCrLf, True)
+                            WriteEvent(Yellow, "Media player shuffle mode on." & vbCrLf, True)
                             chkShuffle.Checked = True
                         Case "noshuffle"
                             AxWindowsMediaPlayer1.settings.setMode("shuffle", False)
-                            WriteEvent(&HFFFF, "Media player shuffle mode off." & vbCrLf, True)
+                            WriteEvent(Yellow, "Media player shuffle mode off." & vbCrLf, True)
                             chkShuffle.Checked = False
                         Case "loop"
                             AxWindowsMediaPlayer1.settings.setMode("loop", True)
-                            WriteEvent(&HFFFF, "Media player loop mode on." & vbCrLf, True)
+                            WriteEvent(Yellow, "Media player loop mode on." & vbCrLf, True)
                             chkLoop.Checked = True
                         Case "noloop"
                             AxWindowsMediaPlayer1.settings.setMode("loop", False)
-                            WriteEvent(&HFFFF, "Media player loop mode off." & vbCrLf, True)
+                            WriteEvent(Yellow, "Media player loop mode off." & vbCrLf, True)
                             chkLoop.Checked = False
                         Case "remove"
                             ' Removal only acts while playing, because it removes the current
@@ -447,7 +447,7 @@ Partial Friend Class Form1
                                 ' these calls.
                                 sSpare = AxWindowsMediaPlayer1.currentPlaylist.name
                                 AxWindowsMediaPlayer1.currentPlaylist.removeItem(AxWindowsMediaPlayer1.currentMedia)
-                                WriteEvent(&HFFFF, "Media player song removed from playlist." & vbCrLf, True)
+                                WriteEvent(Yellow, "Media player song removed from playlist." & vbCrLf, True)
                                 AxWindowsMediaPlayer1.Ctlcontrols.play()
                                 AxWindowsMediaPlayer1.currentPlaylist.name = sSpare
                                 lstPlaylist.Items.Clear()
@@ -481,7 +481,7 @@ Partial Friend Class Form1
                                     If Val(sCommand) > 0 Or sCommand = "0" Then
                                         AxWindowsMediaPlayer1.settings.volume = Val(sCommand)
                                     Else
-                                        WriteEvent(&HFF, "Error in macro. Expected a device address, name, or number after 'playlist volume'. playlist volume " & sCommand & " " & Macro & vbCrLf, True)
+                                        WriteEvent(Red, "Error in macro. Expected a device address, name, or number after 'playlist volume'. playlist volume " & sCommand & " " & Macro & vbCrLf, True)
                                         Macro = ""
                                     End If
                                 End If
@@ -520,19 +520,19 @@ Partial Friend Class Form1
                 sCommand = NextWord(Macro)
                 iDevNum = GetDeviceNum(sCommand)
                 If iDevNum = 0 Then
-                    WriteEvent(&HFF, "Error in macro. Expected a device address or name after 'pulse'. " & sWord & " " & sCommand & " " & Macro & vbCrLf, True)
+                    WriteEvent(Red, "Error in macro. Expected a device address or name after 'pulse'. " & sWord & " " & sCommand & " " & Macro & vbCrLf, True)
                     Macro = ""
                 Else
                     Dev(iDevNum).Pulsing = True
                     grdDevices.set_TextMatrix(iDevNum - 1, 5, "Pulsing")
                     WriteNoRefresh()
-                    WriteEvent(&H80FF80, MacroLabel, False)
-                    WriteEvent(&HFFFF, "pulse " & sCommand & vbCrLf, False)
+                    WriteEvent(Green, MacroLabel, False)
+                    WriteEvent(Yellow, "pulse " & sCommand & vbCrLf, False)
                     WriteRefresh()
                     If LoggedIn Then
                         frmHack.WriteNoRefresh()
-                        frmHack.WriteHackLog(&H80FF80, "Program ", 0, False)
-                        frmHack.WriteHackLog(&HFFFF, "pulse " & sCommand & vbCrLf, 0, False)
+                        frmHack.WriteHackLog(Green, "Program ", 0, False)
+                        frmHack.WriteHackLog(Yellow, "pulse " & sCommand & vbCrLf, 0, False)
                         frmHack.WriteRefresh()
                     End If
                 End If
@@ -542,29 +542,29 @@ Partial Friend Class Form1
                 sCommand = NextWord(Macro)
                 iDevNum = GetDeviceNum(sCommand)
                 If iDevNum = 0 Then
-                    WriteEvent(&HFF, "Error in macro. Expected a device code or name after 'toggle'. " & sWord & " " & sCommand & " " & Macro & vbCrLf, True)
+                    WriteEvent(Red, "Error in macro. Expected a device code or name after 'toggle'. " & sWord & " " & sCommand & " " & Macro & vbCrLf, True)
                 Else
                     If Dev(iDevNum).Device_On = True Then
                         WriteNoRefresh()
-                        WriteEvent(&H80FF80, MacroLabel, False)
-                        WriteEvent(&HFFFF, sCommand & " off" & vbCrLf, False)
+                        WriteEvent(Green, MacroLabel, False)
+                        WriteEvent(Yellow, sCommand & " off" & vbCrLf, False)
                         WriteRefresh()
                         If LoggedIn Then
                             frmHack.WriteNoRefresh()
-                            frmHack.WriteHackLog(&H80FF80, "Program ", 0, False)
-                            frmHack.WriteHackLog(&HFFFF, sCommand & "/" & vbCrLf, 0, False)
+                            frmHack.WriteHackLog(Green, "Program ", 0, False)
+                            frmHack.WriteHackLog(Yellow, sCommand & "/" & vbCrLf, 0, False)
                             frmHack.WriteRefresh()
                         End If
                         CommandOff(iDevNum)
                     Else
                         WriteNoRefresh()
-                        WriteEvent(&H80FF80, MacroLabel, False)
-                        WriteEvent(&HFFFF, sCommand & " on" & vbCrLf, False)
+                        WriteEvent(Green, MacroLabel, False)
+                        WriteEvent(Yellow, sCommand & " on" & vbCrLf, False)
                         WriteRefresh()
                         If LoggedIn Then
                             frmHack.WriteNoRefresh()
-                            frmHack.WriteHackLog(&H80FF80, "Program ", 0, False)
-                            frmHack.WriteHackLog(&HFFFF, sCommand & "*" & vbCrLf, 0, False)
+                            frmHack.WriteHackLog(Green, "Program ", 0, False)
+                            frmHack.WriteHackLog(Yellow, sCommand & "*" & vbCrLf, 0, False)
                             frmHack.WriteRefresh()
                         End If
                         CommandOn(iDevNum)
@@ -580,8 +580,8 @@ Partial Friend Class Form1
                     If sWord = "waitrandom" Then sCommand = Str(Int(Rnd() * Val(sCommand) + 1))
                     If mnuDebug.Checked = True Then
                         WriteNoRefresh()
-                        WriteEvent(&H80FF80, MacroLabel, False)
-                        WriteEvent(&HFFFF, "Wait " & sCommand & vbCrLf, False)
+                        WriteEvent(Green, MacroLabel, False)
+                        WriteEvent(Yellow, "Wait " & sCommand & vbCrLf, False)
                         WriteRefresh()
                     End If
                     sngStartTime = VB.Timer()
@@ -606,12 +606,12 @@ Partial Friend Class Form1
                     End If
                     If mnuDebug.Checked = True Then
                         WriteNoRefresh()
-                        WriteEvent(&H80FF80, MacroLabel, False)
-                        WriteEvent(&HFFFF, "Finished waiting" & vbCrLf, False)
+                        WriteEvent(Green, MacroLabel, False)
+                        WriteEvent(Yellow, "Finished waiting" & vbCrLf, False)
                         WriteRefresh()
                     End If
                 Else
-                    WriteEvent(&HFF, "Error in macro. Expected a number (seconds) after 'wait'. " & sWord & " " & sCommand & " " & Macro & vbCrLf, True)
+                    WriteEvent(Red, "Error in macro. Expected a number (seconds) after 'wait'. " & sWord & " " & sCommand & " " & Macro & vbCrLf, True)
                     Macro = ""
                 End If
 
@@ -621,19 +621,19 @@ Partial Friend Class Form1
                 ' logged and the macro goes on.
                 sCommand = GetDeviceAddress(NextWord(Macro))
                 If sCommand = "" Then
-                    WriteEvent(&HFF, "Error in macro. Expected an Insteon device address or name after 'check'. " & sWord & " " & sCommand & " " & Macro & vbCrLf, True)
+                    WriteEvent(Red, "Error in macro. Expected an Insteon device address or name after 'check'. " & sWord & " " & sCommand & " " & Macro & vbCrLf, True)
                 Else
                     Select Case Controller
                         Case Controllers.PowerLinc
                             Dev(GetDeviceNumFromAddress(sCommand)).Checking = True
                             WriteNoRefresh()
-                            WriteEvent(&H80FF80, MacroLabel, False)
-                            WriteEvent(&HFFFF, "Checking " & sCommand & vbCrLf, False)
+                            WriteEvent(Green, MacroLabel, False)
+                            WriteEvent(Yellow, "Checking " & sCommand & vbCrLf, False)
                             WriteRefresh()
                             If LoggedIn Then
                                 frmHack.WriteNoRefresh()
-                                frmHack.WriteHackLog(&H80FF80, "Program ", 0, False)
-                                frmHack.WriteHackLog(&HFFFF, sCommand & "?" & vbCrLf, 0, False)
+                                frmHack.WriteHackLog(Green, "Program ", 0, False)
+                                frmHack.WriteHackLog(Yellow, sCommand & "?" & vbCrLf, 0, False)
                                 frmHack.WriteRefresh()
                             End If
                             picLEDtransmitOn.Visible = True
@@ -659,7 +659,7 @@ Partial Friend Class Form1
                         Case Else
                             ' Only the PowerLinc controller can send this. Any other controller,
                             ' including None, gets this error.
-                            WriteEvent(&HFF, "Error in macro. Can't use 'check' on X10 devices or with CM11A. " & sWord & " " & sCommand & " " & Macro & vbCrLf, True)
+                            WriteEvent(Red, "Error in macro. Can't use 'check' on X10 devices or with CM11A. " & sWord & " " & sCommand & " " & Macro & vbCrLf, True)
                     End Select
 
                 End If
@@ -677,9 +677,9 @@ Partial Friend Class Form1
                         Macro = TrimWhiteSpace(Macro)
                         Select Case Controller
                             Case Controllers.None
-                                WriteEvent(&HFF, "Error in macro. Sendbytes requires a PLM. Macro will continue execution after the sendbytes command. " & vbCrLf, True)
+                                WriteEvent(Red, "Error in macro. Sendbytes requires a PLM. Macro will continue execution after the sendbytes command. " & vbCrLf, True)
                             Case Controllers.CM11A
-                                WriteEvent(&HFF, "Error in macro. Sendbytes not possible with CM11A controller. Macro will continue execution after the sendbytes command. " & vbCrLf, True)
+                                WriteEvent(Red, "Error in macro. Sendbytes not possible with CM11A controller. Macro will continue execution after the sendbytes command. " & vbCrLf, True)
                             Case Controllers.PowerLinc
                                 picLEDtransmitOn.Visible = True
                                 picLEDtransmitOn.Refresh()
@@ -692,7 +692,7 @@ Partial Friend Class Form1
                                         iDevNum2 = iDevNum2 + 1
                                     Loop
                                 Catch ex As Exception
-                                    WriteEvent(&HFF, "Error in macro. Sendbytes takes up to 101 hex bytes (00 to FF). Macro will continue execution after the sendbytes command. " & vbCrLf, True)
+                                    WriteEvent(Red, "Error in macro. Sendbytes takes up to 101 hex bytes (00 to FF). Macro will continue execution after the sendbytes command. " & vbCrLf, True)
                                     iDevNum2 = 0
                                 End Try
                                 If iDevNum2 > 0 Then SerialPLM.Write(bytBuffer, 0, iDevNum2)
@@ -700,15 +700,15 @@ Partial Friend Class Form1
                                 picLEDtransmitOn.Visible = False
                                 Wait(190)
                             Case Else
-                                WriteEvent(&HFF, "Error in macro. Sendbytes not implemented for your interface. " & Macro & vbCrLf, True)
+                                WriteEvent(Red, "Error in macro. Sendbytes not implemented for your interface. " & Macro & vbCrLf, True)
                         End Select
 
                     Else
-                        WriteEvent(&HFF, "Error in macro. Bytes for sendbytes should be enclosed with quotes. sendbytes " & Macro & vbCrLf, True)
+                        WriteEvent(Red, "Error in macro. Bytes for sendbytes should be enclosed with quotes. sendbytes " & Macro & vbCrLf, True)
                         Macro = ""
                     End If
                 Else
-                    WriteEvent(&HFF, "Error in macro. Bytes for sendbytes should be enclosed with quotes. sendbytes " & Macro & vbCrLf, True)
+                    WriteEvent(Red, "Error in macro. Bytes for sendbytes should be enclosed with quotes. sendbytes " & Macro & vbCrLf, True)
                     Macro = ""
                 End If
 
@@ -736,7 +736,7 @@ Partial Friend Class Form1
                     Case "o" : bytBuffer(2) = &H40
                     Case "p" : bytBuffer(2) = &HC0
                     Case Else
-                        WriteEvent(&HFF, "Error in macro. Sendx10 requires an X10 address or X10 house code followed by a command (replace spaces with _). Macro will continue execution after the sendx10 command. " & vbCrLf, True)
+                        WriteEvent(Red, "Error in macro. Sendx10 requires an X10 address or X10 house code followed by a command (replace spaces with _). Macro will continue execution after the sendx10 command. " & vbCrLf, True)
                         bytBuffer(2) = &HFF
                 End Select
                 ' Byte 3 stays 0 for a unit number. Commands below set it to 128, and FF marks an
@@ -781,7 +781,7 @@ Partial Friend Class Form1
                         Case "dim" : bytBuffer(2) = bytBuffer(2) + 4 : bytBuffer(3) = 128
                         Case "extended_data" : bytBuffer(2) = bytBuffer(2) + &HC : bytBuffer(3) = 128
                         Case Else
-                            WriteEvent(&HFF, "Error in macro. Sendx10 requires an X10 address or X10 house code followed by a command (replace spaces with _). Macro will continue execution after the sendx10 command. " & vbCrLf, True)
+                            WriteEvent(Red, "Error in macro. Sendx10 requires an X10 address or X10 house code followed by a command (replace spaces with _). Macro will continue execution after the sendx10 command. " & vbCrLf, True)
                             bytBuffer(3) = &HFF
                     End Select
                     If bytBuffer(3) < &HFF Then
@@ -841,7 +841,7 @@ Partial Friend Class Form1
                 If bHack Then bytBuffer(7) = Convert.ToInt32(sCommand4, 16)
 
                 If bHack = False Then
-                    WriteEvent(255, "Error in macro. 'sendinsteon' requires 4 parameters: [device name/address] [flags in hex] [command1 in hex] [command2 in hex]. Macro said: " & sWord & " " & sSpare & " " & sCommand2 & " " & sCommand3 & " " & sCommand4 & " " & Macro & vbCrLf, True)
+                    WriteEvent(Red, "Error in macro. 'sendinsteon' requires 4 parameters: [device name/address] [flags in hex] [command1 in hex] [command2 in hex]. Macro said: " & sWord & " " & sSpare & " " & sCommand2 & " " & sCommand3 & " " & sCommand4 & " " & Macro & vbCrLf, True)
 
 
                 Else
@@ -851,13 +851,13 @@ Partial Friend Class Form1
 
                         Case Controllers.PowerLinc
                             WriteNoRefresh()
-                            WriteEvent(&H80FF80, MacroLabel, False)
-                            WriteEvent(&HFFFF, "Sendinsteon " & sSpare & " " & sCommand2 & " " & sCommand3 & " " & sCommand4 & vbCrLf, False)
+                            WriteEvent(Green, MacroLabel, False)
+                            WriteEvent(Yellow, "Sendinsteon " & sSpare & " " & sCommand2 & " " & sCommand3 & " " & sCommand4 & vbCrLf, False)
                             WriteRefresh()
                             If LoggedIn Then
                                 frmHack.WriteNoRefresh()
-                                frmHack.WriteHackLog(&H80FF80, "Program ", 0, False)
-                                frmHack.WriteHackLog(&HFFFF, sString & "-->" & vbCrLf, 0, False)
+                                frmHack.WriteHackLog(Green, "Program ", 0, False)
+                                frmHack.WriteHackLog(Yellow, sString & "-->" & vbCrLf, 0, False)
                                 frmHack.WriteRefresh()
                             End If
                             picLEDtransmitOn.Visible = True
@@ -869,7 +869,7 @@ Partial Friend Class Form1
                             picLEDtransmitOn.Visible = False
                             Wait(190)
                         Case Controllers.CM11A
-                            WriteEvent(255, "Error in macro. Can't use 'sendinsteon' with CM11A. " & sWord & " " & sSpare & " " & sCommand2 & " " & sCommand3 & " " & sCommand4 & " " & Macro & vbCrLf, True)
+                            WriteEvent(Red, "Error in macro. Can't use 'sendinsteon' with CM11A. " & sWord & " " & sSpare & " " & sCommand2 & " " & sCommand3 & " " & sCommand4 & " " & Macro & vbCrLf, True)
 
 
                     End Select
@@ -899,7 +899,7 @@ Partial Friend Class Form1
                         ' separated by one space.
                         If Len(sCommand2) < 47 Then sCommand2 = sCommand2 & Microsoft.VisualBasic.Right("00 00 00 00 00 00 00 00 00 00 00 00 00 00 00 00", 47 - Len(sCommand2))
                         If bHack = False Then
-                            WriteEvent(&HFF, "Error in macro. Sendextended requires a device name or address. Macro will continue execution after the sendextended command. sendextended " & sCommand & vbCrLf, True)
+                            WriteEvent(Red, "Error in macro. Sendextended requires a device name or address. Macro will continue execution after the sendextended command. sendextended " & sCommand & vbCrLf, True)
                         Else
                             ' For protocol 4 devices the last of the 16 bytes is replaced by
                             ' GetChecksum's result as two hex digits. This must come after the padding
@@ -908,9 +908,9 @@ Partial Friend Class Form1
                             Select Case Controller
 
                                 Case Controllers.None
-                                    WriteEvent(&HFF, "Error in macro. Sendextended requires a PLM. Macro will continue execution after the sendextended command. " & vbCrLf, True)
+                                    WriteEvent(Red, "Error in macro. Sendextended requires a PLM. Macro will continue execution after the sendextended command. " & vbCrLf, True)
                                 Case Controllers.CM11A
-                                    WriteEvent(&HFF, "Error in macro. Sendextended not possible with CM11A controller. Macro will continue execution after the sendextended command. " & vbCrLf, True)
+                                    WriteEvent(Red, "Error in macro. Sendextended not possible with CM11A controller. Macro will continue execution after the sendextended command. " & vbCrLf, True)
                                 Case Controllers.PowerLinc
                                     'Check binary protocol in Insteon manual
                                     sCommand2 = "02 62 " & StringReplace(sSpare, ".", " ") & " 1F " & sCommand2
@@ -923,7 +923,7 @@ Partial Friend Class Form1
                                             iDevNum2 = iDevNum2 + 1
                                         Loop
                                     Catch ex As Exception
-                                        WriteEvent(&HFF, "Error in macro. Sendextended takes hex bytes (00 to FF). Macro will continue execution after the sendextended command. " & vbCrLf, True)
+                                        WriteEvent(Red, "Error in macro. Sendextended takes hex bytes (00 to FF). Macro will continue execution after the sendextended command. " & vbCrLf, True)
                                         iDevNum2 = 0
                                     End Try
                                     If iDevNum2 > 0 Then SerialPLM.Write(bytBuffer, 0, iDevNum2)
@@ -931,17 +931,17 @@ Partial Friend Class Form1
                                     picLEDtransmitOn.Visible = False
                                     Wait(190)
                                 Case Else
-                                    WriteEvent(&HFF, "Error in macro. Sendextended not implemented for your interface. " & Macro & vbCrLf, True)
+                                    WriteEvent(Red, "Error in macro. Sendextended not implemented for your interface. " & Macro & vbCrLf, True)
                             End Select
                         End If
 
 
                     Else
-                        WriteEvent(&HFF, "Error in macro. Bytes for sendextended should be enclosed with quotes. sendextended " & sCommand & " " & Macro & vbCrLf, True)
+                        WriteEvent(Red, "Error in macro. Bytes for sendextended should be enclosed with quotes. sendextended " & sCommand & " " & Macro & vbCrLf, True)
                         Macro = ""
                     End If
                 Else
-                    WriteEvent(&HFF, "Error in macro. Bytes for sendextended should be enclosed with quotes. sendextended " & sCommand & " " & Macro & vbCrLf, True)
+                    WriteEvent(Red, "Error in macro. Bytes for sendextended should be enclosed with quotes. sendextended " & sCommand & " " & Macro & vbCrLf, True)
                     Macro = ""
                 End If
 
@@ -978,7 +978,7 @@ Partial Friend Class Form1
                     Macro = Microsoft.VisualBasic.Right(Macro, Len(Macro) - iDevNum2)
                     Macro = TrimWhiteSpace(Macro)
                 Else
-                    WriteEvent(255, "Error in macro. Comments should be closed with }. { " & Macro & vbCrLf, True)
+                    WriteEvent(Red, "Error in macro. Comments should be closed with }. { " & Macro & vbCrLf, True)
                     Macro = ""
                 End If
 
@@ -990,17 +990,17 @@ Partial Friend Class Form1
                         sCommand = Microsoft.VisualBasic.Left(Macro, iDevNum2 - 1)
                         Macro = Microsoft.VisualBasic.Right(Macro, Len(Macro) - iDevNum2)
                         Macro = TrimWhiteSpace(Macro)
-                        WriteEvent(&HFFFF, sCommand & vbCrLf, True)
-                        If LoggedIn Then frmHack.WriteHackLog(&HFFFF, sCommand & vbCrLf, 0, True)
+                        WriteEvent(Yellow, sCommand & vbCrLf, True)
+                        If LoggedIn Then frmHack.WriteHackLog(Yellow, sCommand & vbCrLf, 0, True)
                     Else
-                        WriteEvent(255, "Error in macro. Text to be printed should be enclosed with quotes. Print " & Macro & vbCrLf, True)
+                        WriteEvent(Red, "Error in macro. Text to be printed should be enclosed with quotes. Print " & Macro & vbCrLf, True)
                         Macro = ""
                     End If
                 Else
                     ' A bare print with no quoted text writes an empty line to the event log and
                     ' the hack log.
-                    WriteEvent(&HFFFF, vbCrLf, True)
-                    If LoggedIn Then frmHack.WriteHackLog(&HFFFF, vbCrLf, 0, True)
+                    WriteEvent(Yellow, vbCrLf, True)
+                    If LoggedIn Then frmHack.WriteHackLog(Yellow, vbCrLf, 0, True)
                 End If
 
 
@@ -1020,7 +1020,7 @@ Partial Friend Class Form1
                             ' the number is parsed and ignored.
                             If frmHack.Visible Then frmHack.Security_Modify(iDevNum2, True)
                         Else
-                            WriteEvent(255, "Error in macro. Security must be followed by a number (may begin with + or -). Security +" & sCommand & " " & Macro & vbCrLf, True)
+                            WriteEvent(Red, "Error in macro. Security must be followed by a number (may begin with + or -). Security +" & sCommand & " " & Macro & vbCrLf, True)
                             Macro = ""
                         End If
                     Case "-"
@@ -1028,7 +1028,7 @@ Partial Friend Class Form1
                             iDevNum2 = Val(sCommand)
                             If frmHack.Visible Then frmHack.Security_Modify(iDevNum2, True)
                         Else
-                            WriteEvent(255, "Error in macro. Security must be followed by a number (may begin with + or -). Security -" & sCommand & " " & Macro & vbCrLf, True)
+                            WriteEvent(Red, "Error in macro. Security must be followed by a number (may begin with + or -). Security -" & sCommand & " " & Macro & vbCrLf, True)
                             Macro = ""
                         End If
                     Case Else
@@ -1036,7 +1036,7 @@ Partial Friend Class Form1
                             iDevNum2 = Val(sCommand)
                             If frmHack.Visible Then frmHack.Security_Modify(iDevNum2, False)
                         Else
-                            WriteEvent(255, "Error in macro. Security must be followed by a number (may begin with + or -). Security " & sCommand & " " & Macro & vbCrLf, True)
+                            WriteEvent(Red, "Error in macro. Security must be followed by a number (may begin with + or -). Security " & sCommand & " " & Macro & vbCrLf, True)
                             Macro = ""
                         End If
                 End Select
@@ -1073,35 +1073,35 @@ Partial Friend Class Form1
                                     bytBuffer(4) = &HFF
                                     SerialPLM.Write(bytBuffer, 0, 5)
                                     WriteNoRefresh()
-                                    WriteEvent(&H80FF80, MacroLabel, False)
-                                    WriteEvent(&HFFFF, "Scene " & sCommand & " on" & vbCrLf, False)
+                                    WriteEvent(Green, MacroLabel, False)
+                                    WriteEvent(Yellow, "Scene " & sCommand & " on" & vbCrLf, False)
                                     WriteRefresh()
                                 Case "off"
                                     bytBuffer(3) = CMD_OFF
                                     bytBuffer(4) = 0
                                     SerialPLM.Write(bytBuffer, 0, 5)
                                     WriteNoRefresh()
-                                    WriteEvent(&H80FF80, MacroLabel, False)
-                                    WriteEvent(&HFFFF, "Scene " & sCommand & " off" & vbCrLf, False)
+                                    WriteEvent(Green, MacroLabel, False)
+                                    WriteEvent(Yellow, "Scene " & sCommand & " off" & vbCrLf, False)
                                     WriteRefresh()
                                 Case "faston"
                                     bytBuffer(3) = CMD_ON_FAST
                                     bytBuffer(4) = &HFF
                                     SerialPLM.Write(bytBuffer, 0, 5)
                                     WriteNoRefresh()
-                                    WriteEvent(&H80FF80, MacroLabel, False)
-                                    WriteEvent(&HFFFF, "Scene " & sCommand & " faston" & vbCrLf, False)
+                                    WriteEvent(Green, MacroLabel, False)
+                                    WriteEvent(Yellow, "Scene " & sCommand & " faston" & vbCrLf, False)
                                     WriteRefresh()
                                 Case "fastoff"
                                     bytBuffer(3) = CMD_OFF_FAST
                                     bytBuffer(4) = 0
                                     SerialPLM.Write(bytBuffer, 0, 5)
                                     WriteNoRefresh()
-                                    WriteEvent(&H80FF80, MacroLabel, False)
-                                    WriteEvent(&HFFFF, "Scene " & sCommand & " fastoff" & vbCrLf, False)
+                                    WriteEvent(Green, MacroLabel, False)
+                                    WriteEvent(Yellow, "Scene " & sCommand & " fastoff" & vbCrLf, False)
                                     WriteRefresh()
                                 Case Else
-                                    WriteEvent(255, "Error in macro. Scene (or Link) should be followed by a group number (in hex) and a command (on, off, faston, fastoff). " & sWord & " " & sCommand & " " & sSpare & " " & Macro & vbCrLf, True)
+                                    WriteEvent(Red, "Error in macro. Scene (or Link) should be followed by a group number (in hex) and a command (on, off, faston, fastoff). " & sWord & " " & sCommand & " " & sSpare & " " & Macro & vbCrLf, True)
                                     Macro = ""
                             End Select
                             ' The transmit light is cleared even after an unknown command. Unlike
@@ -1109,12 +1109,12 @@ Partial Friend Class Form1
                             Wait(10)
                             picLEDtransmitOn.Visible = False
                         Case Else
-                            WriteEvent(255, "Error in macro. Link only supported by PLM. link " & sCommand & " " & sSpare & " " & Macro & vbCrLf, True)
+                            WriteEvent(Red, "Error in macro. Link only supported by PLM. link " & sCommand & " " & sSpare & " " & Macro & vbCrLf, True)
                             Macro = ""
                     End Select
 
                 Else
-                    WriteEvent(255, "Error in macro. Link or Scene should be followed by a group number (in hex) and a command (on, off, faston, fastoff). " & sWord & " " & sCommand & " " & sSpare & " " & Macro & vbCrLf, True)
+                    WriteEvent(Red, "Error in macro. Link or Scene should be followed by a group number (in hex) and a command (on, off, faston, fastoff). " & sWord & " " & sCommand & " " & sSpare & " " & Macro & vbCrLf, True)
                     Macro = ""
                 End If
             Else
@@ -1130,13 +1130,13 @@ Partial Friend Class Form1
                             Macro = Microsoft.VisualBasic.Right(Macro, Len(Macro) - iDevNum2)
                             Macro = TrimWhiteSpace(Macro)
                         ElseIf Microsoft.VisualBasic.Right(sWord, 1) <> "}" Then
-                            WriteEvent(255, "Error in macro. Comments should be closed with }. { " & Macro & vbCrLf, True)
+                            WriteEvent(Red, "Error in macro. Comments should be closed with }. { " & Macro & vbCrLf, True)
                             Macro = ""
                         End If
 
                     Else
                         ' An unknown word aborts the rest of the macro instead of being skipped.
-                        WriteEvent(255, "Error in macro. Didn't understand: " & sWord & " " & Macro & vbCrLf, True)
+                        WriteEvent(Red, "Error in macro. Didn't understand: " & sWord & " " & Macro & vbCrLf, True)
                         Macro = ""
                     End If
                 Else
@@ -1144,40 +1144,40 @@ Partial Friend Class Form1
                     Select Case sCommand
                         Case "on"
                             WriteNoRefresh()
-                            WriteEvent(&H80FF80, MacroLabel, False)
-                            WriteEvent(&HFFFF, sWord & " on" & vbCrLf, False)
+                            WriteEvent(Green, MacroLabel, False)
+                            WriteEvent(Yellow, sWord & " on" & vbCrLf, False)
                             WriteRefresh()
                             ' The hack log uses short marks for each action: * is on, / is off, **
                             ' is fast on, // is fast off, ... is slow on, /... is slow off, + is
                             ' brighten, - is dim and ? is check.
                             If LoggedIn Then
                                 frmHack.WriteNoRefresh()
-                                frmHack.WriteHackLog(&H80FF80, "Program ", 0, False)
-                                frmHack.WriteHackLog(&HFFFF, sWord & "*" & vbCrLf, 0, False)
+                                frmHack.WriteHackLog(Green, "Program ", 0, False)
+                                frmHack.WriteHackLog(Yellow, sWord & "*" & vbCrLf, 0, False)
                                 frmHack.WriteRefresh()
                             End If
                             CommandOn(iDevNum2)
                         Case "off"
                             WriteNoRefresh()
-                            WriteEvent(&H80FF80, MacroLabel, False)
-                            WriteEvent(&HFFFF, sWord & " off" & vbCrLf, False)
+                            WriteEvent(Green, MacroLabel, False)
+                            WriteEvent(Yellow, sWord & " off" & vbCrLf, False)
                             WriteRefresh()
                             If LoggedIn Then
                                 frmHack.WriteNoRefresh()
-                                frmHack.WriteHackLog(&H80FF80, "Program ", 0, False)
-                                frmHack.WriteHackLog(&HFFFF, sWord & "/" & vbCrLf, 0, False)
+                                frmHack.WriteHackLog(Green, "Program ", 0, False)
+                                frmHack.WriteHackLog(Yellow, sWord & "/" & vbCrLf, 0, False)
                                 frmHack.WriteRefresh()
                             End If
                             CommandOff(iDevNum2)
                         Case "faston"
                             WriteNoRefresh()
-                            WriteEvent(&H80FF80, MacroLabel, False)
-                            WriteEvent(&HFFFF, sWord & " faston" & vbCrLf, False)
+                            WriteEvent(Green, MacroLabel, False)
+                            WriteEvent(Yellow, sWord & " faston" & vbCrLf, False)
                             WriteRefresh()
                             If LoggedIn Then
                                 frmHack.WriteNoRefresh()
-                                frmHack.WriteHackLog(&H80FF80, "Program ", 0, False)
-                                frmHack.WriteHackLog(&HFFFF, sWord & "**" & vbCrLf, 0, False)
+                                frmHack.WriteHackLog(Green, "Program ", 0, False)
+                                frmHack.WriteHackLog(Yellow, sWord & "**" & vbCrLf, 0, False)
                                 frmHack.WriteRefresh()
                             End If
                             ' Devices with Protocol 2 or higher take the Insteon fast command.
@@ -1189,13 +1189,13 @@ Partial Friend Class Form1
                             End If
                         Case "fastoff"
                             WriteNoRefresh()
-                            WriteEvent(&H80FF80, MacroLabel, False)
-                            WriteEvent(&HFFFF, sWord & " fastoff" & vbCrLf, False)
+                            WriteEvent(Green, MacroLabel, False)
+                            WriteEvent(Yellow, sWord & " fastoff" & vbCrLf, False)
                             WriteRefresh()
                             If LoggedIn Then
                                 frmHack.WriteNoRefresh()
-                                frmHack.WriteHackLog(&H80FF80, "Program ", 0, False)
-                                frmHack.WriteHackLog(&HFFFF, sWord & "//" & vbCrLf, 0, False)
+                                frmHack.WriteHackLog(Green, "Program ", 0, False)
+                                frmHack.WriteHackLog(Yellow, sWord & "//" & vbCrLf, 0, False)
                                 frmHack.WriteRefresh()
                             End If
                             If Dev(iDevNum2).Protocol >= Protocol.Insteon1 Then
@@ -1205,13 +1205,13 @@ Partial Friend Class Form1
                             End If
                         Case "slowon"
                             WriteNoRefresh()
-                            WriteEvent(&H80FF80, MacroLabel, False)
-                            WriteEvent(&HFFFF, sWord & " slowon" & vbCrLf, False)
+                            WriteEvent(Green, MacroLabel, False)
+                            WriteEvent(Yellow, sWord & " slowon" & vbCrLf, False)
                             WriteRefresh()
                             If LoggedIn Then
                                 frmHack.WriteNoRefresh()
-                                frmHack.WriteHackLog(&H80FF80, "Program ", 0, False)
-                                frmHack.WriteHackLog(&HFFFF, sWord & "..." & vbCrLf, 0, False)
+                                frmHack.WriteHackLog(Green, "Program ", 0, False)
+                                frmHack.WriteHackLog(Yellow, sWord & "..." & vbCrLf, 0, False)
                                 frmHack.WriteRefresh()
                             End If
                             ' Lower protocols have no ramp, so slowon becomes a plain on. For
@@ -1240,13 +1240,13 @@ Partial Friend Class Form1
                             End If
                         Case "slowoff"
                             WriteNoRefresh()
-                            WriteEvent(&H80FF80, MacroLabel, False)
-                            WriteEvent(&HFFFF, sWord & " slowoff" & vbCrLf, False)
+                            WriteEvent(Green, MacroLabel, False)
+                            WriteEvent(Yellow, sWord & " slowoff" & vbCrLf, False)
                             WriteRefresh()
                             If LoggedIn Then
                                 frmHack.WriteNoRefresh()
-                                frmHack.WriteHackLog(&H80FF80, "Program ", 0, False)
-                                frmHack.WriteHackLog(&HFFFF, sWord & "/..." & vbCrLf, 0, False)
+                                frmHack.WriteHackLog(Green, "Program ", 0, False)
+                                frmHack.WriteHackLog(Yellow, sWord & "/..." & vbCrLf, 0, False)
                                 frmHack.WriteRefresh()
                             End If
                             If Dev(iDevNum2).Protocol < Protocol.Insteon1 Then
@@ -1277,35 +1277,35 @@ Partial Friend Class Form1
                             ' the rest of the macro still runs.
                             If IsNumeric(sCommand) Then
                                 WriteNoRefresh()
-                                WriteEvent(&H80FF80, MacroLabel, False)
-                                WriteEvent(&HFFFF, sWord & " bright " & sCommand & vbCrLf, False)
+                                WriteEvent(Green, MacroLabel, False)
+                                WriteEvent(Yellow, sWord & " bright " & sCommand & vbCrLf, False)
                                 WriteRefresh()
                                 If LoggedIn Then
                                     frmHack.WriteNoRefresh()
-                                    frmHack.WriteHackLog(&H80FF80, "Program ", 0, False)
-                                    frmHack.WriteHackLog(&HFFFF, sWord & "+" & vbCrLf, 0, False)
+                                    frmHack.WriteHackLog(Green, "Program ", 0, False)
+                                    frmHack.WriteHackLog(Yellow, sWord & "+" & vbCrLf, 0, False)
                                     frmHack.WriteRefresh()
                                 End If
                                 CommandBright(iDevNum2, Val(sCommand))
                             Else
-                                WriteEvent(255, "Error in macro. Expected a number (0 to 100) after 'bright': " & sWord & " bright " & sCommand & " " & Macro & vbCrLf, True)
+                                WriteEvent(Red, "Error in macro. Expected a number (0 to 100) after 'bright': " & sWord & " bright " & sCommand & " " & Macro & vbCrLf, True)
                             End If
                         Case "dim"
                             sCommand = NextWord(Macro)
                             If IsNumeric(sCommand) Then
                                 WriteNoRefresh()
-                                WriteEvent(&H80FF80, MacroLabel, False)
-                                WriteEvent(&HFFFF, sWord & " dim " & sCommand & vbCrLf, False)
+                                WriteEvent(Green, MacroLabel, False)
+                                WriteEvent(Yellow, sWord & " dim " & sCommand & vbCrLf, False)
                                 WriteRefresh()
                                 If LoggedIn Then
                                     frmHack.WriteNoRefresh()
-                                    frmHack.WriteHackLog(&H80FF80, "Program ", 0, False)
-                                    frmHack.WriteHackLog(&HFFFF, sWord & "-" & vbCrLf, 0, False)
+                                    frmHack.WriteHackLog(Green, "Program ", 0, False)
+                                    frmHack.WriteHackLog(Yellow, sWord & "-" & vbCrLf, 0, False)
                                     frmHack.WriteRefresh()
                                 End If
                                 CommandDim(iDevNum2, Val(sCommand))
                             Else
-                                WriteEvent(255, "Error in macro. Expected a number (0 to 100) after 'dim': " & sWord & " dim " & sCommand & " " & Macro & vbCrLf, True)
+                                WriteEvent(Red, "Error in macro. Expected a number (0 to 100) after 'dim': " & sWord & " dim " & sCommand & " " & Macro & vbCrLf, True)
                             End If
                         Case Else
                             ' "-N" and "+N" are relative steps handed straight to CommandDim or
@@ -1315,13 +1315,13 @@ Partial Friend Class Form1
                                 If Val(VB.Right(sCommand, Len(sCommand) - 1)) > 0 Then
                                     sCommand = VB.Right(sCommand, Len(sCommand) - 1)
                                     WriteNoRefresh()
-                                    WriteEvent(&H80FF80, MacroLabel, False)
-                                    WriteEvent(&HFFFF, sWord & " -" & sCommand & vbCrLf, False)
+                                    WriteEvent(Green, MacroLabel, False)
+                                    WriteEvent(Yellow, sWord & " -" & sCommand & vbCrLf, False)
                                     WriteRefresh()
                                     If LoggedIn Then
                                         frmHack.WriteNoRefresh()
-                                        frmHack.WriteHackLog(&H80FF80, "Program ", 0, False)
-                                        frmHack.WriteHackLog(&HFFFF, sWord & "-" & vbCrLf, 0, False)
+                                        frmHack.WriteHackLog(Green, "Program ", 0, False)
+                                        frmHack.WriteHackLog(Yellow, sWord & "-" & vbCrLf, 0, False)
                                         frmHack.WriteRefresh()
                                     End If
                                     CommandDim(iDevNum2, Val(sCommand))
@@ -1330,21 +1330,21 @@ Partial Friend Class Form1
                                 If Val(VB.Right(sCommand, Len(sCommand) - 1)) > 0 Then
                                     sCommand = VB.Right(sCommand, Len(sCommand) - 1)
                                     WriteNoRefresh()
-                                    WriteEvent(&H80FF80, MacroLabel, False)
-                                    WriteEvent(&HFFFF, sWord & " +" & sCommand & vbCrLf, False)
+                                    WriteEvent(Green, MacroLabel, False)
+                                    WriteEvent(Yellow, sWord & " +" & sCommand & vbCrLf, False)
                                     WriteRefresh()
                                     If LoggedIn Then
                                         frmHack.WriteNoRefresh()
-                                        frmHack.WriteHackLog(&H80FF80, "Program ", 0, False)
-                                        frmHack.WriteHackLog(&HFFFF, sWord & "+" & vbCrLf, 0, False)
+                                        frmHack.WriteHackLog(Green, "Program ", 0, False)
+                                        frmHack.WriteHackLog(Yellow, sWord & "+" & vbCrLf, 0, False)
                                         frmHack.WriteRefresh()
                                     End If
                                     CommandBright(iDevNum2, Val(sCommand))
                                 End If
                             ElseIf Val(sCommand) > 0 Or sCommand = "0" Then
                                 WriteNoRefresh()
-                                WriteEvent(&H80FF80, MacroLabel, False)
-                                WriteEvent(&HFFFF, sWord & " " & sCommand & vbCrLf, False)
+                                WriteEvent(Green, MacroLabel, False)
+                                WriteEvent(Yellow, sWord & " " & sCommand & vbCrLf, False)
                                 WriteRefresh()
                                 i = Val(sCommand)
                                 ' If the target equals the current level, nothing is sent. Only
@@ -1353,8 +1353,8 @@ Partial Friend Class Form1
                                     CommandBright(iDevNum2, i - Dev(iDevNum2).Level)
                                     If LoggedIn Then
                                         frmHack.WriteNoRefresh()
-                                        frmHack.WriteHackLog(&H80FF80, "Program ", 0, False)
-                                        frmHack.WriteHackLog(&HFFFF, sWord & "+" & vbCrLf, 0, False)
+                                        frmHack.WriteHackLog(Green, "Program ", 0, False)
+                                        frmHack.WriteHackLog(Yellow, sWord & "+" & vbCrLf, 0, False)
                                         frmHack.WriteRefresh()
                                     End If
 
@@ -1362,15 +1362,15 @@ Partial Friend Class Form1
                                     CommandDim(iDevNum2, Dev(iDevNum2).Level - i)
                                     If LoggedIn Then
                                         frmHack.WriteNoRefresh()
-                                        frmHack.WriteHackLog(&H80FF80, "Program ", 0, False)
-                                        frmHack.WriteHackLog(&HFFFF, sWord & "-" & vbCrLf, 0, False)
+                                        frmHack.WriteHackLog(Green, "Program ", 0, False)
+                                        frmHack.WriteHackLog(Yellow, sWord & "-" & vbCrLf, 0, False)
                                         frmHack.WriteRefresh()
                                     End If
                                 End If
                             Else
                                 ' A word after a device that is not a known action or a number is
                                 ' logged, and parsing continues with the next word.
-                                WriteEvent(255, "Error in macro: " & sWord & " " & sCommand & " " & Macro & vbCrLf, True)
+                                WriteEvent(Red, "Error in macro: " & sWord & " " & sCommand & " " & Macro & vbCrLf, True)
                             End If
                     End Select
                 End If 'if not a comment

@@ -483,8 +483,8 @@ Partial Friend Class Form1
 
         ' This is true only at 00:00, so the date header is written once a day.
         If Hr = 0 And Interval = 0 Then
-            WriteEvent(&HFF8080, vbCrLf, True)
-            WriteEvent(&HFF8080, Format(Today, "Long Date") & vbCrLf, True)
+            WriteEvent(Blue, vbCrLf, True)
+            WriteEvent(Blue, Format(Today, "Long Date") & vbCrLf, True)
         End If
 
         REM --- Send it to ParseMacro,
@@ -649,9 +649,9 @@ Partial Friend Class Form1
 
             Console.Write("W800RF_Open_Port caught exception " & ex.Message)
             WriteNoRefresh()
-            WriteEvent(&HFF&, "Can not open COM" & W800RF_CommPortNum & vbCrLf)
-            WriteEvent(&HFF&, ex.Message & vbCrLf)
-            WriteEvent(&HFF&, "No W800RF Detected on COM" & W800RF_CommPortNum & vbCrLf)
+            WriteEvent(Red, "Can not open COM" & W800RF_CommPortNum & vbCrLf)
+            WriteEvent(Red, ex.Message & vbCrLf)
+            WriteEvent(Red, "No W800RF Detected on COM" & W800RF_CommPortNum & vbCrLf)
             WriteRefresh()
 
 

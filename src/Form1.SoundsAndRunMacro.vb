@@ -43,7 +43,7 @@ Partial Friend Class Form1
         Debug.Print("After clearing list, playing " & WaveFileCount & " sound files." & vbCrLf)
         ' WaveFiles must reach index 100 for the hundredth sound.
         If WaveFileCount > 99 Then    ' already 100 files loaded
-            WriteEvent(255, "Already playing 100 sounds, can't play " & SoundName & vbCrLf, True)
+            WriteEvent(Red, "Already playing 100 sounds, can't play " & SoundName & vbCrLf, True)
             Exit Sub
         ElseIf WaveFileCount < 1 Then
             WaveFileCount = 0
@@ -165,7 +165,7 @@ Partial Friend Class Form1
 RunMacro_error:
         ' A failure for the "startup" device is not logged.
         If device <> "startup" Then
-            WriteEvent(255, "Error identifying macro to run for " & device & " " & VB6.Format(X10Event) & vbCrLf, True)
+            WriteEvent(Red, "Error identifying macro to run for " & device & " " & VB6.Format(X10Event) & vbCrLf, True)
         End If
     End Sub
 

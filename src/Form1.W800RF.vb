@@ -66,8 +66,8 @@ Partial Friend Class Form1
                 End If
             Catch ex As Exception
                 WriteNoRefresh()
-                WriteEvent(&HFF, "Decode_W800RF error 1. (Bytes(1) Xor Bytes(2)) errored:" & ex.Message & vbCrLf, False)
-                WriteEvent(&HFF, "sData:  " & sData & " Length=" & Len(sData) & vbCrLf, False)
+                WriteEvent(Red, "Decode_W800RF error 1. (Bytes(1) Xor Bytes(2)) errored:" & ex.Message & vbCrLf, False)
+                WriteEvent(Red, "sData:  " & sData & " Length=" & Len(sData) & vbCrLf, False)
                 WriteRefresh()
                 Exit Function
             End Try
@@ -93,7 +93,7 @@ Partial Friend Class Form1
                         intByte(3) = RShiftLong(intByte(3), 1)
                     Next
                 Catch ex As Exception
-                    WriteEvent(&HFF, "Decode_W800RF error 1. (Bytes(1) Xor Bytes(2)) errored:" & ex.Message & vbCrLf, True)
+                    WriteEvent(Red, "Decode_W800RF error 1. (Bytes(1) Xor Bytes(2)) errored:" & ex.Message & vbCrLf, True)
                 End Try
                 ' These DS10 codes differ from their OFF pair below only in the lowest bit, so bit
                 ' 0 set means OFF.
@@ -198,7 +198,7 @@ Partial Friend Class Form1
                         intByte(3) = RShiftLong(intByte(3), 1)
                     Next
                 Catch ex As Exception
-                    WriteEvent(&H80FF80, "Decode_W800RF error 4. Bit Shifting errored:" & Err.Description & vbCrLf, True)
+                    WriteEvent(Green, "Decode_W800RF error 4. Bit Shifting errored:" & Err.Description & vbCrLf, True)
                 End Try
 
                 'Decodes the integer to the correct HouseCode and UnitCode
@@ -251,12 +251,12 @@ Partial Friend Class Form1
 
                     Return True
                 Catch ex As Exception
-                    WriteEvent(&H80FF80, "Decode_W800RF error 5. Calculating Command errored:" & ex.Message & vbCrLf, True)
+                    WriteEvent(Green, "Decode_W800RF error 5. Calculating Command errored:" & ex.Message & vbCrLf, True)
                 End Try
 
             End If
         Catch ex As Exception
-            WriteEvent(&H80FF80, "Decode_W800RF error:" & ex.Message & vbCrLf, True)
+            WriteEvent(Green, "Decode_W800RF error:" & ex.Message & vbCrLf, True)
         End Try
 
     End Function

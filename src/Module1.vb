@@ -22,12 +22,12 @@ Module Module1
     Public Const EM_GETEVENTMASK As Integer = (WM_USER + 59)
     Public Const EM_SETEVENTMASK As Integer = (WM_USER + 69)
 
-    ' colors for SecurityColor function
+    ' OLE colors, for the SecurityColor function and the event and hack logs
     Public Const Green As Integer = &H80FF80
     Public Const Gray As Integer = &H808080
     Public Const Black As Integer = &H0
     Public Const Red As Integer = &HFF
-    Public Const Yellow As Integer = &HFFFF&
+    Public Const Yellow As Integer = &HFFFF
     Public Const Blue As Integer = &HFF8080
     Public Const White As Integer = &HFFFFFF
 

@@ -127,7 +127,7 @@ Friend Class frmHack
 			' the one given in time goes to the game master in the hack log.
 			Question.ShowDialog()
 			Passed = (Question.prgTime.Value < Question.prgTime.Maximum And Question.txtAnswer.Text <> "")
-			If Passed Then WriteHackLog(&HFFFF, Node(n).Name & " answer: " & Question.txtAnswer.Text & vbCrLf, 0, True)
+			If Passed Then WriteHackLog(Yellow, Node(n).Name & " answer: " & Question.txtAnswer.Text & vbCrLf, 0, True)
 			Question.Dispose()
 		End If
 		' Mono gives back the windows ShowDialog disabled only when the dialog closes, and these
@@ -138,14 +138,14 @@ Friend Class frmHack
 		If Passed Then
 			Node(n).Unlocked = True
 			Form1.ParseMacro(Node(n).Open, "Node " & Node(n).Address & " Activate: ", 0, "")
-			WriteHackLog(&H80FF80, Node(n).Message & vbCrLf, 0, True)
+			WriteHackLog(Green, Node(n).Message & vbCrLf, 0, True)
 			If InStr(Node(n).URL, "\") > 0 Or InStr(Node(n).URL, "/") > 0 Then
 				WebBrowser1.Navigate(Node(n).URL)
 			ElseIf Node(n).URL <> "" Then
 				WebBrowser1.Navigate(StringReplace("file:///" & DataPath & "HTML/" & Node(n).URL, "\", "/"))
 			End If
 		Else
-			WriteHackLog(&HFF, Node(n).Failure & vbCrLf, 0, True)
+			WriteHackLog(Red, Node(n).Failure & vbCrLf, 0, True)
 		End If
 		NodesShow()
 	End Sub

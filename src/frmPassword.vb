@@ -17,14 +17,13 @@ Friend Class frmPassword
 		' The timer ticks once a second, so the time limit is Maximum seconds.
 		If prgTime.Value >= prgTime.Maximum Then
 			
-			' &HFF is red in OLE colour order, so this flashes red and black.
-			BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
+			BackColor = System.Drawing.ColorTranslator.FromOle(Red)
 			Wait(10)
-			BackColor = System.Drawing.ColorTranslator.FromOle(&H0)
+			BackColor = System.Drawing.ColorTranslator.FromOle(Black)
 			Wait(10)
-			BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
+			BackColor = System.Drawing.ColorTranslator.FromOle(Red)
 			Wait(10)
-			BackColor = System.Drawing.ColorTranslator.FromOle(&H0)
+			BackColor = System.Drawing.ColorTranslator.FromOle(Black)
 			
 			Me.Hide()
 			

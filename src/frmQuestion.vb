@@ -17,14 +17,14 @@ Friend Class frmQuestion
 	''' </summary>
 	Private Sub tmrSeconds_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles tmrSeconds.Tick
 		If prgTime.Value >= prgTime.Maximum Then
-			' OLE color 255 is red and 0 is black, so the form flashes red twice before hiding.
-			Me.BackColor = System.Drawing.ColorTranslator.FromOle(255)
+			' The form flashes red twice before hiding.
+			Me.BackColor = System.Drawing.ColorTranslator.FromOle(Red)
 			Wait(10)
-			Me.BackColor = System.Drawing.ColorTranslator.FromOle(0)
+			Me.BackColor = System.Drawing.ColorTranslator.FromOle(Black)
 			Wait(10)
-			Me.BackColor = System.Drawing.ColorTranslator.FromOle(255)
+			Me.BackColor = System.Drawing.ColorTranslator.FromOle(Red)
 			Wait(10)
-			Me.BackColor = System.Drawing.ColorTranslator.FromOle(0)
+			Me.BackColor = System.Drawing.ColorTranslator.FromOle(Black)
 			Me.Hide()
 		Else
 			prgTime.Value = prgTime.Value + 1
