@@ -113,9 +113,8 @@ Partial Friend Class Form1
         'get out now until more characters come in
         If num_bytes < 1 Then Exit Sub
 
-        ' The command byte after STX selects the message layout. Case labels mix decimal (80, 81,
-        ' 82, 98) and hex: 80 is &H50, 81 is &H51, 82 is &H52 and 98 is &H62. Each case sets ptr_t
-        ' to ptr plus the offset of the message's last byte and wraps it like RxStart.
+        ' The command byte after STX selects the message layout. Each case sets ptr_t to ptr plus
+        ' the offset of the message's last byte and wraps it like RxStart.
         Select Case RxBuffer(ptr + 1)
 
             Case &H60 'IM Info
@@ -158,9 +157,9 @@ Partial Friend Class Form1
                     End If
                 End If
 
-            ' 80 is &H50. The message is 11 bytes: STX, command, source (offsets 2-4), target
+            ' The message is 11 bytes: STX, command, source (offsets 2-4), target
             ' (5-7), flags, cmd1 and cmd2. The last byte is at ptr + 10.
-            Case 80 'Std Len msg received pos 0
+            Case &H50 'Std Len msg received pos 0
                 ptr_t = ptr + 10
                 If ptr_t > 1000 Then ptr_t = ptr_t - 1000
                 If num_bytes >= 10 Then
@@ -801,9 +800,9 @@ Partial Friend Class Form1
 devprocessed:
                 End If
 
-            ' 81 is &H51. The standard layout is followed by user data D1 to D14 at offsets 11 to
+            ' The standard layout is followed by user data D1 to D14 at offsets 11 to
             ' 24, so the last byte is at ptr + 24.
-            Case 81 'Ext msg received pos 1
+            Case &H51 'Ext msg received pos 1
                 ptr_t = ptr + 24
                 If ptr_t > 1000 Then ptr_t = ptr_t - 1000
                 If num_bytes >= 24 Then
@@ -1256,10 +1255,10 @@ devprocessed:
                     End If
                 End If
 
-            ' 82 is &H52: STX, command, raw X10 byte and X10 flag, with the last byte at ptr + 3.
+            ' STX, command, raw X10 byte and X10 flag, with the last byte at ptr + 3.
             ' The high nibble of the raw byte is the house code. Flag 0 means the low nibble is a
             ' unit, and &H3F or &H80 means it is a command.
-            Case 82 'X10 message
+            Case &H52 'X10 message
                 ptr_t = ptr + 3
                 If ptr_t > 1000 Then ptr_t = ptr_t - 1000
                 If num_bytes >= 3 Then
@@ -1294,9 +1293,9 @@ devprocessed:
                     End If
                 End If
 
-            ' 98 is &H62. A standard echo is 9 bytes: STX, &H62, three address bytes, flags at ptr
+            ' A standard echo is 9 bytes: STX, &H62, three address bytes, flags at ptr
             ' + 5, cmd1, cmd2, and ACK/NAK at ptr + 8.
-            Case 98 'Send Insteon Message
+            Case &H62 'Send Insteon Message
                 'This is the echo of a 0262 command, standard or extended length
                 ptr_t = ptr + 8
                 If ptr_t > 1000 Then ptr_t = ptr_t - 1000

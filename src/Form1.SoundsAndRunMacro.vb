@@ -7,8 +7,8 @@ Partial Friend Class Form1
 
     Sub PlaySound(ByVal SoundName As String)
         ' For Play Sounds
-        Dim Count As Short, DevNum As Short, ErrorReturnValue As Integer
-        Dim J As String, x As Short, WaveLoopCount As Short
+        Dim Count As Short, AliasTaken As Short, ErrorReturnValue As Integer
+        Dim MciCommand As String, x As Short, WaveAlias As Short
 
         If Not mnuSound.Checked Then Exit Sub 'Sound disabled.
 
@@ -23,12 +23,12 @@ Partial Friend Class Form1
         For Count = 1 To WaveFileCount
             ' The bound is read once, so it is checked again as entries are removed.
             If Count > WaveFileCount Then Exit For
-            J = "status " & Format(WaveFiles(Count), "") & " mode"
-            mciSendString(J, returnData, 128, 0)
+            MciCommand = "status " & WaveFiles(Count) & " mode"
+            mciSendString(MciCommand, returnData, 128, 0)
             Debug.WriteLine(WaveFiles(Count) & " " & Trim(returnData) & "  " & vbCrLf)
             If Not Strings.Left(returnData, 7) = "playing" Then
-                J = "close " & Format(WaveFiles(Count), "")
-                mciSendString(J, "", 0, 0)
+                MciCommand = "close " & WaveFiles(Count)
+                mciSendString(MciCommand, "", 0, 0)
                 If Count < WaveFileCount Then
                     For x = Count + 1 To WaveFileCount
                         WaveFiles(x - 1) = WaveFiles(x)
@@ -52,28 +52,28 @@ Partial Friend Class Form1
         End If
 
         'get an unused alias
-        WaveLoopCount = 1
+        WaveAlias = 1
         ' The scan repeats until no entry matches, because the list is unordered; for aliases 2, 1
         ' this gives 3.
         Do
-            DevNum = 0
+            AliasTaken = 0
             For Count = 1 To WaveFileCount
-                If WaveFiles(Count) = WaveLoopCount Then
-                    WaveLoopCount = WaveLoopCount + 1
-                    DevNum = 1
+                If WaveFiles(Count) = WaveAlias Then
+                    WaveAlias = WaveAlias + 1
+                    AliasTaken = 1
                 End If
             Next
-        Loop While DevNum <> 0
+        Loop While AliasTaken <> 0
 
         'load the wave file
-        J = "open " & Quote & SoundName & Quote & " alias " & Format(WaveLoopCount, "")
-        ErrorReturnValue = mciSendString(J, "", 0, 0)
+        MciCommand = "open " & Quote & SoundName & Quote & " alias " & WaveAlias
+        ErrorReturnValue = mciSendString(MciCommand, "", 0, 0)
         ' If the open fails, nothing is added to the list and no sound plays.
         If ErrorReturnValue = 0 Then
             WaveFileCount = WaveFileCount + 1
-            WaveFiles(WaveFileCount) = WaveLoopCount
-            J = "play " & Format(WaveLoopCount, "")
-            mciSendString(J, "", 0, 0)
+            WaveFiles(WaveFileCount) = WaveAlias
+            MciCommand = "play " & WaveAlias
+            mciSendString(MciCommand, "", 0, 0)
         End If
     End Sub
 

@@ -9,7 +9,7 @@ Public Class dlgConfiguration
     ''' OK_Button has no DialogResult set in the designer, so it is set here; a caller of ShowDialog
     ''' sees OK only through this handler.
     ''' </summary>
-    Private Sub OK_Button_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
+    Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub

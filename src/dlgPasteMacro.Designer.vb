@@ -20,7 +20,7 @@ Option Explicit On
 	Private components As System.ComponentModel.IContainer
 	Public WithEvents lstDevices As System.Windows.Forms.ListBox
 	Public WithEvents OKButton As System.Windows.Forms.Button
-	Public WithEvents CancelButt As System.Windows.Forms.Button
+	Public WithEvents Cancel_Button As System.Windows.Forms.Button
 	Public WithEvents Label1 As System.Windows.Forms.Label
 	'NOTE: The following procedure is required by the Windows Form Designer
 	'It can be modified using the Windows Form Designer.
@@ -29,7 +29,7 @@ Option Explicit On
         Me.components = New System.ComponentModel.Container
         Me.lstDevices = New System.Windows.Forms.ListBox
         Me.OKButton = New System.Windows.Forms.Button
-        Me.CancelButt = New System.Windows.Forms.Button
+        Me.Cancel_Button = New System.Windows.Forms.Button
         Me.Label1 = New System.Windows.Forms.Label
         Me.SuspendLayout()
         '
@@ -55,17 +55,17 @@ Option Explicit On
         Me.OKButton.Text = "OK"
         Me.OKButton.UseVisualStyleBackColor = True
         '
-        'CancelButt
+        'Cancel_Button
         '
-        Me.CancelButt.Cursor = System.Windows.Forms.Cursors.Default
-        Me.CancelButt.DialogResult = System.Windows.Forms.DialogResult.Cancel
-        Me.CancelButt.Location = New System.Drawing.Point(208, 272)
-        Me.CancelButt.Name = "CancelButt"
-        Me.CancelButt.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.CancelButt.Size = New System.Drawing.Size(81, 25)
-        Me.CancelButt.TabIndex = 3
-        Me.CancelButt.Text = "Cancel"
-        Me.CancelButt.UseVisualStyleBackColor = True
+        Me.Cancel_Button.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Cancel_Button.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.Cancel_Button.Location = New System.Drawing.Point(208, 272)
+        Me.Cancel_Button.Name = "Cancel_Button"
+        Me.Cancel_Button.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Cancel_Button.Size = New System.Drawing.Size(81, 25)
+        Me.Cancel_Button.TabIndex = 3
+        Me.Cancel_Button.Text = "Cancel"
+        Me.Cancel_Button.UseVisualStyleBackColor = True
         '
         'Label1
         '
@@ -82,11 +82,11 @@ Option Explicit On
         Me.AcceptButton = Me.OKButton
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 14.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.CancelButton = Me.CancelButt
+        Me.CancelButton = Me.Cancel_Button
         Me.ClientSize = New System.Drawing.Size(297, 305)
         Me.Controls.Add(Me.lstDevices)
         Me.Controls.Add(Me.OKButton)
-        Me.Controls.Add(Me.CancelButt)
+        Me.Controls.Add(Me.Cancel_Button)
         Me.Controls.Add(Me.Label1)
         Me.Cursor = System.Windows.Forms.Cursors.Default
         Me.Font = New System.Drawing.Font("Arial", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))

@@ -37,7 +37,7 @@ Friend Class dlgPasteMacro
 		OKButton_Click(OKButton, New System.EventArgs())
 	End Sub
 	
-	Private Sub CancelButt_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CancelButt.Click
+	Private Sub Cancel_Button_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Cancel_Button.Click
 		Me.Close()
 	End Sub
 End Class

@@ -28,7 +28,7 @@ Public WithEvents Frame1 As System.Windows.Forms.GroupBox
 	Public WithEvents chkInsurance As System.Windows.Forms.CheckBox
 	Public WithEvents chkReset As System.Windows.Forms.CheckBox
 	Public WithEvents chkStrengthen As System.Windows.Forms.CheckBox
-	Public WithEvents CancelButtDevice_On As System.Windows.Forms.Button
+	Public WithEvents Cancel_Button As System.Windows.Forms.Button
 	Public WithEvents OKButton As System.Windows.Forms.Button
 	Public WithEvents lblChanceOfDeath As System.Windows.Forms.Label
 	Public WithEvents Label1 As System.Windows.Forms.Label
@@ -48,7 +48,7 @@ Public WithEvents Frame1 As System.Windows.Forms.GroupBox
         Me.chkInsurance = New System.Windows.Forms.CheckBox()
         Me.chkReset = New System.Windows.Forms.CheckBox()
         Me.chkStrengthen = New System.Windows.Forms.CheckBox()
-        Me.CancelButtDevice_On = New System.Windows.Forms.Button()
+        Me.Cancel_Button = New System.Windows.Forms.Button()
         Me.OKButton = New System.Windows.Forms.Button()
         Me.lblChanceOfDeath = New System.Windows.Forms.Label()
         Me.Label1 = New System.Windows.Forms.Label()
@@ -245,22 +245,22 @@ Public WithEvents Frame1 As System.Windows.Forms.GroupBox
         Me.chkStrengthen.Visible = True
         Me.chkStrengthen.Name = "chkStrengthen"
         '
-        'CancelButtDevice_On
+        'Cancel_Button
         '
-        Me.CancelButtDevice_On.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-        Me.CancelButtDevice_On.Text = "Cancel"
-        Me.CancelButtDevice_On.Size = New System.Drawing.Size(81, 25)
-        Me.CancelButtDevice_On.Location = New System.Drawing.Point(312, 40)
-        Me.CancelButtDevice_On.TabIndex = 1
-        Me.CancelButtDevice_On.Font = New System.Drawing.Font("Arial", 8!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.CancelButtDevice_On.BackColor = System.Drawing.SystemColors.Control
-        Me.CancelButtDevice_On.CausesValidation = True
-        Me.CancelButtDevice_On.Enabled = True
-        Me.CancelButtDevice_On.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.CancelButtDevice_On.Cursor = System.Windows.Forms.Cursors.Default
-        Me.CancelButtDevice_On.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.CancelButtDevice_On.TabStop = True
-        Me.CancelButtDevice_On.Name = "CancelButtDevice_On"
+        Me.Cancel_Button.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.Cancel_Button.Text = "Cancel"
+        Me.Cancel_Button.Size = New System.Drawing.Size(81, 25)
+        Me.Cancel_Button.Location = New System.Drawing.Point(312, 40)
+        Me.Cancel_Button.TabIndex = 1
+        Me.Cancel_Button.Font = New System.Drawing.Font("Arial", 8!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Cancel_Button.BackColor = System.Drawing.SystemColors.Control
+        Me.Cancel_Button.CausesValidation = True
+        Me.Cancel_Button.Enabled = True
+        Me.Cancel_Button.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Cancel_Button.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Cancel_Button.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Cancel_Button.TabStop = True
+        Me.Cancel_Button.Name = "Cancel_Button"
         '
         'OKButton
         '
@@ -344,7 +344,7 @@ Public WithEvents Frame1 As System.Windows.Forms.GroupBox
         Me.Controls.Add(chkInsurance)
         Me.Controls.Add(chkReset)
         Me.Controls.Add(chkStrengthen)
-        Me.Controls.Add(CancelButtDevice_On)
+        Me.Controls.Add(Cancel_Button)
         Me.Controls.Add(OKButton)
         Me.Controls.Add(lblChanceOfDeath)
         Me.Controls.Add(Label1)

@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 Friend Class dlgRegenAdmin
     Inherits System.Windows.Forms.Form
-    Private Sub CancelButtDevice_On_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CancelButtDevice_On.Click
+    Private Sub Cancel_Button_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Cancel_Button.Click
         chkStrengthen.CheckState = System.Windows.Forms.CheckState.Unchecked
         chkReset.CheckState = System.Windows.Forms.CheckState.Unchecked
         chkInsurance.CheckState = System.Windows.Forms.CheckState.Unchecked
