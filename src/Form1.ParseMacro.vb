@@ -26,7 +26,7 @@ Partial Friend Class Form1
         Dim bytBuffer(100) As Byte
         sTest = ""
         Dim sCommand, sCommand2, sCommand3, sCommand4 As String
-        Dim sString As String = ""
+        Dim sHackLine As String = ""
         Dim iDevNum As Short
         Dim iDevNum2 As Short
         Dim iIf As Short
@@ -34,7 +34,7 @@ Partial Friend Class Form1
         Dim sngStartTime, sngPauseTime As Single
         ' Works as a validity flag while parsing sendinsteon parameters. It starts True and any
         ' bad part clears it.
-        Dim bHack As Boolean
+        Dim bValid As Boolean
         Dim i As Short
         iIf = 0
 
@@ -798,18 +798,18 @@ Partial Friend Class Form1
 
             ElseIf sWord = "sendinsteon" Then
 
-                ' Every part is parsed before bHack is checked, so one bad part still lets the
+                ' Every part is parsed before bValid is checked, so one bad part still lets the
                 ' later parts be read and shown in the error message.
-                bHack = True
+                bValid = True
 
                 sSpare = NextWord(Macro)
                 sCommand2 = GetDeviceAddress(sSpare)
-                If Not IsInsteonAddress(sCommand2) Then bHack = False
+                If Not IsInsteonAddress(sCommand2) Then bValid = False
                 sCommand2 = StringReplace(sCommand2, ".", " ")
-                ' sString builds the hack-log line from the three address bytes, the flags, and
+                ' sHackLine builds the hack-log line from the three address bytes, the flags, and
                 ' both command bytes, for example "1A 2B 3C 0F 11 FF". A bad part is not converted.
-                sString = sCommand2 & " "
-                If bHack Then
+                sHackLine = sCommand2 & " "
+                If bValid Then
                     bytBuffer(2) = Convert.ToInt32(NextWord(sCommand2), 16)
                     bytBuffer(3) = Convert.ToInt32(NextWord(sCommand2), 16)
                     bytBuffer(4) = Convert.ToInt32(NextWord(sCommand2), 16)
@@ -820,27 +820,27 @@ Partial Friend Class Form1
                     ' The keywords direct, broadcast and group stand for fixed flag bytes. Any
                     ' other word is taken as the flags byte itself, written as one or two hex
                     ' digits.
-                    Case "direct" : sString = sString & "0F " : bytBuffer(5) = &HF
-                    Case "broadcast" : sString = sString & "8F " : bytBuffer(5) = &H8F
-                    Case "group" : sString = sString & "CF " : bytBuffer(5) = &HCF
+                    Case "direct" : sHackLine = sHackLine & "0F " : bytBuffer(5) = &HF
+                    Case "broadcast" : sHackLine = sHackLine & "8F " : bytBuffer(5) = &H8F
+                    Case "group" : sHackLine = sHackLine & "CF " : bytBuffer(5) = &HCF
                     Case Else
                         ' The checks catch empty, over-long or non-hex words.
-                        If Len(sCommand2) > 2 Or Len(sCommand2) = 0 Or Not IsHex(sCommand2) Then bHack = False
-                        sString = sString & sCommand2 & " "
-                        If bHack Then bytBuffer(5) = Convert.ToInt32(sCommand2, 16)
+                        If Len(sCommand2) > 2 Or Len(sCommand2) = 0 Or Not IsHex(sCommand2) Then bValid = False
+                        sHackLine = sHackLine & sCommand2 & " "
+                        If bValid Then bytBuffer(5) = Convert.ToInt32(sCommand2, 16)
                 End Select
 
                 sCommand3 = NextWord(Macro)
-                If Len(sCommand3) > 2 Or Len(sCommand3) = 0 Or Not IsHex(sCommand3) Then bHack = False
-                sString = sString & sCommand3 & " "
-                If bHack Then bytBuffer(6) = Convert.ToInt32(sCommand3, 16)
+                If Len(sCommand3) > 2 Or Len(sCommand3) = 0 Or Not IsHex(sCommand3) Then bValid = False
+                sHackLine = sHackLine & sCommand3 & " "
+                If bValid Then bytBuffer(6) = Convert.ToInt32(sCommand3, 16)
 
                 sCommand4 = NextWord(Macro)
-                If Len(sCommand4) > 2 Or Len(sCommand4) = 0 Or Not IsHex(sCommand4) Then bHack = False
-                sString = sString & sCommand4
-                If bHack Then bytBuffer(7) = Convert.ToInt32(sCommand4, 16)
+                If Len(sCommand4) > 2 Or Len(sCommand4) = 0 Or Not IsHex(sCommand4) Then bValid = False
+                sHackLine = sHackLine & sCommand4
+                If bValid Then bytBuffer(7) = Convert.ToInt32(sCommand4, 16)
 
-                If bHack = False Then
+                If bValid = False Then
                     WriteEvent(Red, "Error in macro. 'sendinsteon' requires 4 parameters: [device name/address] [flags in hex] [command1 in hex] [command2 in hex]. Macro said: " & sWord & " " & sSpare & " " & sCommand2 & " " & sCommand3 & " " & sCommand4 & " " & Macro & vbCrLf, True)
 
 
@@ -857,7 +857,7 @@ Partial Friend Class Form1
                             If LoggedIn Then
                                 frmHack.WriteNoRefresh()
                                 frmHack.WriteHackLog(Green, "Program ", 0, False)
-                                frmHack.WriteHackLog(Yellow, sString & "-->" & vbCrLf, 0, False)
+                                frmHack.WriteHackLog(Yellow, sHackLine & "-->" & vbCrLf, 0, False)
                                 frmHack.WriteRefresh()
                             End If
                             picLEDtransmitOn.Visible = True
@@ -879,11 +879,11 @@ Partial Friend Class Form1
 
             ElseIf sWord = "sendextended" Then
 
-                bHack = True
+                bValid = True
 
                 sCommand = NextWord(Macro)
                 sSpare = GetDeviceAddress(sCommand)
-                If sSpare = "" Then bHack = False
+                If sSpare = "" Then bValid = False
 
                 If Microsoft.VisualBasic.Left(Macro, 1) = Quote Then
                     Macro = Microsoft.VisualBasic.Right(Macro, Len(Macro) - 1)
@@ -898,7 +898,7 @@ Partial Friend Class Form1
                         ' padding only lines up when the user text is whole two-digit pairs
                         ' separated by one space.
                         If Len(sCommand2) < 47 Then sCommand2 = sCommand2 & Microsoft.VisualBasic.Right("00 00 00 00 00 00 00 00 00 00 00 00 00 00 00 00", 47 - Len(sCommand2))
-                        If bHack = False Then
+                        If bValid = False Then
                             WriteEvent(Red, "Error in macro. Sendextended requires a device name or address. Macro will continue execution after the sendextended command. sendextended " & sCommand & vbCrLf, True)
                         Else
                             ' For protocol 4 devices the last of the 16 bytes is replaced by

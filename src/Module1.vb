@@ -1006,21 +1006,21 @@ Module Module1
     ''' </summary>
     Function NodeGivesAccess(ByVal num As Short) As String
         Dim RetVal As String
-        Dim small As Short
+        Dim counter As Short
 
         RetVal = ""
 
-        For small = 1 To 200
-            If Node(small).Address <> "" Then
-                If NodeLinks(small, 1) = Node(num).Name Or NodeLinks(small, 2) = Node(num).Name Or NodeLinks(small, 3) = Node(num).Name Or NodeLinks(small, 4) = Node(num).Name Then
+        For counter = 1 To 200
+            If Node(counter).Address <> "" Then
+                If NodeLinks(counter, 1) = Node(num).Name Or NodeLinks(counter, 2) = Node(num).Name Or NodeLinks(counter, 3) = Node(num).Name Or NodeLinks(counter, 4) = Node(num).Name Then
                     If RetVal = "" Then
-                        RetVal = Node(small).Name
+                        RetVal = Node(counter).Name
                     Else
-                        RetVal = RetVal & ", " & Node(small).Name
+                        RetVal = RetVal & ", " & Node(counter).Name
                     End If
                 End If
             End If
-        Next small
+        Next counter
 
         NodeGivesAccess = RetVal
 
@@ -1031,21 +1031,21 @@ Module Module1
     ''' </summary>
     Function NodeGivesAccess_Addresses(ByVal num As Short) As String
         Dim RetVal As String
-        Dim small As Short
+        Dim counter As Short
 
         RetVal = ""
 
-        For small = 1 To 200
-            If Node(small).Address <> "" Then
-                If NodeLinks(small, 1) = Node(num).Name Or NodeLinks(small, 2) = Node(num).Name Or NodeLinks(small, 3) = Node(num).Name Or NodeLinks(small, 4) = Node(num).Name Then
+        For counter = 1 To 200
+            If Node(counter).Address <> "" Then
+                If NodeLinks(counter, 1) = Node(num).Name Or NodeLinks(counter, 2) = Node(num).Name Or NodeLinks(counter, 3) = Node(num).Name Or NodeLinks(counter, 4) = Node(num).Name Then
                     If RetVal = "" Then
-                        RetVal = Node(small).Address
+                        RetVal = Node(counter).Address
                     Else
-                        RetVal = RetVal & ", " & Node(small).Address
+                        RetVal = RetVal & ", " & Node(counter).Address
                     End If
                 End If
             End If
-        Next small
+        Next counter
 
         NodeGivesAccess_Addresses = RetVal
 

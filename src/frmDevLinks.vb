@@ -55,7 +55,7 @@ Public Class frmDevLinks
 
     Private Sub btnUpdateLink_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpdateLink.Click
         Dim Addr As String
-        Dim CRC As UInt32
+        Dim Checksum As UInt32
         Dim T(0 To 23) As Byte
         Dim X As Int16
         Dim i As Integer
@@ -110,15 +110,15 @@ Public Class frmDevLinks
 
             'calculate checksum for Insteon extended command
             If Dev(GetDeviceNumFromAddress(Dev_Link_Address)).Protocol = Protocol.Insteon2 Then
-                CRC = 0
+                Checksum = 0
                 For X = 6 To 20
-                    CRC = CRC + T(X)
+                    Checksum = Checksum + T(X)
                 Next X
-                CRC = Not CRC
+                Checksum = Not Checksum
                 ' Two's-complement checksum of bytes 6-20, so those bytes plus the checksum sum to
                 ' 0 mod 256. For example, a sum of 0x13E keeps 0x3E and gives 0xC2. T(6) is always
-                ' 0x2F, so CRC is never 0 and CRC + 1 cannot overflow the UInt32.
-                T(21) = ((CRC + 1) And &HFF)
+                ' 0x2F, so Checksum is never 0 and Checksum + 1 cannot overflow the UInt32.
+                T(21) = ((Checksum + 1) And &HFF)
             Else
                 T(21) = 0 'other SSL models, not sure if this byte is used
             End If
@@ -147,12 +147,12 @@ Public Class frmDevLinks
             'calculate checksum for Insteon extended command
             If Dev(GetDeviceNumFromAddress(Dev_Link_Address)).Protocol = Protocol.Insteon2 Then
                 ' Recomputed because bytes 9, 12 and 13-20 changed since the first message.
-                CRC = 0
+                Checksum = 0
                 For X = 6 To 20
-                    CRC = CRC + T(X)
+                    Checksum = Checksum + T(X)
                 Next X
-                CRC = Not CRC
-                T(21) = ((CRC + 1) And &HFF)
+                Checksum = Not Checksum
+                T(21) = ((Checksum + 1) And &HFF)
             Else
                 T(21) = 0 'other SSL models, not sure if this byte is used
             End If
@@ -172,7 +172,7 @@ Public Class frmDevLinks
     ''' </summary>
     Private Sub btnDeleteLink_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDeleteLink.Click
         Dim Addr As String
-        Dim CRC As UInt32
+        Dim Checksum As UInt32
         Dim T(0 To 23) As Byte
         Dim X As Int16
 
@@ -212,12 +212,12 @@ Public Class frmDevLinks
 
             'calculate checksum for Insteon extended command
             If Dev(GetDeviceNumFromAddress(Dev_Link_Address)).Protocol = Protocol.Insteon2 Then
-                CRC = 0
+                Checksum = 0
                 For X = 6 To 20
-                    CRC = CRC + T(X)
+                    Checksum = Checksum + T(X)
                 Next X
-                CRC = Not CRC
-                T(21) = ((CRC + 1) And &HFF)
+                Checksum = Not Checksum
+                T(21) = ((Checksum + 1) And &HFF)
             Else
                 T(21) = 0 'other SSL models, not sure if this byte is used
             End If
