@@ -544,7 +544,7 @@ Partial Friend Class Form1
 						cmd(2) = Convert.ToInt32(NextWord(PLMcmd), 16)
 						cmd(3) = Convert.ToInt32(NextWord(PLMcmd), 16)
 						cmd(4) = Convert.ToInt32(NextWord(PLMcmd), 16)
-						cmd(5) = &HF 'Extended message
+						cmd(5) = &HF 'Standard message
 						cmd(6) = CommandNum
 						' Percent is scaled to a byte: 50 gives 127.5, stored as 128, and 100
 						' gives 255. Anything above 100 no longer fits in a byte, and the
@@ -569,7 +569,7 @@ Partial Friend Class Form1
 						cmd(2) = Convert.ToInt32(NextWord(PLMcmd), 16)
 						cmd(3) = Convert.ToInt32(NextWord(PLMcmd), 16)
 						cmd(4) = Convert.ToInt32(NextWord(PLMcmd), 16)
-						cmd(5) = &HF 'Extended message
+						cmd(5) = &HF 'Standard message
 						cmd(6) = CommandNum
 						cmd(7) = Val(txtCmd2.Text)
 						
@@ -589,7 +589,7 @@ Partial Friend Class Form1
 						cmd(2) = Convert.ToInt32(NextWord(PLMcmd), 16)
 						cmd(3) = Convert.ToInt32(NextWord(PLMcmd), 16)
 						cmd(4) = Convert.ToInt32(NextWord(PLMcmd), 16)
-						cmd(5) = &HF 'Extended message
+						cmd(5) = &HF 'Standard message
 						cmd(6) = CommandNum
 						cmd(7) = Val(txtCmd2.Text)
 						

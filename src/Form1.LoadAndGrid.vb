@@ -299,7 +299,7 @@ Partial Friend Class Form1
 
         retrying_nak = False
 
-        'set column width for form.DevGrid so it can fit without scrollbars
+        'set column width for grdDevices so it can fit without scrollbars
         grdDevices.set_ColWidth(0, 800)
         grdDevices.set_ColWidth(1, 1700)
         grdDevices.set_ColWidth(2, 500)

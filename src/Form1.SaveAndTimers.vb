@@ -559,24 +559,20 @@ Partial Friend Class Form1
     Private Sub txtMacro_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles txtMacro.KeyDown
 
         Dim KeyCode As Short = eventArgs.KeyCode
-        ' KeyData holds the modifier keys above bit 16, so 2 here is Control. Key code 122 is F11.
+        ' KeyData holds the modifier keys above bit 16, so 2 here is Control.
         Dim Shift As Short = eventArgs.KeyData \ &H10000
 
-        If Shift = 2 And KeyCode = 122 Then
+        If Shift = 2 And KeyCode = Keys.F11 Then
             Select Case tabMacro.SelectedIndex - 1
                 Case 0
                     txtMacro.Text = DevMacro(grdDevices.Row + 1, cmbCommand.SelectedIndex)
-                    KeyCode = 0
                 Case 1
                     txtMacro.Text = TimeMacro(cmbHour.SelectedIndex, Val(cmbMinute.Text), cmbAMPM.SelectedIndex)
-                    KeyCode = 0
                 Case 2
                     If rdoImmediateA.Checked Then txtMacro.Text = ImmediateA
                     If rdoImmediateB.Checked Then txtMacro.Text = ImmediateB
                     If rdoImmediateC.Checked Then txtMacro.Text = ImmediateC
                     If rdoImmediateD.Checked Then txtMacro.Text = ImmediateD
-
-                    KeyCode = 0
             End Select
 
         End If
@@ -663,7 +659,7 @@ Partial Friend Class Form1
 
     REM ------ Main Program to Read W800RF-2 Commande from COM port ----------
     Private Sub ReadW800RFCommPort(ByVal strData As String)
-        Dim lngTicksElapsed As Long
+        Dim lngTicksNow As Long
         Dim strAddress As String
 
         strAddress = "" ' address
@@ -685,13 +681,13 @@ Partial Friend Class Form1
         gDevice.Device_Type = ""
         gDevice.House_Code = ""
 
-        ' Block duplicates until 3 seconds elapses since last device code
+        ' Block duplicates until 0.3 seconds elapse since last device code
         If W800RF_BlockDuplicates Then
 
-            GetSystemTimeAsFileTime(lngTicksElapsed)
+            GetSystemTimeAsFileTime(lngTicksNow)
 
             ' Once the window has passed, duplicates are accepted again.
-            If lngTicksElapsed > gTimeCounter Then
+            If lngTicksNow > W800RF_BlockUntil Then
                 W800RF_BlockDuplicates = False
             End If
 
@@ -702,11 +698,11 @@ Partial Friend Class Form1
 
             If W800RF_BlockDuplicates Then
                 If gLastDevice.Current_Command = gDevice.Current_Command And gLastDevice.Device_Code = gDevice.Device_Code And gLastDevice.House_Code = gDevice.House_Code Then
-                    GetSystemTimeAsFileTime(lngTicksElapsed)
+                    GetSystemTimeAsFileTime(lngTicksNow)
                     ' GetSystemTimeAsFileTime counts 100 ns ticks, so adding 3000000 moves the
                     ' limit 0.3 s ahead. A repeat of the same command, device code and house code
                     ' inside that window is dropped, and the window restarts from now.
-                    gTimeCounter = lngTicksElapsed + 3000000
+                    W800RF_BlockUntil = lngTicksNow + 3000000
                     picLEDrfOn.Visible = False
                     Exit Sub
                 End If
@@ -723,14 +719,14 @@ Partial Friend Class Form1
 
         End If
 
-        ' Block duplicates for 3 seconds
+        ' Block duplicates for 0.3 seconds
         W800RF_BlockDuplicates = True
 
         ' Capture current time
-        GetSystemTimeAsFileTime(lngTicksElapsed)
+        GetSystemTimeAsFileTime(lngTicksNow)
 
         ' Set time limit for duplicate button presses
-        gTimeCounter = lngTicksElapsed + 3000000
+        W800RF_BlockUntil = lngTicksNow + 3000000
 
         Wait(10)
 

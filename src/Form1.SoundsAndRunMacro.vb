@@ -94,7 +94,7 @@ Partial Friend Class Form1
     End Sub
 
     Private Sub rtbEvent_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles rtbEvent.MouseDown
-        ' <rtbEvent>.Rtf holds RTF data. If program wants only the text without formatting, use <rtbEvent>.text
+        ' A right click copies the log as RTF, with its colours.
         If e.Button = Windows.Forms.MouseButtons.Right Then Clipboard.SetText(rtbEvent.Rtf)
     End Sub
 

@@ -264,14 +264,14 @@ Partial Friend Class Form1
     Private Sub tmrReadCommPort_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrReadCommPort.Tick
         ' Counts the bytes kept this tick. Only the first 6 are buffered, and the rest are read
         ' and dropped.
-        Dim timer As Short
+        Dim BytesKept As Short
         ' W800RF
         ' X10Pro
         tmrReadCommPort.Enabled = False
         Try
             While W800RF_CommPort.Read(1) <> -1
-                If timer < 6 Then
-                    timer += 1
+                If BytesKept < 6 Then
+                    BytesKept += 1
                     W800RF_WriteMessage(Chr(W800RF_CommPort.InputStream(0)))
                 End If
             End While

@@ -55,7 +55,7 @@ Partial Friend Class Form1
         Public RxStart As Short
         Public retrying_nak As Boolean
 
-        Dim gTimeCounter As Decimal
+        Dim W800RF_BlockUntil As Decimal
 
         'W800RF Globals
         Dim W800RF_BlockDuplicates As Boolean
