@@ -31,9 +31,6 @@ Partial Friend Class Form1
         Dim StartMacroFile As String
         Dim gotohack As Boolean
         Dim gotomedical As Boolean
-        ''' <summary>
-        ''' The upper bound is 100, so the array has 101 slots, indices 0 to 100.
-        ''' </summary>
         Dim WaveFiles(100) As Short
         Dim WaveFileCount As Short
         Dim Controller As Short
@@ -59,10 +56,6 @@ Partial Friend Class Form1
 
         'W800RF Globals
         Dim W800RF_BlockDuplicates As Boolean
-        ''' <summary>
-        ''' Created when the form is constructed, before the constructor body runs, so it exists
-        ''' even if the port is never opened.
-        ''' </summary>
         Dim W800RF_CommPort As New Rs232()
         Dim W800RF_CommPortNum As Short
         Dim W800RF_sBuffer As String
@@ -81,14 +74,11 @@ Partial Friend Class Form1
 
         <System.Diagnostics.DebuggerNonUserCode()> _
         Public Sub New()
-            ' The base Form must be constructed before InitializeComponent adds controls to it.
             MyBase.New()
 
             'This call is required by the Windows Form Designer.
             IsInitializing = True
             InitializeComponent()
-            ' Cleared only after every control is created and configured. Events raised from here
-            ' on come from the user or the code.
             IsInitializing = False
             SerialEvents.Watch(SerialPLM) ' Mono raises no DataReceived: stubs/SerialEvents.vb
         End Sub
@@ -96,15 +86,11 @@ Partial Friend Class Form1
         'Form overrides dispose to clean up the component list.
         <System.Diagnostics.DebuggerNonUserCode()> _
         Protected Overloads Overrides Sub Dispose(ByVal Disposing As Boolean)
-            ' Disposing is False when called from the finalizer. Managed components must not be
-            ' touched then, since they may already be finalized.
             If Disposing Then
                 If Not components Is Nothing Then
                     components.Dispose()
                 End If
             End If
-            ' Always called, whichever branch ran, so the base form releases its window handle and
-            ' its own resources.
             MyBase.Dispose(Disposing)
         End Sub
 
@@ -116,9 +102,6 @@ Partial Friend Class Form1
         Public WithEvents tmrTimer As System.Windows.Forms.Timer
         Public CommonDialogOpen As System.Windows.Forms.OpenFileDialog
         Public CommonDialogSave As System.Windows.Forms.SaveFileDialog
-        ''' <summary>
-        ''' WithEvents lets handlers attach to the CM11A control's events through Handles clauses.
-        ''' </summary>
         Public WithEvents controlcm1 As Axcm11a.Axcontrolcm
         Public WithEvents mnuOpen As System.Windows.Forms.ToolStripMenuItem
         Public WithEvents mnuClearMacros As System.Windows.Forms.ToolStripMenuItem
@@ -159,9 +142,6 @@ Partial Friend Class Form1
         Friend WithEvents chkLoop As System.Windows.Forms.CheckBox
         Friend WithEvents btnPlaylistClear As System.Windows.Forms.Button
         Friend WithEvents btnPlaylistLoad As System.Windows.Forms.Button
-        ''' <summary>
-        ''' A Windows Forms timer, so its ticks run on the UI thread between other UI messages.
-        ''' </summary>
         Friend WithEvents tmrManualChange As System.Windows.Forms.Timer
 
 End Class

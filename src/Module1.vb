@@ -5,8 +5,7 @@ Imports VB = Microsoft.VisualBasic
 Imports System.Diagnostics
 Imports System.Runtime.InteropServices
 ''' <summary>
-''' Global state and shared helpers. Arrays are declared by upper bound, so Dev(500) has 501 slots,
-''' 0 to 500.
+''' Global state and shared helpers.
 ''' </summary>
 Module Module1
 
@@ -16,8 +15,7 @@ Module Module1
     Public Const WM_SETREDRAW As Integer = 11
     Public Const WM_USER As Integer = 1024
     ''' <summary>
-    ''' These are 1083 and 1093; sent with SendMessage they read and set the event mask of a rich
-    ''' edit control.
+    ''' Sent with SendMessage, these read and set the event mask of a rich edit control.
     ''' </summary>
     Public Const EM_GETEVENTMASK As Integer = (WM_USER + 59)
     Public Const EM_SETEVENTMASK As Integer = (WM_USER + 69)
