@@ -452,21 +452,21 @@ Partial Friend Class Form1
     End Sub
 	
     Private Sub grdDevices_ClickEvent(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles grdDevices.ClickEvent
-        Dim iAddress As String
-        Dim Address As Short
-        iAddress = grdDevices.get_TextMatrix(grdDevices.Row, 0)
-        Address = GetDeviceNumFromAddress(iAddress)
+        Dim DevAddress As String
+        Dim DevNum As Short
+        DevAddress = grdDevices.get_TextMatrix(grdDevices.Row, 0)
+        DevNum = GetDeviceNumFromAddress(DevAddress)
         ' Only the status column toggles. A cell reading "On" sends Off, and any other text sends
         ' On.
         If grdDevices.Col = 2 Then
-            cmbAddress.Text = iAddress
+            cmbAddress.Text = DevAddress
             ' This keeps cmbAddress on the clicked device so the logged name matches it.
             cmbAddress_SelectedIndexChanged(cmbAddress, New System.EventArgs())
             If (grdDevices.Text = "On") Then
-                CommandOff(Address)
+                CommandOff(DevNum)
                 WriteEvent(Yellow, "Sent " & GetDeviceNameFromAddress(cmbAddress.Text) & " Off" & vbCrLf, True)
             Else
-                CommandOn(Address)
+                CommandOn(DevNum)
                 WriteEvent(Yellow, "Sent " & GetDeviceNameFromAddress(cmbAddress.Text) & " On" & vbCrLf, True)
             End If
         End If
@@ -481,10 +481,10 @@ Partial Friend Class Form1
     End Sub
 	
     Private Sub grdDevices_KeyDownEvent(ByVal sender As System.Object, ByVal e As AxMSFlexGridLib.DMSFlexGridEvents_KeyDownEvent) Handles grdDevices.KeyDownEvent
-        Dim iAddress As String
-        Dim Address As Short
-        iAddress = grdDevices.get_TextMatrix(grdDevices.Row, 0)
-        Address = GetDeviceNumFromAddress(iAddress)
+        Dim DevAddress As String
+        Dim DevNum As Short
+        DevAddress = grdDevices.get_TextMatrix(grdDevices.Row, 0)
+        DevNum = GetDeviceNumFromAddress(DevAddress)
 
         If e.keyCode = System.Windows.Forms.Keys.Enter Then
             Select Case grdDevices.Col
@@ -492,22 +492,22 @@ Partial Friend Class Form1
                     cmbName.Focus()
                 Case 2 'Status column
                     If (grdDevices.Text = "On") Then
-                        CommandOff(Address)
+                        CommandOff(DevNum)
                         WriteEvent(Yellow, "Sent " & GetDeviceNameFromAddress(cmbAddress.Text) & " Off" & vbCrLf, True)
                     Else
-                        CommandOn(Address)
+                        CommandOn(DevNum)
                         WriteEvent(Yellow, "Sent " & GetDeviceNameFromAddress(cmbAddress.Text) & " On" & vbCrLf, True)
                     End If
             End Select
         End If
     End Sub
     Private Sub grdDevices_KeyPressEvent(ByVal sender As System.Object, ByVal e As AxMSFlexGridLib.DMSFlexGridEvents_KeyPressEvent) Handles grdDevices.KeyPressEvent
-        Dim iAddress As String
+        Dim DevAddress As String
         Dim ans As VB.MsgBoxResult
-        Dim Address As Short
+        Dim DevNum As Short
 
-        iAddress = grdDevices.get_TextMatrix(grdDevices.Row, 0)
-        Address = GetDeviceNumFromAddress(iAddress)
+        DevAddress = grdDevices.get_TextMatrix(grdDevices.Row, 0)
+        DevNum = GetDeviceNumFromAddress(DevAddress)
 
         ' Key 127 is the Delete character; with no devices there is nothing to delete.
         If e.keyAscii = 127 And NumDevices > 0 Then
@@ -515,8 +515,8 @@ Partial Friend Class Form1
             If ans = VB.MsgBoxResult.Ok Then
                 ' Both fields get the same marker, so SortDevices sees the entry as flagged
                 ' whether it sorts by name or by address.
-                Dev(Address).Name = "zzzzzzz" 'to flag it for deletion
-                Dev(Address).Address = "zzzzzzz"
+                Dev(DevNum).Name = "zzzzzzz" 'to flag it for deletion
+                Dev(DevNum).Address = "zzzzzzz"
                 SortDevices()
                 Debug.Print("grdDevices_KeyPressEvent")
                 Debug.Print("grdDevices.rows = " & Format(grdDevices.Rows))
