@@ -100,9 +100,9 @@ Public Class Module1Tests
         Assert.Equal("00FF", GetHex(255, 4))
         Assert.Equal("FFFF", GetHex(-1))
         ' 2F plus fourteen zero bytes: the fifteen bytes and the checksum add to 256.
-        Assert.Equal(CUInt(&HD1), GetChecksum("2F 00 00 00 00 00 00 00 00 00 00 00 00 00 00"))
-        Assert.Equal(CUInt(0), GetChecksum("00 00 00 00 00 00 00 00 00 00 00 00 00 00 00"))
-        Assert.Equal(CUInt(&H1), GetChecksum("FF 00 00 00 00 00 00 00 00 00 00 00 00 00 00"))
+        Assert.Equal(&HD1UI, GetChecksum("2F 00 00 00 00 00 00 00 00 00 00 00 00 00 00"))
+        Assert.Equal(0UI, GetChecksum("00 00 00 00 00 00 00 00 00 00 00 00 00 00 00"))
+        Assert.Equal(&H1UI, GetChecksum("FF 00 00 00 00 00 00 00 00 00 00 00 00 00 00"))
     End Sub
 
     <Fact>
